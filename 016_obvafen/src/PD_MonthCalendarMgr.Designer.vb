@@ -1,0 +1,31 @@
+Partial Public Class PD_MonthCalendarMgr
+	Inherits PD_WidgetMgr
+
+	'Required by the Windows Form Designer
+	Private components As System.ComponentModel.IContainer
+
+	Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
+		If disposing Then
+			If Not (components Is Nothing) Then
+				components.Dispose()
+			End If
+		End If
+		MyBase.Dispose(disposing)
+	End Sub
+
+	'NOTE: The following procedure is required by the Windows Form Designer
+	'It can be modified using the Windows Form Designer.  
+	'Do not modify it using the code editor.
+	<System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
+		Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
+		Me.AutoScroll = True
+		Me.ClientSize = New System.Drawing.Size(312, 350)
+		Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.SizableToolWindow
+		Me.Name = "PD_MonthCalendarMgr"
+		Me.ShowInTaskbar = False
+		Me.StartPosition = System.Windows.Forms.FormStartPosition.Manual
+		Me.Text = "MonthCalendar Property Page"
+
+	End Sub
+
+End Class

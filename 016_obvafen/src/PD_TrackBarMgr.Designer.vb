@@ -1,0 +1,40 @@
+Partial Class PD_TrackBarMgr
+    Inherits PD_WidgetMgr
+
+    ''' <summary>
+    ''' clean up any resources being used.
+    ''' </summary>
+    ''' <param name="disposing"></param>
+    ''' <remarks></remarks>
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing Then
+            If Not (components Is Nothing) Then
+                components.Dispose()
+            End If
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        '
+        'PD_TrackBarMgr
+        '
+        Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
+        Me.AutoScroll = True
+        Me.ClientSize = New System.Drawing.Size(312, 350)
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.SizableToolWindow
+        Me.Name = "PD_TrackBarMgr"
+        Me.ShowInTaskbar = False
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.Manual
+        Me.Text = "TrackBar Property Page"
+
+    End Sub
+
+End Class
