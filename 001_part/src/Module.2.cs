@@ -1,4 +1,8 @@
 internal partial class Module {
+    // The application's callback object and the component shown in the component viewer.
+    internal static unsafe void* wu;
+    internal static unsafe VP_Component* wx;
+
     // VP_uiLayerAppCallbackObjSetIP
     public static unsafe void VP_uiLayerAppCallbackObjSetIP(void* intPtr) {
         // The error status is cleared before the callback context is stored, so an earlier error

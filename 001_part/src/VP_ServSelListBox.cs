@@ -31,6 +31,14 @@ public partial class VP_ServSelListBox
 		}
 	}
 
+	// Handles a double-click on the listbox, and Enter from keyUp with null args: the choice ends
+	// the selection, so the list closes.
+	public void doubleClick (object sender, EventArgs args)
+	{
+		Module.PD_setUserError(0);
+		close();
+	}
+
 	// Handles keyboard up-events for the listbox
 	public void keyUp (object sender, KeyEventArgs args)
 	{

@@ -159,6 +159,10 @@ internal partial class Module {
 	[SuppressUnmanagedCodeSecurity]
 	public extern unsafe static int MemoryCopy(void* s1, uint n, void* s2);
 
+	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
+	[SuppressUnmanagedCodeSecurity]
+	public extern unsafe static void ny(bb* thisx, uint count, int guarantee);
+
 	/// <summary>
 	/// Copies the shared string part and the enabled flag from obj into i. Assigning an entry to
 	/// itself returns at once, so the string is never overwritten from its own storage.

@@ -9,6 +9,11 @@ public class VP_contextMenu {
 }
 
 internal partial class Module {
+	// Handles of the main form, the console TextBox and the StatusBar, kept for the UI calls below.
+	internal static unsafe void* dk;
+	internal static unsafe void* em;
+	internal static unsafe void* er;
+
 	/// <summary>
 	/// Sets Cursor.Current, which Windows Forms applies only to the calling thread's cursor. Call
 	/// this from the UI thread so the change becomes visible.

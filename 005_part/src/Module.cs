@@ -159,6 +159,32 @@ internal partial class Module
     /// </summary>
     [MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
     public static extern unsafe Int32 releaseArray(void* p0, UInt32 p1, void* p2);
+    [MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
+    public static extern Int32 registerComponent();
+    [MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
+    public static extern unsafe void* getCompDescriptor();
+    [MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
+    public static extern unsafe Workspace* constructWorkspace(Workspace* p0, UInt32 p1, Byte p2);
+    [MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
+    public static extern unsafe ArrayObject* constructArrayObject(ArrayObject* p0, UInt32 p1, Byte p2);
+    [MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
+    public static extern unsafe Graph* constructGraph(Graph* p0, UInt32 p1, Byte p2);
+    [MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
+    public static extern unsafe Edge* constructEdge(Edge* p0, UInt32 p1, Byte p2);
+    [MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
+    public static extern unsafe Operation* constructOperation(Operation* p0, UInt32 p1, Byte p2);
+    [MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
+    public static extern unsafe Preference* constructPreference(Preference* p0, UInt32 p1, Byte p2);
+    [MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
+    public static extern unsafe Variable* constructVariable(Variable* p0, UInt32 p1, Byte p2);
+    [MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
+    public static extern unsafe Factory* constructFactory(Factory* p0, UInt32 p1, Byte p2);
+    [MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
+    public static extern unsafe Child* constructChild(Child* p0, UInt32 p1, Byte p2);
+    [MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
+    public static extern unsafe Limit* constructLimit(Limit* p0, UInt32 p1, Byte p2);
+    [MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
+    public static extern unsafe Operator* constructOperator(Operator* p0, UInt32 p1, Byte p2);
 
     /// <summary>
     /// Always reports the class as valid and clears the user error; the pointer is not read.

@@ -5,6 +5,11 @@ using System.Runtime.InteropServices;
 
 unsafe internal partial class Module {
 
+    // Handles of the main form, the console TextBox and the StatusBar, set through the calls below.
+    static void * mainFormPtr;
+    static void * textBoxPtr;
+    static void * statusBarPtr;
+
     // ----- Public functions for Visual Programmer UI
 
     public static void VP_setWaitCursor() {

@@ -42,7 +42,7 @@ namespace PD428Ns.Module_cpp_cs
 		public unsafe static extern aj* bxm(aj* p0, aj* p1);
 
 		[MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.Unmanaged), SuppressUnmanagedCodeSecurity, SpecialName]
-		public unsafe static extern ad* axp(ad* p0, ad* p1);
+		public unsafe static extern ad* axp(ad* p0, uint p1, byte p2);
 
 		[MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.Unmanaged), SuppressUnmanagedCodeSecurity, SpecialName]
 		public unsafe static extern PD_String* bxh(PD_String* p0, PD_String* p1);
@@ -544,6 +544,70 @@ namespace PD428Ns.Module_cpp_cs
 
 		[MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.Unmanaged), SuppressUnmanagedCodeSecurity]
 		public unsafe static extern int ccj(void* p0, uint p1, void* p2);
+
+		[MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.Unmanaged), SuppressUnmanagedCodeSecurity, SpecialName]
+		public unsafe static extern x* awo(x* p0, uint p1, byte p2);
+
+		[MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.Unmanaged), SuppressUnmanagedCodeSecurity, SpecialName]
+		public unsafe static extern aw* ayq(aw* p0, uint p1, byte p2);
+
+		[MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.Unmanaged), SuppressUnmanagedCodeSecurity, SpecialName]
+		public unsafe static extern bc* azr(bc* p0, uint p1, byte p2);
+
+		[MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.Unmanaged), SuppressUnmanagedCodeSecurity, SpecialName]
+		public unsafe static extern bi* bas(bi* p0, uint p1, byte p2);
+
+		[MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.Unmanaged), SuppressUnmanagedCodeSecurity, SpecialName]
+		public unsafe static extern bo* bbt(bo* p0, uint p1, byte p2);
+
+		[MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.Unmanaged), SuppressUnmanagedCodeSecurity, SpecialName]
+		public unsafe static extern bu* bcu(bu* p0, uint p1, byte p2);
+
+		[MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.Unmanaged), SuppressUnmanagedCodeSecurity, SpecialName]
+		public unsafe static extern cb* bdx(cb* p0, uint p1, byte p2);
+
+		[MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.Unmanaged), SuppressUnmanagedCodeSecurity, SpecialName]
+		public unsafe static extern ch* bey(ch* p0, uint p1, byte p2);
+
+		[MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.Unmanaged), SuppressUnmanagedCodeSecurity, SpecialName]
+		public unsafe static extern cn* bfz(cn* p0, uint p1, byte p2);
+
+		[MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.Unmanaged), SuppressUnmanagedCodeSecurity, SpecialName]
+		public unsafe static extern ev* bha(ev* p0, uint p1, byte p2);
+
+		[MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.Unmanaged), SuppressUnmanagedCodeSecurity, SpecialName]
+		public unsafe static extern fb* bib(fb* p0, uint p1, byte p2);
+
+		[MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.Unmanaged), SuppressUnmanagedCodeSecurity, SpecialName]
+		public unsafe static extern fh* bjc(fh* p0, uint p1, byte p2);
+
+		[MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.Unmanaged), SuppressUnmanagedCodeSecurity, SpecialName]
+		public unsafe static extern hf* bkd(hf* p0, uint p1, byte p2);
+
+		[MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.Unmanaged), SuppressUnmanagedCodeSecurity, SpecialName]
+		public unsafe static extern dz* ble(dz* p0, uint p1, byte p2);
+
+		[MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.Unmanaged), SuppressUnmanagedCodeSecurity]
+		public unsafe static extern void atl(PD_CompEmailClient* p0);
+
+		[MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.Unmanaged), SuppressUnmanagedCodeSecurity]
+		public static extern int aum();
+
+		[MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.Unmanaged), SuppressUnmanagedCodeSecurity]
+		public unsafe static extern int ajm(sbyte* p0);
+
+		[MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.Unmanaged), SuppressUnmanagedCodeSecurity]
+		public static extern int ajn();
+
+		// Module-level values of the native part: the name the component is entered under in the
+		// dictionary, and the three slots that auo hands to the engine.
+		public unsafe static sbyte* wy;
+
+		public static int aas;
+
+		public static int aaf;
+
+		public static int aag;
 
 		public unsafe static PD_PyramidClass* acs(PD_PyramidClass* i, PD_PyramidClass* j)
 		{

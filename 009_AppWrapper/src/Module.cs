@@ -1,5 +1,6 @@
 using System;
 using System.Runtime.CompilerServices;
+using System.Runtime.InteropServices;
 using System.Security;
 
 [SuppressUnmanagedCodeSecurity]
@@ -194,13 +195,13 @@ internal partial class Module
 	public static extern int VP_closeProgram(byte p0);
 
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
-	public static extern int ama();
+	public static extern int VP_saveProgram();
 
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
 	public static extern int VP_saveAsProgram();
 
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
-	public static extern int amb();
+	public static extern int VP_drawProgram();
 
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
 	public static extern unsafe char* VP_getProgramPath();
@@ -215,7 +216,7 @@ internal partial class Module
 	public static extern uint VP_numSelectedComps(byte p0);
 
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
-	public static extern unsafe int amc(byte p0, char* p1);
+	public static extern unsafe int VP_loadSCP(byte p0, char* p1);
 
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
 	public static extern unsafe char* amd(PD_StringW* p0);
@@ -265,10 +266,10 @@ internal partial class Module
 	public static extern int VP_editBreakpoint();
 
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
-	public static extern int amg();
+	public static extern int VP_disableAllBreakpoints();
 
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
-	public static extern int amh();
+	public static extern int VP_deleteAllBreakpoints();
 
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
 	public static extern unsafe void VP_setBPListViewerIP(void* p0);
@@ -624,6 +625,36 @@ internal partial class Module
 	/// </summary>
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
 	public static extern unsafe int ane(void* p0, uint p1, void* p2);
+
+	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
+	public static extern unsafe ab* tl(ab* p0, uint p1, int p2);
+
+	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
+	public static extern unsafe ah* um(ah* p0, uint p1, int p2);
+
+	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
+	public static extern unsafe an* vn(an* p0, uint p1, int p2);
+
+	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
+	public static extern unsafe au* wo(au* p0, uint p1, int p2);
+
+	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
+	public static extern unsafe ba* xp(ba* p0, uint p1, int p2);
+
+	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
+	public static extern unsafe bg* yq(bg* p0, uint p1, int p2);
+
+	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
+	public static extern unsafe bm* zr(bm* p0, uint p1, int p2);
+
+	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
+	public static extern unsafe bs* aau(bs* p0, uint p1, int p2);
+
+	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
+	public static extern unsafe bz* abv(bz* p0, uint p1, byte p2);
+
+	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
+	public static extern unsafe cx* acw(cx* p0, uint p1, int p2);
 
 	/// <summary>
 	/// Returns the target unchanged and copies nothing, so assignment for this type has no effect
@@ -1049,6 +1080,22 @@ internal partial class Module
 	public unsafe static void ou(VP_CTX_MENU_ENTRY_DESC* h)
 	{
 		Module.alg((PD_StringW*)h);
+	}
+
+	/// <summary>
+	/// Copies a managed string into a new native wide buffer that free releases; null gives null.
+	/// </summary>
+	public unsafe static char* ox(string str)
+	{
+		return (char*)Marshal.StringToHGlobalUni(str);
+	}
+
+	/// <summary>
+	/// Narrow counterpart of ox.
+	/// </summary>
+	public unsafe static sbyte* ov(string str)
+	{
+		return (sbyte*)Marshal.StringToHGlobalAnsi(str);
 	}
 
 	/// <summary>

@@ -2293,6 +2293,155 @@ partial class Module
     [SuppressUnmanagedCodeSecurity()]
     [MethodImpl((MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig))]
     public static extern unsafe int cxp(void* p0, uint p1, void* p2) ;
+
+    [DllImport("obvafen.dll", EntryPoint="beg")]
+    [SuppressUnmanagedCodeSecurity()]
+    [MethodImpl((MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig))]
+    public static extern unsafe void beg(PD_CompAppInterface* p0) ;
+    
+    [DllImport("obvafen.dll", EntryPoint="bgn")]
+    [SuppressUnmanagedCodeSecurity()]
+    [MethodImpl((MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig))]
+    public static extern unsafe void bgn(ef* p0, int p1, void* p2) ;
+    
+    [DllImport("obvafen.dll", EntryPoint="boe")]
+    [SuppressUnmanagedCodeSecurity()]
+    [MethodImpl((MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig))]
+    public static extern unsafe void boe(ha* p0, int p1, byte p2) ;
+    
+    [DllImport("obvafen.dll", EntryPoint="bnx")]
+    [SuppressUnmanagedCodeSecurity()]
+    [MethodImpl((MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig))]
+    public static extern unsafe af* bnx(af* p0, af* p1) ;
+    
+    [DllImport("obvafen.dll", EntryPoint="boh")]
+    [SuppressUnmanagedCodeSecurity()]
+    [MethodImpl((MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig))]
+    public static extern unsafe ha* boh(ha* p0, ha* p1) ;
+    
+    [DllImport("obvafen.dll", EntryPoint="bpg")]
+    [SuppressUnmanagedCodeSecurity()]
+    [MethodImpl((MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig))]
+    public static extern unsafe void bpg(hg* p0, int p1, void* p2) ;
+    
+    [DllImport("obvafen.dll", EntryPoint="bkk")]
+    [SuppressUnmanagedCodeSecurity()]
+    [MethodImpl((MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig))]
+    public static extern unsafe void bkk(PD_CompDbAccess* p0) ;
+    
+    [DllImport("obvafen.dll", EntryPoint="bkn")]
+    [SuppressUnmanagedCodeSecurity()]
+    [MethodImpl((MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig))]
+    public static extern unsafe void bkn(PD_CompDbAccess* p0) ;
+    
+    [DllImport("obvafen.dll", EntryPoint="bqn")]
+    [SuppressUnmanagedCodeSecurity()]
+    [MethodImpl((MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig))]
+    public static extern unsafe void bqn(hy* p0, int p1, void* p2) ;
+    
+    [DllImport("obvafen.dll", EntryPoint="bro")]
+    [SuppressUnmanagedCodeSecurity()]
+    [MethodImpl((MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig))]
+    public static extern unsafe void bro(hu* p0, int p1, byte p2) ;
+    
+    [DllImport("obvafen.dll", EntryPoint="bwk")]
+    [SuppressUnmanagedCodeSecurity()]
+    [MethodImpl((MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig))]
+    public static extern unsafe void bwk(PD_CompOdbc* p0) ;
+    
+    [DllImport("obvafen.dll", EntryPoint="bwn")]
+    [SuppressUnmanagedCodeSecurity()]
+    [MethodImpl((MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig))]
+    public static extern unsafe void bwn(PD_CompOdbc* p0) ;
+    
+    [DllImport("obvafen.dll", EntryPoint="byi")]
+    [SuppressUnmanagedCodeSecurity()]
+    [MethodImpl((MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig))]
+    public static extern unsafe void byi(PD_CompOleDB* p0) ;
+    
+    [DllImport("obvafen.dll", EntryPoint="byl")]
+    [SuppressUnmanagedCodeSecurity()]
+    [MethodImpl((MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig))]
+    public static extern unsafe void byl(PD_CompOleDB* p0) ;
+    
+    [DllImport("obvafen.dll", EntryPoint="bzw")]
+    [SuppressUnmanagedCodeSecurity()]
+    [MethodImpl((MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig))]
+    public static extern unsafe void bzw(PD_CompPrint* p0) ;
+    
+    [DllImport("obvafen.dll", EntryPoint="cew")]
+    [SuppressUnmanagedCodeSecurity()]
+    [MethodImpl((MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig))]
+    public static extern unsafe void cew(jn* p0, int p1, byte p2) ;
+    
+    [DllImport("obvafen.dll", EntryPoint="cfx")]
+    [SuppressUnmanagedCodeSecurity()]
+    [MethodImpl((MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig))]
+    public static extern unsafe void cfx(jt* p0, int p1, void* p2) ;
+    
+    [DllImport("obvafen.dll", EntryPoint="ccy")]
+    [SuppressUnmanagedCodeSecurity()]
+    [MethodImpl((MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig))]
+    public static extern unsafe void ccy(PD_CompFormula* p0) ;
+    
+    [DllImport("obvafen.dll", EntryPoint="cjg")]
+    [SuppressUnmanagedCodeSecurity()]
+    [MethodImpl((MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig))]
+    public static extern unsafe void cjg(PD_CompFunc* p0) ;
+    
+    [DllImport("obvafen.dll", EntryPoint="ckt")]
+    [SuppressUnmanagedCodeSecurity()]
+    [MethodImpl((MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig))]
+    public static extern unsafe void ckt(ks* p0, int p1, int p2, void* p3) ;
+    
+    [DllImport("obvafen.dll", EntryPoint="cmu")]
+    [SuppressUnmanagedCodeSecurity()]
+    [MethodImpl((MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig))]
+    public static extern unsafe void cmu(lc* p0, int p1, void* p2) ;
+    
+    [DllImport("obvafen.dll", EntryPoint="cox")]
+    [SuppressUnmanagedCodeSecurity()]
+    [MethodImpl((MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig))]
+    public static extern unsafe kw* cox(kw* p0, kw* p1) ;
+    
+    // Data the native side holds: the engine's message-name exports (each slot holds the
+    // address of the name) and this module's class names and interface words.
+    public static extern unsafe sbyte** __imp_PD_PUBMSG_INIT_PROGRAM { [DllImport("obvafen.dll", EntryPoint="PD_PUBMSG_INIT_PROGRAM")] [SuppressUnmanagedCodeSecurity()] get; }
+    public static extern unsafe sbyte** __imp_PD_PUBMSG_END_PROGRAM { [DllImport("obvafen.dll", EntryPoint="PD_PUBMSG_END_PROGRAM")] [SuppressUnmanagedCodeSecurity()] get; }
+    public static extern unsafe sbyte* tp { [DllImport("obvafen.dll", EntryPoint="tp")] [SuppressUnmanagedCodeSecurity()] get; }
+    public static extern unsafe int ya { [DllImport("obvafen.dll", EntryPoint="ya")] [SuppressUnmanagedCodeSecurity()] get; }
+    public static extern unsafe int xr { [DllImport("obvafen.dll", EntryPoint="xr")] [SuppressUnmanagedCodeSecurity()] get; }
+    public static extern unsafe int xs { [DllImport("obvafen.dll", EntryPoint="xs")] [SuppressUnmanagedCodeSecurity()] get; }
+    public static extern unsafe sbyte* afy { [DllImport("obvafen.dll", EntryPoint="afy")] [SuppressUnmanagedCodeSecurity()] get; }
+    public static extern unsafe int ajq { [DllImport("obvafen.dll", EntryPoint="ajq")] [SuppressUnmanagedCodeSecurity()] get; }
+    public static extern unsafe int aic { [DllImport("obvafen.dll", EntryPoint="aic")] [SuppressUnmanagedCodeSecurity()] get; }
+    public static extern unsafe int aid { [DllImport("obvafen.dll", EntryPoint="aid")] [SuppressUnmanagedCodeSecurity()] get; }
+    public static extern unsafe sbyte* alc { [DllImport("obvafen.dll", EntryPoint="alc")] [SuppressUnmanagedCodeSecurity()] get; }
+    public static extern unsafe int amx { [DllImport("obvafen.dll", EntryPoint="amx")] [SuppressUnmanagedCodeSecurity()] get; }
+    public static extern unsafe int amn { [DllImport("obvafen.dll", EntryPoint="amn")] [SuppressUnmanagedCodeSecurity()] get; }
+    public static extern unsafe int amo { [DllImport("obvafen.dll", EntryPoint="amo")] [SuppressUnmanagedCodeSecurity()] get; }
+    public static extern unsafe sbyte* aod { [DllImport("obvafen.dll", EntryPoint="aod")] [SuppressUnmanagedCodeSecurity()] get; }
+    public static extern unsafe int apz { [DllImport("obvafen.dll", EntryPoint="apz")] [SuppressUnmanagedCodeSecurity()] get; }
+    public static extern unsafe int app { [DllImport("obvafen.dll", EntryPoint="app")] [SuppressUnmanagedCodeSecurity()] get; }
+    public static extern unsafe int apq { [DllImport("obvafen.dll", EntryPoint="apq")] [SuppressUnmanagedCodeSecurity()] get; }
+    public static extern unsafe sbyte* asw { [DllImport("obvafen.dll", EntryPoint="asw")] [SuppressUnmanagedCodeSecurity()] get; }
+    public static extern unsafe int aty { [DllImport("obvafen.dll", EntryPoint="aty")] [SuppressUnmanagedCodeSecurity()] get; }
+    public static extern unsafe int atv { [DllImport("obvafen.dll", EntryPoint="atv")] [SuppressUnmanagedCodeSecurity()] get; }
+    public static extern unsafe int atw { [DllImport("obvafen.dll", EntryPoint="atw")] [SuppressUnmanagedCodeSecurity()] get; }
+    public static extern unsafe sbyte* axv { [DllImport("obvafen.dll", EntryPoint="axv")] [SuppressUnmanagedCodeSecurity()] get; }
+    public static extern unsafe int azr { [DllImport("obvafen.dll", EntryPoint="azr")] [SuppressUnmanagedCodeSecurity()] get; }
+    public static extern unsafe int ayx { [DllImport("obvafen.dll", EntryPoint="ayx")] [SuppressUnmanagedCodeSecurity()] get; }
+    public static extern unsafe int ayy { [DllImport("obvafen.dll", EntryPoint="ayy")] [SuppressUnmanagedCodeSecurity()] get; }
+    public static extern unsafe sbyte* bbg { [DllImport("obvafen.dll", EntryPoint="bbg")] [SuppressUnmanagedCodeSecurity()] get; }
+    public static extern unsafe int bdf { [DllImport("obvafen.dll", EntryPoint="bdf")] [SuppressUnmanagedCodeSecurity()] get; }
+    public static extern unsafe int bch { [DllImport("obvafen.dll", EntryPoint="bch")] [SuppressUnmanagedCodeSecurity()] get; }
+    public static extern unsafe int bci { [DllImport("obvafen.dll", EntryPoint="bci")] [SuppressUnmanagedCodeSecurity()] get; }
+    public static extern unsafe char* bbk { [DllImport("obvafen.dll", EntryPoint="bbk")] [SuppressUnmanagedCodeSecurity()] get; }
+    public static extern unsafe char* bbo { [DllImport("obvafen.dll", EntryPoint="bbo")] [SuppressUnmanagedCodeSecurity()] get; }
+    public static extern unsafe char* bas { [DllImport("obvafen.dll", EntryPoint="bas")] [SuppressUnmanagedCodeSecurity()] get; }
+    
+    /// Step-execute flag of the function components, set by cjw.
+    public static byte bbc;
     
     
     /// <summary>

@@ -488,6 +488,147 @@ unsafe internal partial class Module
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
 	public static extern int bso(void* p0, uint p1, void* p2);
 
+	[SuppressUnmanagedCodeSecurity]
+	[DllImport("pdblend.dll", PreserveSig = true, CallingConvention = CallingConvention.Winapi)]
+	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
+	public static extern ag* ani(ag* p0, uint p1, int p2);
+
+	[SuppressUnmanagedCodeSecurity]
+	[DllImport("pdblend.dll", PreserveSig = true, CallingConvention = CallingConvention.Winapi)]
+	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
+	public static extern am* aoj(am* p0, uint p1, int p2);
+
+	[SuppressUnmanagedCodeSecurity]
+	[DllImport("pdblend.dll", PreserveSig = true, CallingConvention = CallingConvention.Winapi)]
+	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
+	public static extern at* apk(at* p0, uint p1, int p2);
+
+	[SuppressUnmanagedCodeSecurity]
+	[DllImport("pdblend.dll", PreserveSig = true, CallingConvention = CallingConvention.Winapi)]
+	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
+	public static extern az* aqn(az* p0, uint p1, int p2);
+
+	[SuppressUnmanagedCodeSecurity]
+	[DllImport("pdblend.dll", PreserveSig = true, CallingConvention = CallingConvention.Winapi)]
+	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
+	public static extern bf* arq(bf* p0, uint p1, int p2);
+
+	[SuppressUnmanagedCodeSecurity]
+	[DllImport("pdblend.dll", PreserveSig = true, CallingConvention = CallingConvention.Winapi)]
+	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
+	public static extern bh* asu(bh* p0, uint p1, int p2);
+
+	[SuppressUnmanagedCodeSecurity]
+	[DllImport("pdblend.dll", PreserveSig = true, CallingConvention = CallingConvention.Winapi)]
+	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
+	public static extern bq* atr(bq* p0, uint p1, int p2);
+
+	[SuppressUnmanagedCodeSecurity]
+	[DllImport("pdblend.dll", PreserveSig = true, CallingConvention = CallingConvention.Winapi)]
+	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
+	public static extern bx* aua(bx* p0, uint p1, int p2);
+
+	[SuppressUnmanagedCodeSecurity]
+	[DllImport("pdblend.dll", PreserveSig = true, CallingConvention = CallingConvention.Winapi)]
+	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
+	public static extern bz* avb(bz* p0, uint p1, int p2);
+
+	[SuppressUnmanagedCodeSecurity]
+	[DllImport("pdblend.dll", PreserveSig = true, CallingConvention = CallingConvention.Winapi)]
+	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
+	public static extern co* awc(co* p0, uint p1, int p2);
+
+	[SuppressUnmanagedCodeSecurity]
+	[DllImport("pdblend.dll", PreserveSig = true, CallingConvention = CallingConvention.Winapi)]
+	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
+	public static extern ev* bbh(ev* p0, uint p1, int p2);
+
+	[SuppressUnmanagedCodeSecurity]
+	[DllImport("pdblend.dll", PreserveSig = true, CallingConvention = CallingConvention.Winapi)]
+	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
+	public static extern fb* bcd(fb* p0, uint p1, uint p2, int p3);
+
+	[SuppressUnmanagedCodeSecurity]
+	[DllImport("pdblend.dll", PreserveSig = true, CallingConvention = CallingConvention.Winapi)]
+	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
+	public static extern go* bnp(go* p0, uint p1, int p2);
+
+	[SuppressUnmanagedCodeSecurity]
+	[DllImport("pdblend.dll", PreserveSig = true, CallingConvention = CallingConvention.Winapi)]
+	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
+	public static extern at* apn(at* p0, at* p1);
+
+	[SuppressUnmanagedCodeSecurity]
+	[DllImport("pdblend.dll", PreserveSig = true, CallingConvention = CallingConvention.Winapi)]
+	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
+	public static extern byte apo(at* p0, at* p1);
+
+	[SuppressUnmanagedCodeSecurity]
+	[DllImport("pdblend.dll", PreserveSig = true, CallingConvention = CallingConvention.Winapi)]
+	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
+	public static extern az* aqq(az* p0, az* p1);
+
+	[SuppressUnmanagedCodeSecurity]
+	[DllImport("pdblend.dll", PreserveSig = true, CallingConvention = CallingConvention.Winapi)]
+	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
+	public static extern byte aqr(az* p0, az* p1);
+
+	[SuppressUnmanagedCodeSecurity]
+	[DllImport("pdblend.dll", PreserveSig = true, CallingConvention = CallingConvention.Winapi)]
+	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
+	public static extern bf* aru(bf* p0, bf* p1);
+
+	[SuppressUnmanagedCodeSecurity]
+	[DllImport("pdblend.dll", PreserveSig = true, CallingConvention = CallingConvention.Winapi)]
+	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
+	public static extern byte arv(bf* p0, bf* p1);
+
+	[SuppressUnmanagedCodeSecurity]
+	[DllImport("pdblend.dll", PreserveSig = true, CallingConvention = CallingConvention.Winapi)]
+	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
+	public static extern int zp(ref obvafen.PD_WidgetMgr.WidgetProperty[] p0, at* p1);
+
+	[SuppressUnmanagedCodeSecurity]
+	[DllImport("pdblend.dll", PreserveSig = true, CallingConvention = CallingConvention.Winapi)]
+	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
+	public static extern br* aaq(int p0, int p1);
+
+	[SuppressUnmanagedCodeSecurity]
+	[DllImport("pdblend.dll", PreserveSig = true, CallingConvention = CallingConvention.Winapi)]
+	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
+	public static extern int ago(PD_WinFormDesc* p0, int p1);
+
+	[SuppressUnmanagedCodeSecurity]
+	[DllImport("pdblend.dll", PreserveSig = true, CallingConvention = CallingConvention.Winapi)]
+	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
+	public static extern int afk(PD_WinFormDesc* p0);
+
+	[SuppressUnmanagedCodeSecurity]
+	[DllImport("pdblend.dll", PreserveSig = true, CallingConvention = CallingConvention.Winapi)]
+	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
+	public static extern uint bbb(bq* p0);
+
+	[SuppressUnmanagedCodeSecurity]
+	[DllImport("pdblend.dll", PreserveSig = true, CallingConvention = CallingConvention.Winapi)]
+	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
+	public static extern byte bie(int p0, int p1);
+
+	[SuppressUnmanagedCodeSecurity]
+	[DllImport("pdblend.dll", PreserveSig = true, CallingConvention = CallingConvention.Winapi)]
+	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
+	public static extern int PD_addWinFormDesc(PD_WinFormDesc* p0);
+
+	[SuppressUnmanagedCodeSecurity]
+	[DllImport("pdblend.dll", PreserveSig = true, CallingConvention = CallingConvention.Winapi)]
+	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
+	public static extern PD_WinFormDesc* PD_getMainWinFormDesc();
+
+	// Data the native side holds: the window-description store and the interface words.
+	public static extern void* nf { [SuppressUnmanagedCodeSecurity] [DllImport("pdblend.dll", PreserveSig = true, CallingConvention = CallingConvention.Winapi)] get; }
+	public static extern int rx { [SuppressUnmanagedCodeSecurity] [DllImport("pdblend.dll", PreserveSig = true, CallingConvention = CallingConvention.Winapi)] get; }
+	public static extern int pi { [SuppressUnmanagedCodeSecurity] [DllImport("pdblend.dll", PreserveSig = true, CallingConvention = CallingConvention.Winapi)] get; }
+	public static extern int pj { [SuppressUnmanagedCodeSecurity] [DllImport("pdblend.dll", PreserveSig = true, CallingConvention = CallingConvention.Winapi)] get; }
+
 	/// <summary>
 	/// Returns self unchanged: this overload copies no fields, so the target keeps its own state.
 	/// </summary>
@@ -3342,5 +3483,358 @@ unsafe internal partial class Module
 		nint handlePtr = new IntPtr(*(int*)self);
 		GCHandle handle = (GCHandle)handlePtr;
 		return (PD_imageListDepositoryManager)handle.Target;
+	}
+
+	/// <summary>
+	/// Stored by PD_setIgnoreWindowsEvents.
+	/// </summary>
+	public static byte my;
+
+	/// <summary>
+	/// The window handle and the main form's IntPtr, kept as their setters hand them over.
+	/// </summary>
+	public unsafe static void* nv;
+
+	public unsafe static void* nw;
+
+	/// <summary>
+	/// The brush, pen, icon and image list stores, made when the module is loaded.
+	/// </summary>
+	public unsafe static gb* si = (gb*)newStore(new PD_brushDepositoryManager());
+
+	public unsafe static gc* sk = (gc*)newStore(new PD_penDepositoryManager());
+
+	public unsafe static ge* tj = (ge*)newStore(new PD_iconDepositoryManager());
+
+	public unsafe static gs* uu = (gs*)newStore(new PD_imageListDepositoryManager());
+
+	/// <summary>
+	/// The shared image store, index 0 of the image calls; no other index has a store.
+	/// </summary>
+	unsafe static gp* sharedImageStore = (gp*)newStore(new PD_imageDepositoryManager());
+
+	/// <summary>
+	/// A store is one native word holding the GCHandle of its manager, the scheme that
+	/// getBrushManager and the other readers undo.
+	/// </summary>
+	unsafe static void* newStore(object manager)
+	{
+		void* self = (void*)Marshal.AllocHGlobal(4);
+		*(int*)self = GCHandle.ToIntPtr(GCHandle.Alloc(manager)).ToInt32();
+		return self;
+	}
+
+	unsafe static gp* imageStore(int index)
+	{
+		return (index == 0) ? sharedImageStore : null;
+	}
+
+	/// <summary>
+	/// A new brush of the given type with the brush editor's defaults; a texture brush needs an
+	/// image, so that type and unknown types give null.
+	/// </summary>
+	public static Brush bks(int type)
+	{
+		switch ((obvafen.PD_CompGraphicBrushEditor.BRUSH_TYPE)type)
+		{
+		case obvafen.PD_CompGraphicBrushEditor.BRUSH_TYPE.GRADIENT:
+			return new System.Drawing.Drawing2D.LinearGradientBrush(new RectangleF(0, 0, 10, 10), Color.Black, Color.White, System.Drawing.Drawing2D.LinearGradientMode.BackwardDiagonal);
+		case obvafen.PD_CompGraphicBrushEditor.BRUSH_TYPE.HATCH:
+			return new System.Drawing.Drawing2D.HatchBrush(System.Drawing.Drawing2D.HatchStyle.BackwardDiagonal, Color.Black);
+		case obvafen.PD_CompGraphicBrushEditor.BRUSH_TYPE.SOLID:
+			return new SolidBrush(Color.Black);
+		}
+		return null;
+	}
+
+	/// <summary>
+	/// Image wrappers: the icon ones with the store chosen by index. -1, null, 0 or false when
+	/// there is no store or the argument is rejected.
+	/// </summary>
+	public unsafe static int pd_getNumImagesInImageDepository(int index)
+	{
+		PD_setUserError(0);
+		gp* store = imageStore(index);
+		return (store == null) ? 0 : getImageManager(store).getNumImages();
+	}
+
+	public unsafe static bool pd_addImageToImageDepository(int index, Image img, int imgHandle)
+	{
+		PD_setUserError(0);
+		gp* store = imageStore(index);
+		if (img == null || imgHandle < 0 || store == null)
+		{
+			return false;
+		}
+		return getImageManager(store).addImage(img, imgHandle);
+	}
+
+	public unsafe static int pd_addImageToImageDepository(int index, Image img)
+	{
+		PD_setUserError(0);
+		gp* store = imageStore(index);
+		return (img == null || store == null) ? -1 : getImageManager(store).addImage(img);
+	}
+
+	public unsafe static Image pd_getImageFromImageDepository(int index, int imgHandle)
+	{
+		PD_setUserError(0);
+		gp* store = imageStore(index);
+		return (imgHandle < 0 || store == null) ? null : getImageManager(store).getImage(imgHandle);
+	}
+
+	public unsafe static int pd_getImageHandleFromImageDepository(int index, Image img)
+	{
+		PD_setUserError(0);
+		gp* store = imageStore(index);
+		return (img == null || store == null) ? -1 : getImageManager(store).getImageHandle(img, false);
+	}
+
+	public unsafe static int pd_getImageHandleFromListIndex(int index, int listIndex)
+	{
+		PD_setUserError(0);
+		gp* store = imageStore(index);
+		return (store == null) ? -1 : getImageManager(store).getImageHandleFromListIndex(listIndex);
+	}
+
+	public unsafe static bool pd_deleteImageFromImageDepository(int index, Image img, bool dispose)
+	{
+		PD_setUserError(0);
+		gp* store = imageStore(index);
+		return img != null && store != null && getImageManager(store).deleteImage(img, dispose);
+	}
+
+	public unsafe static bool pd_deleteImageFromImageDepository(int index, int imgHandle, bool dispose)
+	{
+		PD_setUserError(0);
+		gp* store = imageStore(index);
+		return imgHandle >= 0 && store != null && getImageManager(store).deleteImage(imgHandle, dispose);
+	}
+
+	public unsafe static bool pd_deleteAllImagesFromImageDepository(int index, bool dispose)
+	{
+		PD_setUserError(0);
+		gp* store = imageStore(index);
+		return store != null && getImageManager(store).deleteAllImages(dispose);
+	}
+
+	/// <summary>
+	/// The name and the image list at a list index; false, with both left as they were, when the
+	/// index has no entry.
+	/// </summary>
+	public unsafe static bool pd_getImageListEntryFromImageListDepository(int index, ref ImageList imgList, ref string name)
+	{
+		PD_setUserError(0);
+		if (Module.uu == null)
+		{
+			return false;
+		}
+		PD_imageListDepositoryManager manager = getImageListManager(Module.uu);
+		string entryName = manager.getImageListNameFromIndex(index);
+		if (entryName == null)
+		{
+			return false;
+		}
+		name = entryName;
+		imgList = manager.getImageList(entryName);
+		return true;
+	}
+
+	/// <summary>
+	/// The managed form of a native form, found as getWinFormIntPtr finds it; null when aaq finds
+	/// none. The form calls below return 0 then, like the descriptor calls without a live form.
+	/// </summary>
+	unsafe static pd_wformx winFormOf(uint form)
+	{
+		br* ptr = aaq(*(int*)((nint)form + 16), *(int*)((nint)form + 20));
+		return (ptr == null) ? null : getWinForm(ptr);
+	}
+
+	public unsafe static int acu(uint form, PD_WinFormCmdHandler* obj)
+	{
+		pd_wformx f = winFormOf(form);
+		return (f == null) ? 0 : f.setWinFormCmdHandler(obj);
+	}
+
+	public unsafe static int acv(uint form, PD_WinEvtHandler* obj)
+	{
+		pd_wformx f = winFormOf(form);
+		return (f == null) ? 0 : f.setWinEvtHandler(obj);
+	}
+
+	public unsafe static int acw(uint form, PD_WinEvtCallback* obj)
+	{
+		pd_wformx f = winFormOf(form);
+		return (f == null) ? 0 : f.setWinEvtCallback(obj);
+	}
+
+	public unsafe static int acx(uint form, PD_WinClosingHandler* obj)
+	{
+		pd_wformx f = winFormOf(form);
+		return (f == null) ? 0 : f.setWinClosingHandler(obj);
+	}
+
+	public unsafe static int acy(uint form, PD_WinClosedHandler* obj)
+	{
+		pd_wformx f = winFormOf(form);
+		return (f == null) ? 0 : f.setWinClosedHandler(obj);
+	}
+
+	public unsafe static int acz(uint form, PD_WinWidgetNameChangedHandler* obj)
+	{
+		pd_wformx f = winFormOf(form);
+		return (f == null) ? 0 : f.setWinWidgetNameChangedHandler(obj);
+	}
+
+	public unsafe static int ada(uint form, char* eventID, char* formName, char* objName, char* selection, int mouseX, int mouseY, int mouseWheel, int keyID, byte shift, byte ctrl, byte alt, char* auxData1, char* auxData2)
+	{
+		pd_wformx f = winFormOf(form);
+		if (f == null)
+		{
+			return 0;
+		}
+		f.handleEvent(new string(eventID), new string(formName), new string(objName), new string(selection), mouseX, mouseY, mouseWheel, keyID, shift != 0, ctrl != 0, alt != 0, new string(auxData1), new string(auxData2));
+		return 1;
+	}
+
+	public unsafe static int adb(uint form)
+	{
+		pd_wformx f = winFormOf(form);
+		if (f == null)
+		{
+			return 0;
+		}
+		f.Update();
+		return 1;
+	}
+
+	public unsafe static int adc(uint form, char* compName, char* evtTypeName, char* widgetName, char* widgetNameScope, byte consume)
+	{
+		pd_wformx f = winFormOf(form);
+		if (f == null)
+		{
+			return 0;
+		}
+		f.addEventCallback(new string(compName), new string(evtTypeName), new string(widgetName), new string(widgetNameScope), consume != 0);
+		return 1;
+	}
+
+	public unsafe static int ade(uint form, char* compName, char* evtTypeName, char* widgetName, char* widgetNameScope, byte consume)
+	{
+		pd_wformx f = winFormOf(form);
+		if (f == null)
+		{
+			return 0;
+		}
+		return f.removeEventCallback(new string(compName), new string(evtTypeName), new string(widgetName), new string(widgetNameScope), consume != 0) ? 1 : 0;
+	}
+
+	/// <summary>
+	/// Points the native form at the managed form whose GCHandle pd_wformx.getWinFormIntPtr gave.
+	/// </summary>
+	public unsafe static int ads(uint form, void* formIntPtr)
+	{
+		br* ptr = aaq(*(int*)((nint)form + 16), *(int*)((nint)form + 20));
+		if (ptr == null)
+		{
+			return 0;
+		}
+		assign(ptr, (pd_wformx)GCHandle.FromIntPtr((IntPtr)formIntPtr).Target);
+		return 1;
+	}
+
+	public unsafe static int adt(int form)
+	{
+		pd_wformx f = winFormOf((uint)form);
+		if (f == null)
+		{
+			return 0;
+		}
+		f.Show();
+		return 1;
+	}
+
+	public unsafe static int adu(int form)
+	{
+		pd_wformx f = winFormOf((uint)form);
+		if (f == null)
+		{
+			return 0;
+		}
+		f.ShowDialog();
+		return 1;
+	}
+
+	public unsafe static int adw(uint form)
+	{
+		pd_wformx f = winFormOf(form);
+		if (f == null)
+		{
+			return 0;
+		}
+		f.Hide();
+		return 1;
+	}
+
+	/// <summary>
+	/// Fits the form into the rectangle from (x1, y1) to (x2, y2), kept margin pixels inside it.
+	/// </summary>
+	public unsafe static int adx(uint form, int x1, int y1, int x2, int y2, int margin)
+	{
+		pd_wformx f = winFormOf(form);
+		if (f == null)
+		{
+			return 0;
+		}
+		f.Bounds = Rectangle.FromLTRB(x1 + margin, y1 + margin, x2 - margin, y2 - margin);
+		return 1;
+	}
+
+	public unsafe static int ady(uint form)
+	{
+		return setWindowState(form, FormWindowState.Minimized);
+	}
+
+	public unsafe static int adz(uint form)
+	{
+		return setWindowState(form, FormWindowState.Maximized);
+	}
+
+	public unsafe static int aea(uint form)
+	{
+		return setWindowState(form, FormWindowState.Normal);
+	}
+
+	unsafe static int setWindowState(uint form, FormWindowState state)
+	{
+		pd_wformx f = winFormOf(form);
+		if (f == null)
+		{
+			return 0;
+		}
+		f.WindowState = state;
+		return 1;
+	}
+
+	public unsafe static int aeb(uint form)
+	{
+		pd_wformx f = winFormOf(form);
+		if (f == null)
+		{
+			return 0;
+		}
+		f.Activate();
+		return 1;
+	}
+
+	public unsafe static int aec(uint form)
+	{
+		pd_wformx f = winFormOf(form);
+		if (f == null)
+		{
+			return 0;
+		}
+		f.Refresh();
+		return 1;
 	}
 }

@@ -158,14 +158,14 @@ Public Class PD_CheckBoxMgr
         ' is then applied.
         i = Me.findPropertyIndex("CheckAlign")
         If (i >= 0) Then
-            c.CheckAlign = PD_WinTypeMgr.getContentAlignFromName(m_propList.Item(i).value)
+            c.CheckAlign = PD_WinTypeMgr.getContentAlignFromName(m_propList(i).value)
         Else
             c.CheckAlign = PD_WinTypeMgr.getContentAlignFromName(DEF_CONTENT_ALIGNMENT)
         End If
 
         i = Me.findPropertyIndex("Checked")
         If (i >= 0) Then
-            c.Checked = PD_WinTypeMgr.getBoolFromName(m_propList.Item(i).value)
+            c.Checked = PD_WinTypeMgr.getBoolFromName(m_propList(i).value)
         Else
             c.Checked = False
         End If
@@ -178,14 +178,14 @@ Public Class PD_CheckBoxMgr
 
         i = Me.findPropertyIndex("ImageAlign")
         If (i >= 0) Then
-            c.ImageAlign = PD_WinTypeMgr.getContentAlignFromName(m_propList.Item(i).value)
+            c.ImageAlign = PD_WinTypeMgr.getContentAlignFromName(m_propList(i).value)
         Else
             c.ImageAlign = PD_WinTypeMgr.getContentAlignFromName(DEF_IMAGE_ALIGNMENT)
         End If
 
         i = Me.findPropertyIndex("TextAlign")
         If (i >= 0) Then
-            c.TextAlign = PD_WinTypeMgr.getContentAlignFromName(m_propList.Item(i).value)
+            c.TextAlign = PD_WinTypeMgr.getContentAlignFromName(m_propList(i).value)
         Else
             c.TextAlign = PD_WinTypeMgr.getContentAlignFromName(DEF_CONTENT_ALIGNMENT)
         End If

@@ -515,10 +515,10 @@ Public Class PD_FormMgr
 			setProperty("AutoScroll", "TRUE")
 		End If
 
-		If PD_WinTypeMgr.getBorderStyleName(form.FormBorderStyle) = DEF_BORDER_STYLE Then
+		If PD_WinTypeMgr.getFormBorderStyleName(form.FormBorderStyle) = DEF_BORDER_STYLE Then
 			removeProperty("BorderStyle")
 		Else
-			setProperty("BorderStyle", PD_WinTypeMgr.getBorderStyleName(form.FormBorderStyle))
+			setProperty("BorderStyle", PD_WinTypeMgr.getFormBorderStyleName(form.FormBorderStyle))
 		End If
 
 		If form.ControlBox = True Then

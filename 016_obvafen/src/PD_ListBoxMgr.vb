@@ -784,14 +784,14 @@ Public Class PD_ListBoxMgr
     i = Me.findPropertyIndex("HorizontalExtent")
     ' A missing entry resets the control to the default, so assigning a property list also clears
     ' whatever the control held before.
-    If i >= 0 Then cmp.HorizontalExtent = PD_WinTypeMgr.strToInt(Me.m_propList.Item(i).value) Else cmp.HorizontalExtent = 0
+    If i >= 0 Then cmp.HorizontalExtent = PD_WinTypeMgr.strToInt(Me.m_propList(i).value) Else cmp.HorizontalExtent = 0
     i = Me.findPropertyIndex("HorizontalScrollbar")
-    If i >= 0 Then cmp.HorizontalScrollbar = PD_WinTypeMgr.getBoolFromName(Me.m_propList.Item(i).value) Else cmp.HorizontalScrollbar = False
+    If i >= 0 Then cmp.HorizontalScrollbar = PD_WinTypeMgr.getBoolFromName(Me.m_propList(i).value) Else cmp.HorizontalScrollbar = False
     i = Me.findPropertyIndex("IntegralHeight")
-    If i >= 0 Then cmp.IntegralHeight = PD_WinTypeMgr.getBoolFromName(Me.m_propList.Item(i).value) Else cmp.IntegralHeight = True
+    If i >= 0 Then cmp.IntegralHeight = PD_WinTypeMgr.getBoolFromName(Me.m_propList(i).value) Else cmp.IntegralHeight = True
     i = Me.findPropertyIndex("ItemHeight")
     If i >= 0 Then
-      j = PD_WinTypeMgr.strToInt(Me.m_propList.Item(i).value)
+      j = PD_WinTypeMgr.strToInt(Me.m_propList(i).value)
       ' ItemHeight is raised to at least 1. For example, a stored "0" or "-5" becomes 1.
       If j < 1 Then j = 1
       cmp.ItemHeight = j
@@ -814,9 +814,9 @@ Public Class PD_ListBoxMgr
     End If
 
     i = Me.findPropertyIndex("ScrollAlwaysVisible")
-    If i >= 0 Then cmp.ScrollAlwaysVisible = PD_WinTypeMgr.getBoolFromName(Me.m_propList.Item(i).value) Else cmp.ScrollAlwaysVisible = False
+    If i >= 0 Then cmp.ScrollAlwaysVisible = PD_WinTypeMgr.getBoolFromName(Me.m_propList(i).value) Else cmp.ScrollAlwaysVisible = False
     i = Me.findPropertyIndex("Sorted")
-    If i >= 0 Then cmp.Sorted = PD_WinTypeMgr.getBoolFromName(Me.m_propList.Item(i).value) Else cmp.Sorted = False
+    If i >= 0 Then cmp.Sorted = PD_WinTypeMgr.getBoolFromName(Me.m_propList(i).value) Else cmp.Sorted = False
     cmp.Refresh()
   End Sub
 

@@ -968,7 +968,7 @@ Public Class PD_TabPageMgr
         If (StrComp(PD_WinTypeMgr.getBorderStyleName(tabPageControl.BorderStyle), DEF_BORDER_STYLE) = 0) Then
             Me.removeProperty("BorderStyle")
         Else
-            Me.setProperty("BorderStyle", PD_WinTypeMgr.getFlatStyleName(tabPageControl.BorderStyle))
+            Me.setProperty("BorderStyle", PD_WinTypeMgr.getBorderStyleName(tabPageControl.BorderStyle))
         End If
         ' A negative index means no image and is not stored; getDefPropValue supplies "-1" for it.
         If (tabPageControl.ImageIndex < 0) Then

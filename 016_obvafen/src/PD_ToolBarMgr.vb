@@ -1183,7 +1183,7 @@ Public Class PD_ToolBarMgr
         If PD_WinTypeMgr.getBorderStyleName(toolBarCtrl.BorderStyle) = DEF_BORDER_STYLE Then
             removeProperty("BorderStyle")
         Else
-            setProperty("BorderStyle", PD_WinTypeMgr.getFlatStyleName(toolBarCtrl.BorderStyle))
+            setProperty("BorderStyle", PD_WinTypeMgr.getBorderStyleName(toolBarCtrl.BorderStyle))
         End If
 
         If toolBarCtrl.ButtonSize.Width = DEF_BUTTON_SIZE_X Then

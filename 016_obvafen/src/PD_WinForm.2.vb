@@ -228,7 +228,7 @@ Partial Public Class PD_WinForm
                 newWidgets(i).Location = pasteDst.PointToClient(childLoc)
             End If
 
-            If allowAddWidget(getWidgetTypeName(newWidgets(i)), getWidgetTypeName(pasteDst), True) Then
+            If allowAddWidget(PD_WidgetTools.getWidgetTypeName(newWidgets(i)), PD_WidgetTools.getWidgetTypeName(pasteDst), True) Then
                 pasteDst.Controls.Add(newWidgets(i))
             End If
         Next
@@ -449,7 +449,7 @@ Partial Public Class PD_WinForm
             width = xw2 - xw
             height = yw2 - yw
 
-            wType = getWidgetTypeName(w)
+            wType = PD_WidgetTools.getWidgetTypeName(w)
             If (wType = "ListBox") Then
                 Dim lst As ListBox = CType(w, ListBox)
                 Dim lstItemHeight As Int32 = lst.ItemHeight
@@ -660,7 +660,7 @@ Partial Public Class PD_WinForm
 
             ' If the panel was editing the form itself, edit mode is turned back on when it
             ' closes.
-            If (getWidgetTypeName(m_widgetMgr.getControl) = "Form") Then
+            If (PD_WidgetTools.getWidgetTypeName(m_widgetMgr.getControl) = "Form") Then
                 setEditMode(True)
             End If
 

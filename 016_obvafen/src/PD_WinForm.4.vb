@@ -43,7 +43,7 @@ Partial Public Class PD_WinForm
       Dim container As Control = containerWidgetContainingPt(widgetClientCoord.X, widgetClientCoord.Y, Me, Me)
       ' A point over no container counts as a drop onto the form.
       If IsNothing(container) Then container = Me
-      Dim containerType As String = getWidgetTypeName(container)
+      Dim containerType As String = PD_WidgetTools.getWidgetTypeName(container)
 
       If containerType = "TabControl" Then
          If widgetType = "TabPage" Then
@@ -500,7 +500,7 @@ Partial Public Class PD_WinForm
 
       If m_editMode Then Return
       If IsNothing(sender) Then Return
-      Dim widgetTypeName As String = getWidgetTypeName(CType(sender, Control))
+      Dim widgetTypeName As String = PD_WidgetTools.getWidgetTypeName(CType(sender, Control))
       Dim retVal As String
       If widgetTypeName = "ComboBox" Then
          retVal = getWidgetText(sender)
@@ -533,7 +533,7 @@ Partial Public Class PD_WinForm
       If Not widgetToWindex(CType(sender, Control), Me, windex) Then Return
 
       ' Make sure the sender is a treeview
-      Dim widgetTypeName As String = getWidgetTypeName(CType(sender, Control))
+      Dim widgetTypeName As String = PD_WidgetTools.getWidgetTypeName(CType(sender, Control))
       If widgetTypeName <> "TreeView" Then Return
 
       Dim tv As TreeView = CType(sender, TreeView)
@@ -558,7 +558,7 @@ Partial Public Class PD_WinForm
       If Not widgetToWindex(CType(sender, Control), Me, windex) Then Return
 
       ' Make sure the sender is a treeview
-      Dim widgetTypeName As String = getWidgetTypeName(CType(sender, Control))
+      Dim widgetTypeName As String = PD_WidgetTools.getWidgetTypeName(CType(sender, Control))
       If widgetTypeName <> "TreeView" Then Return
 
       Dim tv As TreeView = CType(sender, TreeView)

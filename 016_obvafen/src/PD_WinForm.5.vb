@@ -7,13 +7,6 @@ Imports pdnet.PD_WidgetTools
 Partial Public Class PD_WinForm
     Inherits System.Windows.Forms.Form
 
-    ''' <summary>
-    ''' Windows virtual-key codes, compared with KeyEventArgs.KeyValue.
-    ''' </summary>
-    Private Const VIRT_KEY_SHIFT As Integer = 16
-    Private Const VIRT_KEY_CTRL As Integer = 17
-    Private Const VIRT_KEY_ALT As Integer = 18
-
     '***************************************************************************************
     '*
     '* Global types and constants

@@ -13,11 +13,6 @@ Imports System.Math
 Partial Public Class PD_WinForm
     Inherits Form
 
-    Private Const VIRT_KEY_SHIFT As Integer = 16
-    Private Const VIRT_KEY_CTRL As Integer = 17
-    Private Const VIRT_KEY_ALT As Integer = 18
-    Private Const VIRT_CAPITAL As Integer = 20
-
     Private Function findEvtCallbackListIndex(ByVal eventTypeName As String) As Integer
         If (eventTypeName = "MouseMoveEvent") Then Return 0
         If (eventTypeName = "LeftMouseButtonDownEvent") Then Return 1

@@ -132,7 +132,7 @@ Partial Public Class VP_BreakpointList
 
         r.SubItems.Add(s)
 
-        If Me.ListView1.Items.IndexOf(r) >= 0 Then Exit Sub
+        If findCompName(compName) >= 0 Then Exit Sub
 
         If enabled Then
             r.ImageIndex = 0

@@ -685,10 +685,11 @@ Partial Public Class VP_DataPortPanel
         winBox.setSorted(True)
 
         Dim I As Integer
+        Dim formName As String
         If m_numWinForms > 0 Then
             For I = 0 To m_numWinForms - 1
-                m_winForms(I).getFormName(Me.Name)
-                winBox.addListBoxString(Me.Name)
+                m_winForms(I).getFormName(formName)
+                winBox.addListBoxString(formName)
             Next
         End If
         Dim result As System.Windows.Forms.DialogResult

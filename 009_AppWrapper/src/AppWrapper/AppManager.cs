@@ -157,7 +157,7 @@ public class AppManager
   public unsafe void loadSCP()
     {
      // The two arguments are fixed at 1 and 0 for every call from this path.
-     Module.VP_loadSCP(1, 0);
+     Module.VP_loadSCP(1, null);
     }
      
   public unsafe int addSCPImageToDepository(IntPtr ipImage)
@@ -195,7 +195,7 @@ public class AppManager
      int returnVal;
      // The argument is always 0 here, so callers cannot pass a different value through this
      // wrapper.
-     if (Module.VP_programIsAtBreakpoint(0) == 0)
+     if (Module.VP_programIsAtBreakpoint(null) == 0)
       returnVal = 0;
      else
       returnVal = 1;     

@@ -1,0 +1,78 @@
+// Native struct types of the engine, of ATL and of Windows that this folder uses only through pointers.
+internal struct HINSTANCE__ { }
+internal struct HKEY__ { }
+internal struct IUnknown { }
+internal struct PD_CompAudioPlayer { }
+internal struct PD_CompCDPlayer { }
+internal struct PD_CompDVDPlayer { }
+internal struct PD_CompImageViewer { }
+internal struct PD_CompVideoPlayer { }
+internal struct PD_CompWavePlayer { }
+internal struct PD_Component { }
+internal struct PD_DataComponent { }
+internal struct PD_DataPort { }
+internal struct PD_Matrix { }
+internal struct PD_ProcessComponent { }
+internal struct PD_ProcessPort { }
+internal struct PD_PubObjComponent { }
+internal struct PD_PubObjPort { }
+internal struct PD_PyramidClass { }
+internal struct PD_StringW { }
+internal struct PD_VectorArr { }
+internal struct PD_WinTimerHandler { }
+internal struct Wave { }
+internal struct _MMCKINFO { }
+internal struct _MMIOINFO { }
+internal struct _RTL_CRITICAL_SECTION { }
+internal struct tWAVEFORMATEX { }
+internal struct tagVARIANT { }
+internal struct ex { }
+internal struct fd { }
+internal struct fj { }
+internal struct fp { }
+internal struct fv { }
+internal struct gb { }
+internal struct gh { }
+internal struct gl { }
+internal struct gm { }
+internal struct gn { }
+internal struct go { }
+internal struct gq { }
+internal struct gr { }
+internal struct gs { }
+internal struct gt { }
+internal struct gu { }
+internal struct gw { }
+internal struct gx { }
+internal struct gy { }
+internal struct hf { }
+internal struct hg { }
+internal struct hh { }
+internal struct hj { }
+internal struct hk { }
+internal struct ja { }
+internal struct jb { }
+internal struct jc { }
+internal struct je { }
+internal struct jf { }
+
+namespace ATL
+{
+    internal struct CAtlBaseModule { }
+    internal struct CAtlException { }
+    internal struct CComBSTR { }
+    internal struct CComCriticalSection { }
+    internal struct CComVariant { }
+    internal struct CHandle { }
+    internal struct CRegKey { }
+    internal struct CTrace { }
+    internal struct CTraceCategory { }
+    internal struct CTraceFileAndLineInfo { }
+    internal struct _ATL_WIN_MODULE70 { }
+    internal struct ke { }
+    internal struct kf { }
+    internal struct kg { }
+    internal struct la { }
+    internal struct lb { }
+    internal struct ld { }
+}
