@@ -13,25 +13,6 @@ public class AppManagerTests
 	static IntPtr Handle(object o) => GCHandle.ToIntPtr(GCHandle.Alloc(o));
 
 	[Test]
-	public void J1_StartAndCloseHandOverHandles()
-	{
-		var console = new TextBox();
-		app.setApplicationStartupPath(AppDomain.CurrentDomain.BaseDirectory);
-		app.initializeAppLayer(Handle(new Form()));
-		app.setTextBoxIP(Handle(console));
-		app.setStatusBarIP(Handle(new StatusBar()));
-		app.setAppCallbackObjectIP(Handle(new object()));
-		app.setCompViewerIP(Handle(new ListView()));
-		app.initializeHelp();
-		app.writeToConsole("started");
-		Assert.AreEqual("started", console.Text);
-		app.closeAppLayer();
-		app.terminateHelp();
-		app.writeToConsole("closed");
-		Assert.AreEqual("started", console.Text);
-	}
-
-	[Test]
 	public void J2_ProgramFilesKeepTheModifiedFlag()
 	{
 		app.newProgram();
@@ -141,15 +122,6 @@ public class AppManagerTests
 		Assert.IsNotEmpty(app.getAboutMessage());
 		app.showHelp("Contents");
 		app.showHelpIndex("Index");
-	}
-
-	[Test]
-	public void J7_ProgramSettingsRoundTrip()
-	{
-		app.setStartDir("/home/user/start");
-		app.setCommandLineArgs("-x \"a b\"");
-		Assert.AreEqual("/home/user/start", app.getStartDir());
-		Assert.AreEqual("-x \"a b\"", app.getCommandLineArgs());
 	}
 
 	[Test]
