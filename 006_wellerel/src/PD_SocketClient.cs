@@ -232,10 +232,10 @@ namespace wellerel
 					{
 						// The state flags the last block as any read shorter than the full 10K
 						// buffer. A file whose size is an exact multiple of 10K still ends with a
-						// zero-length send that carries the flag. All async sends share
-						// dataBuffer, and later reads overwrite it while earlier sends may still
-						// be pending.
+						// zero-length send that carries the flag. Each pending send keeps its own
+						// buffer, so the next read goes into a new one.
 						m_socket.BeginSend(dataBuffer, 0, numBytesRead, 0, new AsyncCallback(onEndSentFile), (numBytesRead == (1024 * 10)) ? false : true);
+						dataBuffer = new byte[1024 * 10];
 					}
 					else
 					{

@@ -1,0 +1,176 @@
+using System;
+using System.Collections.Generic;
+using System.IO;
+using System.Net;
+using System.Net.Sockets;
+using System.Threading;
+using NUnit.Framework;
+using wellerel;
+
+// The socket server and client in one process on 127.0.0.1, as a library user runs them.
+[TestFixture]
+public class WellerelTests
+{
+	// Records the events, which arrive on socket threads; Until waits for them a few seconds at most.
+	class Recorder : PD_SocketCallback
+	{
+		List<string> events = new List<string>();
+		public string fromClient, fromServer;
+
+		void Add(string e) { lock (events) { events.Add(e); Monitor.PulseAll(events); } }
+		public int Count(string e) { lock (events) return events.FindAll(x => x == e).Count; }
+		public bool Until(Func<bool> done)
+		{
+			DateTime end = DateTime.Now.AddSeconds(5);
+			lock (events)
+				while (!done())
+					if (DateTime.Now >= end || !Monitor.Wait(events, end - DateTime.Now))
+						return done();
+			return true;
+		}
+
+		public override void onSocketConnecting(int i) { Add("connecting " + i); }
+		public override void onSocketConnected(int i) { Add("connected " + i); }
+		public override void onSocketDisconnectedByClient(int i) { Add("disconnected " + i); }
+		public override void onDataReceivedFromClient(int i, string d) { fromClient = d; Add("text from " + i); }
+		public override void onDataSentToClient(int i) { Add("text sent to " + i); }
+		public override void onFileSentToClient(int i) { Add("file sent to " + i); }
+		public override void onFileReceivedFromClient(int i) { Add("file from " + i); }
+		public override void onDataReceivedFromServer(string d) { fromServer = d; Add("text from server"); }
+		public override void onDataSentToServer() { Add("text sent to server"); }
+		public override void onFileSentToServer() { Add("file sent to server"); }
+		public override void onFileReceivedFromServer() { Add("file from server"); }
+	}
+
+	Recorder cb;
+	PD_SocketServer server;
+	List<PD_SocketClient> clients;
+	string fileIn = Path.Combine(Path.GetTempPath(), "wellerel_in.bin");
+	string fileOut = Path.Combine(Path.GetTempPath(), "wellerel_out.bin");
+	byte[] bytes = new byte[25000];
+
+	static int FreePort()
+	{
+		var l = new TcpListener(IPAddress.Loopback, 0);
+		l.Start();
+		int port = ((IPEndPoint)l.LocalEndpoint).Port;
+		l.Stop();
+		return port;
+	}
+
+	PD_SocketClient Client()
+	{
+		var c = new PD_SocketClient();
+		c.setSocketCallback(cb);
+		clients.Add(c);
+		return c;
+	}
+
+	[SetUp]
+	public void SetUp()
+	{
+		new Random(25).NextBytes(bytes);
+		File.WriteAllBytes(fileIn, bytes);
+		cb = new Recorder();
+		server = new PD_SocketServer();
+		server.setSocketCallback(cb);
+		clients = new List<PD_SocketClient>();
+	}
+
+	[TearDown]
+	public void TearDown()
+	{
+		foreach (var c in clients)
+			c.close();
+		server.close();
+	}
+
+	[Test]
+	public void J25_TextBothWaysAFileAndClose()
+	{
+		int port = FreePort();
+		server.setAutoAcceptConnections(true);
+		Assert.IsTrue(server.open(port, 2, 2));
+		var client = Client();
+		Assert.IsTrue(client.connect("127.0.0.1", port));
+		Assert.IsTrue(cb.Until(() => cb.Count("connected 0") == 1));
+		Assert.AreEqual(1, server.getNumSocketConnections());
+		Assert.AreEqual("127.0.0.1", server.getClientIpAddress(0));
+
+		Assert.IsTrue(client.sendData("hello server", true));
+		Assert.IsTrue(cb.Until(() => cb.fromClient == "hello server" && cb.Count("text sent to server") == 1));
+		Assert.AreEqual("hello server", server.getDataReceived(0, true));
+		Assert.IsTrue(server.sendData(0, "hello client", true));
+		Assert.IsTrue(cb.Until(() => cb.fromServer == "hello client" && cb.Count("text sent to 0") == 1));
+
+		Assert.IsTrue(client.receiveFile(fileOut, bytes.Length));
+		Assert.IsTrue(server.sendFile(0, fileIn, true));
+		Assert.IsTrue(cb.Until(() => cb.Count("file from server") == 1 && cb.Count("file sent to 0") >= 1));
+		Assert.AreEqual(bytes, File.ReadAllBytes(fileOut));
+		// The client's last block is short, so it reports the file sent twice: once for it, once for the empty send.
+		Assert.IsTrue(server.receiveFile(0, fileOut, bytes.Length));
+		Assert.IsTrue(client.sendFile(fileIn, true));
+		Assert.IsTrue(cb.Until(() => cb.Count("file from 0") == 1 && cb.Count("file sent to server") == 2));
+		Assert.AreEqual(bytes, File.ReadAllBytes(fileOut));
+
+		client.close();
+		Assert.IsTrue(cb.Until(() => cb.Count("disconnected 0") == 1));
+		Assert.AreEqual(0, server.getNumSocketConnections());
+		server.close();
+		Assert.IsFalse(server.serverOpened());
+	}
+
+	[Test]
+	public void MaxConnectionsBelowOneAllowsOneClientAndNoMore()
+	{
+		int port = FreePort();
+		server.setAutoAcceptConnections(true);
+		Assert.IsTrue(server.open(port, 0, 1));
+		Assert.IsTrue(Client().connect("127.0.0.1", port));
+		Assert.IsTrue(cb.Until(() => cb.Count("connected 0") == 1));
+		// The kernel takes the second connection; the server gives it no slot and no event.
+		Client().connect("127.0.0.1", port);
+		Thread.Sleep(500);
+		Assert.AreEqual(1, cb.Count("connected 0"));
+		Assert.AreEqual(0, cb.Count("connected 1"));
+		Assert.AreEqual(1, server.getNumSocketConnections());
+	}
+
+	[Test]
+	public void ManualModeReadsNothingUntilEnabledThenSplitsFileFromText()
+	{
+		int port = FreePort();
+		Assert.IsTrue(server.open(port, 1, 1));
+		var client = Client();
+		Assert.IsTrue(client.connect("127.0.0.1", port));
+		Assert.IsTrue(cb.Until(() => cb.Count("connecting 0") == 1));
+		Assert.IsTrue(server.receiveFile(0, fileOut, bytes.Length));
+		// Sent in full before the server reads, so the file's last bytes and the text come in one read.
+		Assert.IsTrue(client.sendFile(fileIn, false));
+		Assert.IsTrue(client.sendData("tail", false));
+		Thread.Sleep(300);
+		Assert.AreEqual(0, cb.Count("connected 0") + cb.Count("file from 0"));
+
+		Assert.IsTrue(server.enableClientConnection(0));
+		Assert.IsTrue(cb.Until(() => cb.Count("file from 0") == 1 && cb.fromClient == "tail"));
+		Assert.AreEqual(1, cb.Count("connected 0"));
+		Assert.AreEqual(bytes, File.ReadAllBytes(fileOut));
+	}
+
+	[Test]
+	public void NothingIsSentWithoutAConnectionAndAFailedConnectCanBeRetried()
+	{
+		int port = FreePort();
+		var client = Client();
+		Assert.IsFalse(client.connect("127.0.0.1", port));
+		Assert.IsFalse(client.connected());
+		Assert.IsFalse(client.sendData("x", false));
+		Assert.IsFalse(client.sendFile(fileIn, false));
+
+		server.setAutoAcceptConnections(true);
+		Assert.IsTrue(server.open(port, 1, 1));
+		Assert.IsFalse(server.sendData(0, "x", false));
+		Assert.IsTrue(client.connect("127.0.0.1", port));
+		Assert.IsTrue(cb.Until(() => cb.Count("connected 0") == 1));
+	}
+}
