@@ -14,7 +14,7 @@ using System.Windows.Forms;
 namespace pdblend
 {
 	/// <summary>The engine's exported VP_*/PD_* API, shared by every folder that calls it.</summary>
-	public static unsafe class Engine
+	public static unsafe partial class Engine
 	{
 		static int userError;
 		static string startupPath, programPath, startDir, commandLineArgs;
