@@ -160,8 +160,6 @@ internal partial class Module
     [MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
     public static extern unsafe Int32 releaseArray(void* p0, UInt32 p1, void* p2);
     [MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
-    public static extern Int32 registerComponent();
-    [MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
     public static extern unsafe void* getCompDescriptor();
     [MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
     public static extern unsafe Workspace* constructWorkspace(Workspace* p0, UInt32 p1, Byte p2);
@@ -1138,6 +1136,18 @@ internal partial class Module
     }
 
     /// <summary>
+    /// Enters the component in the engine's dictionary under the name its descriptor holds at
+    /// offset 4, the name that PD_closePublicModule removes. The files hold no content for the
+    /// entry itself.
+    /// </summary>
+    public static unsafe Int32 registerComponent()
+    {
+        PD_setUserError(0);
+
+        return PD_addCompDictionaryEntry(*(SByte**)((byte*)getCompDescriptor() + 4), null);
+    }
+
+    /// <summary>
     /// Always reports 1 and clears the user error; no state is inspected.
     /// </summary>
     public static uint PD_getPMF()
@@ -1182,7 +1192,7 @@ internal partial class Module
         // The component name is read as a char pointer stored at offset 4 of the descriptor
         // returned by getCompDescriptor, so the descriptor must still be alive here; results up to
         // 2 are treated as success and collapsed to 1.
-        _result = PD_removeCompDictionaryEntry((SByte*)(*(Int32*)((Int32)getCompDescriptor() + 4)));
+        _result = PD_removeCompDictionaryEntry(*(SByte**)((byte*)getCompDescriptor() + 4));
         if (_result > 2)
         {
 

@@ -591,9 +591,6 @@ namespace PD428Ns.Module_cpp_cs
 		public unsafe static extern void atl(PD_CompEmailClient* p0);
 
 		[MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.Unmanaged), SuppressUnmanagedCodeSecurity]
-		public static extern int aum();
-
-		[MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.Unmanaged), SuppressUnmanagedCodeSecurity]
 		public unsafe static extern int ajm(sbyte* p0);
 
 		[MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.Unmanaged), SuppressUnmanagedCodeSecurity]
@@ -601,13 +598,13 @@ namespace PD428Ns.Module_cpp_cs
 
 		// Module-level values of the native part: the name the component is entered under in the
 		// dictionary, and the three slots that auo hands to the engine.
-		public unsafe static sbyte* wy;
+		public unsafe static extern sbyte* wy { [MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.Unmanaged), SuppressUnmanagedCodeSecurity] get; }
 
-		public static int aas;
+		public static extern int aas { [MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.Unmanaged), SuppressUnmanagedCodeSecurity] get; }
 
-		public static int aaf;
+		public static extern int aaf { [MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.Unmanaged), SuppressUnmanagedCodeSecurity] get; }
 
-		public static int aag;
+		public static extern int aag { [MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.Unmanaged), SuppressUnmanagedCodeSecurity] get; }
 
 		public unsafe static PD_PyramidClass* acs(PD_PyramidClass* i, PD_PyramidClass* j)
 		{
@@ -1034,6 +1031,19 @@ namespace PD428Ns.Module_cpp_cs
 		{
 			Module.PD_setUserError(0);
 			return 0u;
+		}
+
+		/// <summary>
+		/// Enters the component in the engine's dictionary under the module-level name wy, the name
+		/// that PD_closePublicModule removes through aui.
+		/// </summary>
+		public unsafe static int aum()
+		{
+			Module.PD_setUserError(0);
+			fixed (char* name = new string(Module.wy))
+			{
+				return Module.PD_addCompDictionaryEntry(name, null);
+			}
 		}
 
 		/// <summary>

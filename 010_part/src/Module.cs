@@ -639,16 +639,16 @@ internal class Module {
     public static unsafe tWAVEFORMATEX* gzk(Wave* b) {
         // Returns the address of the format block inside the Wave object, not a copy, so it is
         // valid only while that object lives.
-        uint h = (*(uint*)&b) + 4u;
+        ulong h = (*(ulong*)&b) + 4u;
         return (tWAVEFORMATEX*)h;
     }
     public static unsafe uint gzl(Wave* b) {
-        uint h = *(uint*)((*(uint*)&b) + 68u);
+        uint h = *(uint*)((*(ulong*)&b) + 68u);
         return h;
     }
     [return: MarshalAs(UnmanagedType.U1)]
     public static unsafe bool gzm(Wave* b) {
-        bool h = (*(byte*)((*(uint*)&b) + 72u)) != 0;
+        bool h = (*(byte*)((*(ulong*)&b) + 72u)) != 0;
         return h;
     }
     [return: MarshalAs(UnmanagedType.U1)]
@@ -659,8 +659,8 @@ internal class Module {
         if (sFileName == null) {
             h = false;
         } else {
-            *(uint*)((*(uint*)&b) + 24u) = (uint)mmioOpenA(sFileName, null, 65536u);
-            if ((*(uint*)((*(uint*)&b) + 24u)) == 0) {
+            *(uint*)((*(ulong*)&b) + 24u) = (uint)mmioOpenA(sFileName, null, 65536u);
+            if ((*(uint*)((*(ulong*)&b) + 24u)) == 0) {
                 h = false;
             } else {
                 h = gzs(b);
@@ -668,19 +668,43 @@ internal class Module {
         }
         return h;
     }
+    /// <summary>
+    /// Reads the header of the file that gzr opened: the RIFF chunk of form WAVE into the parent
+    /// record at 48, its 'fmt ' chunk into the format block at 4, then finds the data chunk (gzu)
+    /// and keeps its size at 68. A file that is not RIFF WAVE with a format chunk gives false.
+    /// </summary>
+    [return: MarshalAs(UnmanagedType.U1)]
+    public static unsafe bool gzs(Wave* b) {
+        int h = *(int*)((*(ulong*)&b) + 24u);
+        if (mmioDescend(h, (_MMCKINFO*)((*(ulong*)&b) + 48u), null, 0u) != 0u || *(uint*)((*(ulong*)&b) + 48u) != 1179011410u || *(uint*)((*(ulong*)&b) + 56u) != 1163280727u) {
+            return false;
+        }
+        uint* ck = stackalloc uint[5];
+        ck[0] = 544501094u;
+        if (mmioDescend(h, (_MMCKINFO*)ck, (_MMCKINFO*)((*(ulong*)&b) + 48u), 16u) != 0u || ck[1] < 16u) {
+            return false;
+        }
+        // A PCM format chunk has 16 bytes; the extra size after them is then 0.
+        *(ushort*)((*(ulong*)&b) + 20u) = 0;
+        if (mmioRead(h, (sbyte*)((*(ulong*)&b) + 4u), ck[1] < 18u ? (int)ck[1] : 18) < 16 || !gzu(b)) {
+            return false;
+        }
+        *(uint*)((*(ulong*)&b) + 68u) = *(uint*)((*(ulong*)&b) + 32u);
+        return true;
+    }
     [return: MarshalAs(UnmanagedType.U1)]
     public static unsafe bool gzu(Wave* b) {
-        *(byte*)((*(uint*)&b) + 72u) = 0;
+        *(byte*)((*(ulong*)&b) + 72u) = 0;
         bool h;
-        if ((*(uint*)((*(uint*)&b) + 24u)) == 0) {
+        if ((*(uint*)((*(ulong*)&b) + 24u)) == 0) {
             h = false;
-        } else if (mmioSeek(*(int*)((*(uint*)&b) + 24u), *(int*)((*(uint*)&b) + 60u) + 4, 0) == -1) {
+        } else if (mmioSeek(*(int*)((*(ulong*)&b) + 24u), *(int*)((*(ulong*)&b) + 60u) + 4, 0) == -1) {
             h = false;
         } else {
-            *(uint*)((*(uint*)&b) + 28u) = 1635017060u;
+            *(uint*)((*(ulong*)&b) + 28u) = 1635017060u;
             // Searches for the chunk whose id was just stored at offset 28, within the parent
             // chunk recorded at offset 48; any nonzero result is a failure.
-            if (mmioDescend(*(int*)((*(uint*)&b) + 24u), (_MMCKINFO*)((*(uint*)&b) + 28u), (_MMCKINFO*)((*(uint*)&b) + 48u), 16u) != 0u) {
+            if (mmioDescend(*(int*)((*(ulong*)&b) + 24u), (_MMCKINFO*)((*(ulong*)&b) + 28u), (_MMCKINFO*)((*(ulong*)&b) + 48u), 16u) != 0u) {
                 h = false;
             } else {
                 h = true;
@@ -692,10 +716,10 @@ internal class Module {
     public static unsafe bool gzw(Wave* b) {
         // mmioClose is called even when the handle is zero. The handle, the value at offset 68 and
         // the flag are all reset, and the result is always true.
-        mmioClose(*(int*)((*(uint*)&b) + 24u), 0u);
-        *(uint*)((*(uint*)&b) + 24u) = 0u;
-        *(uint*)((*(uint*)&b) + 68u) = 0u;
-        *(byte*)((*(uint*)&b) + 72u) = 0;
+        mmioClose(*(int*)((*(ulong*)&b) + 24u), 0u);
+        *(uint*)((*(ulong*)&b) + 24u) = 0u;
+        *(uint*)((*(ulong*)&b) + 68u) = 0u;
+        *(byte*)((*(ulong*)&b) + 72u) = 0;
         bool h = true;
         return h;
     }
@@ -813,9 +837,6 @@ internal class Module {
     public static extern unsafe void grl(ATL.CRegKey* p0, HKEY__* p1);
     [MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
     public static extern unsafe sbyte** gtk(ATL.ld* p0, int p1);
-    [return: MarshalAs(UnmanagedType.U1)]
-    [MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
-    public static extern unsafe bool gzs(Wave* p0);
     [MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
     public static extern unsafe void AtlTraceVA(uint p0, sbyte* p1, int p2, uint p3, uint p4, sbyte* p5, sbyte* p6);
     [MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
@@ -843,4 +864,6 @@ internal class Module {
     public static extern unsafe uint mmioDescend(int p0, _MMCKINFO* p1, _MMCKINFO* p2, uint p3);
     [MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
     public static extern uint mmioClose(int p0, uint p1);
+    [MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
+    public static extern unsafe int mmioRead(int p0, sbyte* p1, int p2);
 }

@@ -2707,15 +2707,14 @@ partial class Module
         if ((i > 2)) {
             return i;
         }
-        // The import slot holds the address of the message name string. It is read as a 32-bit int
-        // and then used as a pointer, which only holds in a 32-bit process.
-        if ((PD_strsEqual(csj(((PD_String*)(pubMesg))), ((sbyte*)(*((int*)__imp_PD_PUBMSG_INIT_PROGRAM))), 0) != 0)) {
+        // The import slot holds the address of the message name string.
+        if ((PD_strsEqual(csj(((PD_String*)(pubMesg))), (*__imp_PD_PUBMSG_INIT_PROGRAM), 0) != 0)) {
             // The init-program and end-program messages both run the same routine and both report
             // 1. Any other message keeps the base result.
             bkn(h);
             return 1;
         }
-        if ((PD_strsEqual(csj(((PD_String*)(pubMesg))), ((sbyte*)(*((int*)__imp_PD_PUBMSG_END_PROGRAM))), 0) != 0)) {
+        if ((PD_strsEqual(csj(((PD_String*)(pubMesg))), (*__imp_PD_PUBMSG_END_PROGRAM), 0) != 0)) {
             bkn(h);
             return 1;
         }
@@ -3043,12 +3042,12 @@ partial class Module
         if ((i > 2)) {
             return i;
         }
-        // The message name is read through a 32-bit import slot, so a 32-bit process is assumed.
-        if ((PD_strsEqual(csj(((PD_String*)(pubMesg))), ((sbyte*)(*((int*)__imp_PD_PUBMSG_INIT_PROGRAM))), 0) != 0)) {
+        // The message name is read through its import slot.
+        if ((PD_strsEqual(csj(((PD_String*)(pubMesg))), (*__imp_PD_PUBMSG_INIT_PROGRAM), 0) != 0)) {
             bwn(h);
             return 1;
         }
-        if ((PD_strsEqual(csj(((PD_String*)(pubMesg))), ((sbyte*)(*((int*)__imp_PD_PUBMSG_END_PROGRAM))), 0) != 0)) {
+        if ((PD_strsEqual(csj(((PD_String*)(pubMesg))), (*__imp_PD_PUBMSG_END_PROGRAM), 0) != 0)) {
             bwn(h);
             return 1;
         }
@@ -3101,11 +3100,11 @@ partial class Module
             return i;
         }
         // Both the init and end messages call the same routine and return 1.
-        if ((PD_strsEqual(csj(((PD_String*)(pubMesg))), ((sbyte*)(*((int*)__imp_PD_PUBMSG_INIT_PROGRAM))), 0) != 0)) {
+        if ((PD_strsEqual(csj(((PD_String*)(pubMesg))), (*__imp_PD_PUBMSG_INIT_PROGRAM), 0) != 0)) {
             byl(h);
             return 1;
         }
-        if ((PD_strsEqual(csj(((PD_String*)(pubMesg))), ((sbyte*)(*((int*)__imp_PD_PUBMSG_END_PROGRAM))), 0) != 0)) {
+        if ((PD_strsEqual(csj(((PD_String*)(pubMesg))), (*__imp_PD_PUBMSG_END_PROGRAM), 0) != 0)) {
             byl(h);
             return 1;
         }

@@ -1,9 +1,9 @@
 // The engine's stand-in: the native engine (pdblend) is not in the repo and Mono runs no mixed-mode
 // code, so the binder (stubs/binder) points the folders' natives at the static methods here. It is
 // plain: it holds what it is handed and gives it back, keeps the handles, writes console text into
-// the console TextBox, hands handles on to the UI layer (001, 002) as the engine does, and holds no
-// program content: no components, dictionary entries or breakpoints, so queries about them find
-// nothing and it draws nothing.
+// the console TextBox, hands handles on to the UI layer (001, 002) and loads the public modules
+// (Modules.cs) as the engine does, and holds no program content: no components or breakpoints, so
+// queries about them find nothing and it draws nothing.
 using System;
 using System.Collections.Generic;
 using System.IO;
@@ -47,7 +47,7 @@ namespace pdblend
 
 		// Start and close (J1)
 		public static void VP_setApplicationStartupPath(IntPtr path) => startupPath = Str(path);
-		public static void VP_initializeAppLayer(IntPtr form) { mainForm = form; CallUi("002_part", "VP_setMainFormIP", form); }
+		public static void VP_initializeAppLayer(IntPtr form) { mainForm = form; CallUi("002_part", "VP_setMainFormIP", form); LoadModules(); }
 		public static void VP_setTextBoxIP(IntPtr p) { textBox = p; CallUi("002_part", "VP_setTextBoxIP", p); }
 		public static void VP_setStatusBarIP(IntPtr p) { statusBar = p; CallUi("002_part", "VP_setStatusBarIP", p); }
 		public static void VP_setAppCallbackObjectIP(IntPtr p) { callbackObject = p; CallUi("001_part", "VP_uiLayerAppCallbackObjSetIP", p); }
@@ -55,6 +55,7 @@ namespace pdblend
 		public static void VP_setBPListViewerIP(IntPtr p) => bpListViewer = p;
 		public static void VP_closeAppLayer()
 		{
+			CloseModules();
 			VP_newProgram();
 			mainForm = textBox = statusBar = callbackObject = compViewer = bpListViewer = IntPtr.Zero;
 		}
@@ -185,12 +186,12 @@ namespace pdblend
 		public static void VP_frameSelectedComponents() { }
 		public static void VP_printProgram(IntPtr hdc, byte print, byte whiteBackground, int left, int top, int right, int bottom) { }
 
-		// Component palette (J5): the dictionary is empty, so every lookup finds nothing.
-		public static int VP_getNumDictCat() => 0;
-		public static IntPtr VP_getDictCatName(uint cat) => IntPtr.Zero;
-		public static int VP_getDictionaryCatIndex(IntPtr name) => -1;
-		public static int VP_getNumDictCatComps(uint cat) => 0;
-		public static IntPtr VP_getDictCatCompDesc(uint cat, uint comp) => IntPtr.Zero;
+		// Component palette (J5): the dictionary holds what the modules entered (names only), so the rest finds nothing.
+		public static int VP_getNumDictCat() => categories.Count;
+		public static IntPtr VP_getDictCatName(uint cat) => cat < categories.Count ? Out(ref catNameOut, categories[(int)cat]) : IntPtr.Zero;
+		public static int VP_getDictionaryCatIndex(IntPtr name) => categories.IndexOf(Str(name));
+		public static int VP_getNumDictCatComps(uint cat) => cat < categories.Count ? categoryComps[(int)cat].Count : 0;
+		public static IntPtr VP_getDictCatCompDesc(uint cat, uint comp) => HasComp(cat, comp) ? Out(ref compDescOut, categoryComps[(int)cat][(int)comp]) : IntPtr.Zero;
 		public static int VP_getNumDictCompServices(uint cat, uint comp) => 0;
 		public static IntPtr VP_getDictCompServiceName(uint cat, uint comp, uint service) => IntPtr.Zero;
 		public static IntPtr VP_getDictCompServiceDesc(uint cat, uint comp, uint service) => IntPtr.Zero;
