@@ -36,14 +36,14 @@ namespace pdblend
 		static string loadingModule;
 		static IntPtr catNameOut, compDescOut;
 
-		static MethodInfo Method(Type module, string name) =>
+		static MethodInfo ModuleMethod(Type module, string name) =>
 			Array.Find(module.GetMethods(BindingFlags.Static | BindingFlags.Public | BindingFlags.NonPublic), m => m.Name == name);
 
 		// Calls a module's function; pointer arguments and results pass as IntPtr (Mono's reflection takes an
 		// IntPtr for a pointer argument).
-		static IntPtr Call(Type module, string name, params IntPtr[] args)
+		static IntPtr CallModule(Type module, string name, params IntPtr[] args)
 		{
-			object result = Method(module, name).Invoke(null, Array.ConvertAll(args, a => (object)a));
+			object result = ModuleMethod(module, name).Invoke(null, Array.ConvertAll(args, a => (object)a));
 			return result is Pointer ? (IntPtr)Pointer.Unbox(result) : IntPtr.Zero;
 		}
 
@@ -55,18 +55,18 @@ namespace pdblend
 				string file = Path.Combine(dir, entry[0] + ".dll");
 				if (!File.Exists(file)) continue;
 				Type module = Assembly.LoadFrom(file).GetType(entry[1]);
-				bool init = Method(module, "PD_initPublicModule") != null;
+				bool init = ModuleMethod(module, "PD_initPublicModule") != null;
 				loadingModule = entry[0];
 				if (init)
 				{
-					Call(module, "PD_getPMF");
-					Call(module, "PD_initPublicModule");
+					CallModule(module, "PD_getPMF");
+					CallModule(module, "PD_initPublicModule");
 				}
 				for (int i = 2; i < entry.Length; i += 2)
 				{
-					string name = Marshal.PtrToStringAnsi(Call(module, entry[i]));
+					string name = Marshal.PtrToStringAnsi(CallModule(module, entry[i]));
 					int[] words = new int[3];
-					fixed (int* iStruct = words) Call(module, entry[i + 1], (IntPtr)iStruct);
+					fixed (int* iStruct = words) CallModule(module, entry[i + 1], (IntPtr)iStruct);
 					interfaces[name] = words;
 					// A module without an init of its own (011) has the engine enter its component classes.
 					if (!init)
@@ -83,7 +83,7 @@ namespace pdblend
 		static void CloseModules()
 		{
 			foreach (Type module in loadedModules)
-				if (Method(module, "PD_closePublicModule") != null) Call(module, "PD_closePublicModule");
+				if (ModuleMethod(module, "PD_closePublicModule") != null) CallModule(module, "PD_closePublicModule");
 			foreach (string name in engineEntries) RemoveCompEntry(name);
 			loadedModules.Clear();
 			engineEntries.Clear();
