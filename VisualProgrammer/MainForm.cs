@@ -113,7 +113,7 @@ namespace VisualProgrammer
 
         private static MenuItem Menu_(string text, params MenuItem[] items) => new MenuItem(text, items);
 
-        private MenuItem Item(string text, Action action) => new MenuItem(text, (s, e) => { action(); UpdateState(); });
+        private MenuItem Item(string text, Action action) => new MenuItem(text, (s, e) => { action(); if (!IsDisposed) UpdateState(); });
 
         private MenuItem Toggle(string text, Action<bool> action)
         {
