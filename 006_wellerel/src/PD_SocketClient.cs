@@ -271,11 +271,13 @@ namespace wellerel
 			try
 			{
 				// EndReceive returns the byte count, so endIndex is the number of valid bytes in
-				// m_dataBuffer. Zero means the server closed its side; returning here never
-				// re-arms the receive.
+				// m_dataBuffer. Zero means the server closed its side: tear down and tell the listener.
 				endIndex = m_socket.EndReceive(asyn);
 				if (endIndex == 0)
+				{
+					closeSocket();
 					return;
+				}
 
 				if (m_receiveFileStream == null)
 				{
@@ -408,17 +410,17 @@ namespace wellerel
 		}
 
 		/// <summary>
-		/// The timeout is in microseconds, as Socket.Poll expects. SelectRead is also true when the
-		/// peer has closed the connection.
+		/// The timeout is in microseconds, as Socket.Poll expects. SelectRead with nothing to read
+		/// means the peer has closed the connection.
 		/// </summary>
 		public bool socketOpen(Int32 timeout)		// timeout - In microseconds
 		{
 			if (m_socket == null)
 				return false;
 
-			if (m_socket.Poll(timeout, SelectMode.SelectRead))
-				return true;
-			return false;
+			if (m_socket.Poll(timeout, SelectMode.SelectRead) && m_socket.Available == 0)
+				return false;
+			return true;
 		}
 
 		/// <summary>

@@ -778,14 +778,14 @@ namespace wellerel
             }
 
             // With SelectRead, Poll also returns true when the client has closed its side, because
-            // a read would then return zero bytes. A true result therefore does not prove the
-            // connection is still up.
-            if (m_sockets[socketIndex].m_socketPtr.Poll(timeout, SelectMode.SelectRead) == true)
+            // a read would then return zero bytes: readable with nothing to read means closed.
+            if (m_sockets[socketIndex].m_socketPtr.Poll(timeout, SelectMode.SelectRead) == true &&
+                m_sockets[socketIndex].m_socketPtr.Available == 0)
             {
-                return true;
+                return false;
             }
 
-            return false;
+            return true;
         }
         #endregion
 
@@ -942,10 +942,10 @@ namespace wellerel
                 // Find an available slot for this new client.
                 if (m_numConnections >= m_maxConnections)
                 {
-                    // Exceeded the maximum.
-                    // Return...and don't restart
-                    // listenForConnections() to bar
-                    // additional connection attempts.
+                    // Exceeded the maximum: reject this connection and
+                    // keep listening, so a slot freed later is taken.
+                    m_socketConnector.EndAccept(asyn).Close();
+                    listenForConnections();
                     return;
                 }
 
@@ -1255,8 +1255,12 @@ namespace wellerel
             }
             catch (ObjectDisposedException e)
             {
-                // Only ObjectDisposedException closes the slot. Other exceptions are dropped with
-                // no new receive started, so the connection stays counted but is no longer read.
+                // A disposed socket or a failed receive (a reset client) closes the slot. Other
+                // exceptions are dropped with no new receive started.
+                closeSocket(index);
+            }
+            catch (SocketException e)
+            {
                 closeSocket(index);
             }
             catch (Exception e)

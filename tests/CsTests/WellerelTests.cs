@@ -40,6 +40,7 @@ public class WellerelTests
 		public override void onDataSentToServer() { Add("text sent to server"); }
 		public override void onFileSentToServer() { Add("file sent to server"); }
 		public override void onFileReceivedFromServer() { Add("file from server"); }
+		public override void onSocketDisconnectedByServer() { Add("disconnected by server"); }
 	}
 
 	Recorder cb;
@@ -120,20 +121,47 @@ public class WellerelTests
 		Assert.IsFalse(server.serverOpened());
 	}
 
+	// Room for one: a second client is turned away and hears it; the first leaves by a reset, which frees its
+	// slot, and the next client is accepted.
 	[Test]
-	public void MaxConnectionsBelowOneAllowsOneClientAndNoMore()
+	public void OneSlotRejectsAnotherClientAndIsFreedByAReset()
 	{
 		int port = FreePort();
 		server.setAutoAcceptConnections(true);
 		Assert.IsTrue(server.open(port, 0, 1));
-		Assert.IsTrue(Client().connect("127.0.0.1", port));
+		var first = new Socket(AddressFamily.InterNetwork, SocketType.Stream, ProtocolType.Tcp);
+		first.Connect(IPAddress.Loopback, port);
 		Assert.IsTrue(cb.Until(() => cb.Count("connected 0") == 1));
-		// The kernel takes the second connection; the server gives it no slot and no event.
-		Client().connect("127.0.0.1", port);
-		Thread.Sleep(500);
-		Assert.AreEqual(1, cb.Count("connected 0"));
-		Assert.AreEqual(0, cb.Count("connected 1"));
+		var second = Client();
+		Assert.IsTrue(second.connect("127.0.0.1", port));
+		Assert.IsTrue(cb.Until(() => cb.Count("disconnected by server") == 1));
+		Assert.IsFalse(second.connected());
 		Assert.AreEqual(1, server.getNumSocketConnections());
+
+		first.LingerState = new LingerOption(true, 0);
+		first.Close();
+		Assert.IsTrue(cb.Until(() => cb.Count("disconnected 0") == 1));
+		Assert.AreEqual(0, server.getNumSocketConnections());
+		Assert.IsTrue(Client().connect("127.0.0.1", port));
+		Assert.IsTrue(cb.Until(() => cb.Count("connected 0") == 2));
+	}
+
+	[Test]
+	public void SocketOpenHoldsWhileIdleAndTheClientHearsTheServerClose()
+	{
+		int port = FreePort();
+		server.setAutoAcceptConnections(true);
+		Assert.IsTrue(server.open(port, 1, 1));
+		var client = Client();
+		Assert.IsTrue(client.connect("127.0.0.1", port));
+		Assert.IsTrue(cb.Until(() => cb.Count("connected 0") == 1));
+		Assert.IsTrue(client.socketOpen(100000));
+		Assert.IsTrue(server.socketOpen(0, 100000));
+
+		server.close();
+		Assert.IsTrue(cb.Until(() => cb.Count("disconnected by server") == 1));
+		Assert.IsFalse(client.connected());
+		Assert.IsFalse(client.socketOpen(0));
 	}
 
 	[Test]
