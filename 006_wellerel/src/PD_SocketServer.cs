@@ -94,15 +94,9 @@ namespace wellerel
         //	**********************************************
         //	IMPORTANT: The open() method always leaves the newly created socket object
         //	in a listener state, even after the maximum allowable connections have been
-        //	reached. HOWEVER, before the server listener can process ADDITIONAL connections,
-        //	they need to be listening. SO, since the reception of data is handled in ANOTHER
-        //	thread, and is a BLOCKING process, the calling program should check for this
-        //	event itself. If the number of open connections falls below the maximum, the
-        //	program should re-activate listening for connections by executing this method's
-        //	companion: enableClientConnection().
-        //
-        //	REMEMBER, calling enableClientConnection() will WAIT for a new connection to
-        //	become available.
+        //	reached: connections beyond the maximum are closed as they arrive, and once the
+        //	number of open connections falls below the maximum, the next client is accepted
+        //	without any call from the program.
         //	**********************************************
         //
         //	Open (create) the required listener for connections. Each time a client connects,
