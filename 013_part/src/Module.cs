@@ -583,25 +583,18 @@ unsafe internal partial class Module
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
 	public static extern byte arv(bf* p0, bf* p1);
 
+	/// <summary>
+	/// The entry at an index of a property list and of a widget list.
+	/// </summary>
 	[SuppressUnmanagedCodeSecurity]
 	[DllImport("pdblend.dll", PreserveSig = true, CallingConvention = CallingConvention.Winapi)]
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
-	public static extern int zp(ref obvafen.PD_WidgetMgr.WidgetProperty[] p0, at* p1);
+	public static extern PD_WinUIProperty* apl(at* p0, uint p1);
 
 	[SuppressUnmanagedCodeSecurity]
 	[DllImport("pdblend.dll", PreserveSig = true, CallingConvention = CallingConvention.Winapi)]
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
-	public static extern br* aaq(int p0, int p1);
-
-	[SuppressUnmanagedCodeSecurity]
-	[DllImport("pdblend.dll", PreserveSig = true, CallingConvention = CallingConvention.Winapi)]
-	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
-	public static extern int ago(PD_WinFormDesc* p0, int p1);
-
-	[SuppressUnmanagedCodeSecurity]
-	[DllImport("pdblend.dll", PreserveSig = true, CallingConvention = CallingConvention.Winapi)]
-	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig)]
-	public static extern int afk(PD_WinFormDesc* p0);
+	public static extern PD_WidgetDesc* arr(bf* p0, uint p1);
 
 	[SuppressUnmanagedCodeSecurity]
 	[DllImport("pdblend.dll", PreserveSig = true, CallingConvention = CallingConvention.Winapi)]
@@ -1243,7 +1236,7 @@ unsafe internal partial class Module
 	{
 		PD_setUserError(0);
 		byte result;
-		if (*(int*)((nint)self + 8) == 0)
+		if (*(nint*)((nint)self + 8) == 0)
 		{
 			result = 0;
 		}
@@ -1274,11 +1267,11 @@ unsafe internal partial class Module
 	{
 		PD_setUserError(0);
 		PD_setUserError(0);
-		if (*(int*)((nint)self + 8) == 0 && ago(self, 1) > 2)
+		if (*(nint*)((nint)self + 8) == 0 && ago(self, 1) > 2)
 		{
 			return null;
 		}
-		return (PD_WForm*)(*(int*)((nint)self + 8));
+		return (PD_WForm*)(*(nint*)((nint)self + 8));
 	}
 
 	/// <summary>
@@ -1366,7 +1359,7 @@ unsafe internal partial class Module
 		PD_setUserError(0);
 		*(int*)((nint)self + 16) = (int)obj;
 		int result;
-		uint form = (uint)(*(int*)((nint)self + 8));
+		nint form = *(nint*)((nint)self + 8);
 		if (form != 0)
 		{
 			result = acu(form, obj);
@@ -1383,7 +1376,7 @@ unsafe internal partial class Module
 		PD_setUserError(0);
 		*(int*)((nint)self + 20) = (int)obj;
 		int result;
-		uint form = (uint)(*(int*)((nint)self + 8));
+		nint form = *(nint*)((nint)self + 8);
 		if (form != 0)
 		{
 			result = acv(form, obj);
@@ -1400,7 +1393,7 @@ unsafe internal partial class Module
 		PD_setUserError(0);
 		*(int*)((nint)self + 24) = (int)obj;
 		int result;
-		uint form = (uint)(*(int*)((nint)self + 8));
+		nint form = *(nint*)((nint)self + 8);
 		if (form != 0)
 		{
 			result = acw(form, obj);
@@ -1417,7 +1410,7 @@ unsafe internal partial class Module
 		PD_setUserError(0);
 		*(int*)((nint)self + 28) = (int)obj;
 		int result;
-		uint form = (uint)(*(int*)((nint)self + 8));
+		nint form = *(nint*)((nint)self + 8);
 		if (form != 0)
 		{
 			result = acx(form, obj);
@@ -1434,7 +1427,7 @@ unsafe internal partial class Module
 		PD_setUserError(0);
 		*(int*)((nint)self + 32) = (int)obj;
 		int result;
-		uint form = (uint)(*(int*)((nint)self + 8));
+		nint form = *(nint*)((nint)self + 8);
 		if (form != 0)
 		{
 			result = acy(form, obj);
@@ -1451,7 +1444,7 @@ unsafe internal partial class Module
 		PD_setUserError(0);
 		*(int*)((nint)self + 36) = (int)obj;
 		int result;
-		uint form = (uint)(*(int*)((nint)self + 8));
+		nint form = *(nint*)((nint)self + 8);
 		if (form != 0)
 		{
 			result = acz(form, obj);
@@ -1471,7 +1464,7 @@ unsafe internal partial class Module
 	{
 		PD_setUserError(0);
 		int result = 0;
-		uint form = (uint)(*(int*)((nint)self + 8));
+		nint form = *(nint*)((nint)self + 8);
 		if (form != 0)
 		{
 			result = ada(form, eventID, formName, objName, selection, mouseX, mouseY, mouseWheel, keyID, shift, ctrl, alt, auxData1, auxData2);
@@ -1490,7 +1483,7 @@ unsafe internal partial class Module
 	{
 		PD_setUserError(0);
 		int result;
-		uint form = (uint)(*(int*)((nint)self + 8));
+		nint form = *(nint*)((nint)self + 8);
 		if (form != 0)
 		{
 			result = adb(form);
@@ -1509,7 +1502,7 @@ unsafe internal partial class Module
 	{
 		PD_setUserError(0);
 		int result;
-		uint form = (uint)(*(int*)((nint)self + 8));
+		nint form = *(nint*)((nint)self + 8);
 		if (form != 0)
 		{
 			result = adc(form, compName, evtTypeName, widgetName, widgetNameScope, consume);
@@ -1525,7 +1518,7 @@ unsafe internal partial class Module
 	{
 		PD_setUserError(0);
 		int result;
-		uint form = (uint)(*(int*)((nint)self + 8));
+		nint form = *(nint*)((nint)self + 8);
 		if (form != 0)
 		{
 			result = ade(form, compName, evtTypeName, widgetName, widgetNameScope, consume);
@@ -1544,7 +1537,7 @@ unsafe internal partial class Module
 	{
 		PD_setUserError(0);
 		int result = 0;
-		uint form = (uint)(*(int*)((nint)self + 8));
+		nint form = *(nint*)((nint)self + 8);
 		if (form != 0)
 		{
 			result = ads(form, formIntPtr);
@@ -1564,7 +1557,7 @@ unsafe internal partial class Module
 	{
 		PD_setUserError(0);
 		int result;
-		if (*(int*)((nint)self + 8) == 0)
+		if (*(nint*)((nint)self + 8) == 0)
 		{
 			result = ago(self, 1);
 			if (result > 2)
@@ -1572,7 +1565,7 @@ unsafe internal partial class Module
 				return result;
 			}
 		}
-		result = adt(*(int*)((nint)self + 8));
+		result = adt(*(nint*)((nint)self + 8));
 		if (result > 2)
 		{
 			return result;
@@ -1587,7 +1580,7 @@ unsafe internal partial class Module
 	{
 		PD_setUserError(0);
 		int result;
-		if (*(int*)((nint)self + 8) == 0)
+		if (*(nint*)((nint)self + 8) == 0)
 		{
 			result = ago(self, 1);
 			if (result > 2)
@@ -1595,7 +1588,7 @@ unsafe internal partial class Module
 				return result;
 			}
 		}
-		result = adu(*(int*)((nint)self + 8));
+		result = adu(*(nint*)((nint)self + 8));
 		if (result > 2)
 		{
 			return result;
@@ -1611,7 +1604,7 @@ unsafe internal partial class Module
 	{
 		PD_setUserError(0);
 		int result = 0;
-		uint form = (uint)(*(int*)((nint)self + 8));
+		nint form = *(nint*)((nint)self + 8);
 		if (form != 0)
 		{
 			result = adw(form);
@@ -1627,7 +1620,7 @@ unsafe internal partial class Module
 	{
 		PD_setUserError(0);
 		int result = 0;
-		uint form = (uint)(*(int*)((nint)self + 8));
+		nint form = *(nint*)((nint)self + 8);
 		if (form != 0)
 		{
 			result = adx(form, x1, y1, x2, y2, margin);
@@ -1643,7 +1636,7 @@ unsafe internal partial class Module
 	{
 		PD_setUserError(0);
 		int result = 0;
-		uint form = (uint)(*(int*)((nint)self + 8));
+		nint form = *(nint*)((nint)self + 8);
 		if (form != 0)
 		{
 			result = ady(form);
@@ -1659,7 +1652,7 @@ unsafe internal partial class Module
 	{
 		PD_setUserError(0);
 		int result = 0;
-		uint form = (uint)(*(int*)((nint)self + 8));
+		nint form = *(nint*)((nint)self + 8);
 		if (form != 0)
 		{
 			result = adz(form);
@@ -1675,7 +1668,7 @@ unsafe internal partial class Module
 	{
 		PD_setUserError(0);
 		int result = 0;
-		uint form = (uint)(*(int*)((nint)self + 8));
+		nint form = *(nint*)((nint)self + 8);
 		if (form != 0)
 		{
 			result = aea(form);
@@ -1691,7 +1684,7 @@ unsafe internal partial class Module
 	{
 		PD_setUserError(0);
 		int result = 0;
-		uint form = (uint)(*(int*)((nint)self + 8));
+		nint form = *(nint*)((nint)self + 8);
 		if (form != 0)
 		{
 			result = aeb(form);
@@ -1707,7 +1700,7 @@ unsafe internal partial class Module
 	{
 		PD_setUserError(0);
 		int result = 0;
-		uint form = (uint)(*(int*)((nint)self + 8));
+		nint form = *(nint*)((nint)self + 8);
 		if (form != 0)
 		{
 			result = aec(form);
@@ -1937,7 +1930,7 @@ unsafe internal partial class Module
 			}
 			else
 			{
-				empty = *(int*)((nint)self + 8) == 0;
+				empty = *(nint*)((nint)self + 8) == 0;
 			}
 			if (!empty)
 			{
@@ -3641,52 +3634,161 @@ unsafe internal partial class Module
 	}
 
 	/// <summary>
+	/// Converts a native property list (its count at 4) into the managed list that
+	/// PD_WidgetMgr.setPropertyList takes, with its spare trailing slot. Each property holds its name
+	/// and its value as wide strings at 0 and 12.
+	/// </summary>
+	public unsafe static int zp(ref obvafen.PD_WidgetMgr.WidgetProperty[] propertyList, at* propList)
+	{
+		PD_setUserError(0);
+		uint count = (uint)(*(int*)((nint)propList + 4));
+		propertyList = new obvafen.PD_WidgetMgr.WidgetProperty[count + 1];
+		for (uint i = 0; i < count; i++)
+		{
+			PD_WinUIProperty* prop = apl(propList, i);
+			propertyList[i].name = new string(bqo((PD_StringW*)prop));
+			propertyList[i].value = new string(bqo((PD_StringW*)((nint)prop + 12)));
+		}
+		return 1;
+	}
+
+	static string propertyValue(obvafen.PD_WidgetMgr.WidgetProperty[] propertyList, string name)
+	{
+		foreach (obvafen.PD_WidgetMgr.WidgetProperty prop in propertyList)
+		{
+			if (prop.name == name)
+			{
+				return prop.value;
+			}
+		}
+		return null;
+	}
+
+	/// <summary>
+	/// A native form keeps the address of its form entry (br) as two 32-bit halves at 16 and 20.
+	/// </summary>
+	public unsafe static br* aaq(int low, int high)
+	{
+		return (br*)(((long)high << 32) | (uint)low);
+	}
+
+	/// <summary>
+	/// Creates the description's form: a pd_wformx in run mode (unless runMode is 0) with the
+	/// description's property list and its widgets. A widget description holds its type name at 48
+	/// and, at 8, its property list, whose "Name" names it. The native form takes the form's name at 4
+	/// and its form entry at 16, and its address goes into the description's form slot at 8.
+	/// </summary>
+	public unsafe static int ago(PD_WinFormDesc* self, int runMode)
+	{
+		PD_setUserError(0);
+		obvafen.PD_WidgetMgr.WidgetProperty[] props = null;
+		int result = zp(ref props, (at*)((nint)self + 40));
+		if (result > 2)
+		{
+			return result;
+		}
+		pd_wformx form = new pd_wformx();
+		form.setEditMode(runMode == 0);
+		form.setPropertyList(ref props);
+		string formName = propertyValue(props, "Name");
+		bf* widgets = (bf*)((nint)self + 80);
+		for (uint i = 0; i < (uint)(*(int*)((nint)widgets + 4)); i++)
+		{
+			PD_WidgetDesc* widget = arr(widgets, i);
+			result = zp(ref props, (at*)((nint)widget + 8));
+			if (result > 2)
+			{
+				return result;
+			}
+			string name = propertyValue(props, "Name");
+			form.addWidget("", new string(bqo((PD_StringW*)((nint)widget + 48))), name);
+			Control control = obvafen.PD_WidgetTools.nameToWidget(name, form, form);
+			if (control != null)
+			{
+				form.setWidgetPropertyList(control, ref props);
+			}
+		}
+		br* entry = construct((br*)Marshal.AllocHGlobal(8));
+		assign(entry, form);
+		PD_WForm* wform = (PD_WForm*)Marshal.AllocHGlobal(24);
+		fixed (char* name = formName)
+		{
+			form.setFormName(name);
+			bqf((PD_StringW*)((nint)wform + 4), name);
+		}
+		*(long*)((nint)wform + 16) = (long)entry;
+		*(nint*)((nint)self + 8) = (nint)wform;
+		return 1;
+	}
+
+	/// <summary>
+	/// Closes the description's form and frees its native form and form entry; 1 also when it has no
+	/// form.
+	/// </summary>
+	public unsafe static int afk(PD_WinFormDesc* self)
+	{
+		PD_setUserError(0);
+		nint form = *(nint*)((nint)self + 8);
+		if (form == 0)
+		{
+			return 1;
+		}
+		br* entry = aaq(*(int*)(form + 16), *(int*)(form + 20));
+		getWinForm(entry)?.Dispose();
+		((GCHandle)new IntPtr(*(int*)entry)).Free();
+		Marshal.FreeHGlobal((IntPtr)entry);
+		Marshal.FreeHGlobal((IntPtr)form);
+		*(nint*)((nint)self + 8) = 0;
+		return 1;
+	}
+
+	/// <summary>
 	/// The managed form of a native form, found as getWinFormIntPtr finds it; null when aaq finds
 	/// none. The form calls below return 0 then, like the descriptor calls without a live form.
 	/// </summary>
-	unsafe static pd_wformx winFormOf(uint form)
+	unsafe static pd_wformx winFormOf(nint form)
 	{
 		br* ptr = aaq(*(int*)((nint)form + 16), *(int*)((nint)form + 20));
 		return (ptr == null) ? null : getWinForm(ptr);
 	}
 
-	public unsafe static int acu(uint form, PD_WinFormCmdHandler* obj)
+	public unsafe static int acu(nint form, PD_WinFormCmdHandler* obj)
 	{
 		pd_wformx f = winFormOf(form);
 		return (f == null) ? 0 : f.setWinFormCmdHandler(obj);
 	}
 
-	public unsafe static int acv(uint form, PD_WinEvtHandler* obj)
+	public unsafe static int acv(nint form, PD_WinEvtHandler* obj)
 	{
 		pd_wformx f = winFormOf(form);
 		return (f == null) ? 0 : f.setWinEvtHandler(obj);
 	}
 
-	public unsafe static int acw(uint form, PD_WinEvtCallback* obj)
+	public unsafe static int acw(nint form, PD_WinEvtCallback* obj)
 	{
 		pd_wformx f = winFormOf(form);
 		return (f == null) ? 0 : f.setWinEvtCallback(obj);
 	}
 
-	public unsafe static int acx(uint form, PD_WinClosingHandler* obj)
+	public unsafe static int acx(nint form, PD_WinClosingHandler* obj)
 	{
 		pd_wformx f = winFormOf(form);
 		return (f == null) ? 0 : f.setWinClosingHandler(obj);
 	}
 
-	public unsafe static int acy(uint form, PD_WinClosedHandler* obj)
+	public unsafe static int acy(nint form, PD_WinClosedHandler* obj)
 	{
 		pd_wformx f = winFormOf(form);
 		return (f == null) ? 0 : f.setWinClosedHandler(obj);
 	}
 
-	public unsafe static int acz(uint form, PD_WinWidgetNameChangedHandler* obj)
+	public unsafe static int acz(nint form, PD_WinWidgetNameChangedHandler* obj)
 	{
 		pd_wformx f = winFormOf(form);
 		return (f == null) ? 0 : f.setWinWidgetNameChangedHandler(obj);
 	}
 
-	public unsafe static int ada(uint form, char* eventID, char* formName, char* objName, char* selection, int mouseX, int mouseY, int mouseWheel, int keyID, byte shift, byte ctrl, byte alt, char* auxData1, char* auxData2)
+	public unsafe static int ada(nint form, char* eventID, char* formName, char* objName, char* selection, int mouseX, int mouseY, int mouseWheel, int keyID, byte shift, byte ctrl, byte alt, char* auxData1, char* auxData2)
 	{
 		pd_wformx f = winFormOf(form);
 		if (f == null)
@@ -3697,7 +3799,7 @@ unsafe internal partial class Module
 		return 1;
 	}
 
-	public unsafe static int adb(uint form)
+	public unsafe static int adb(nint form)
 	{
 		pd_wformx f = winFormOf(form);
 		if (f == null)
@@ -3708,7 +3810,7 @@ unsafe internal partial class Module
 		return 1;
 	}
 
-	public unsafe static int adc(uint form, char* compName, char* evtTypeName, char* widgetName, char* widgetNameScope, byte consume)
+	public unsafe static int adc(nint form, char* compName, char* evtTypeName, char* widgetName, char* widgetNameScope, byte consume)
 	{
 		pd_wformx f = winFormOf(form);
 		if (f == null)
@@ -3719,7 +3821,7 @@ unsafe internal partial class Module
 		return 1;
 	}
 
-	public unsafe static int ade(uint form, char* compName, char* evtTypeName, char* widgetName, char* widgetNameScope, byte consume)
+	public unsafe static int ade(nint form, char* compName, char* evtTypeName, char* widgetName, char* widgetNameScope, byte consume)
 	{
 		pd_wformx f = winFormOf(form);
 		if (f == null)
@@ -3732,7 +3834,7 @@ unsafe internal partial class Module
 	/// <summary>
 	/// Points the native form at the managed form whose GCHandle pd_wformx.getWinFormIntPtr gave.
 	/// </summary>
-	public unsafe static int ads(uint form, void* formIntPtr)
+	public unsafe static int ads(nint form, void* formIntPtr)
 	{
 		br* ptr = aaq(*(int*)((nint)form + 16), *(int*)((nint)form + 20));
 		if (ptr == null)
@@ -3743,9 +3845,9 @@ unsafe internal partial class Module
 		return 1;
 	}
 
-	public unsafe static int adt(int form)
+	public unsafe static int adt(nint form)
 	{
-		pd_wformx f = winFormOf((uint)form);
+		pd_wformx f = winFormOf(form);
 		if (f == null)
 		{
 			return 0;
@@ -3754,9 +3856,9 @@ unsafe internal partial class Module
 		return 1;
 	}
 
-	public unsafe static int adu(int form)
+	public unsafe static int adu(nint form)
 	{
-		pd_wformx f = winFormOf((uint)form);
+		pd_wformx f = winFormOf(form);
 		if (f == null)
 		{
 			return 0;
@@ -3765,7 +3867,7 @@ unsafe internal partial class Module
 		return 1;
 	}
 
-	public unsafe static int adw(uint form)
+	public unsafe static int adw(nint form)
 	{
 		pd_wformx f = winFormOf(form);
 		if (f == null)
@@ -3779,7 +3881,7 @@ unsafe internal partial class Module
 	/// <summary>
 	/// Fits the form into the rectangle from (x1, y1) to (x2, y2), kept margin pixels inside it.
 	/// </summary>
-	public unsafe static int adx(uint form, int x1, int y1, int x2, int y2, int margin)
+	public unsafe static int adx(nint form, int x1, int y1, int x2, int y2, int margin)
 	{
 		pd_wformx f = winFormOf(form);
 		if (f == null)
@@ -3790,22 +3892,22 @@ unsafe internal partial class Module
 		return 1;
 	}
 
-	public unsafe static int ady(uint form)
+	public unsafe static int ady(nint form)
 	{
 		return setWindowState(form, FormWindowState.Minimized);
 	}
 
-	public unsafe static int adz(uint form)
+	public unsafe static int adz(nint form)
 	{
 		return setWindowState(form, FormWindowState.Maximized);
 	}
 
-	public unsafe static int aea(uint form)
+	public unsafe static int aea(nint form)
 	{
 		return setWindowState(form, FormWindowState.Normal);
 	}
 
-	unsafe static int setWindowState(uint form, FormWindowState state)
+	unsafe static int setWindowState(nint form, FormWindowState state)
 	{
 		pd_wformx f = winFormOf(form);
 		if (f == null)
@@ -3816,7 +3918,7 @@ unsafe internal partial class Module
 		return 1;
 	}
 
-	public unsafe static int aeb(uint form)
+	public unsafe static int aeb(nint form)
 	{
 		pd_wformx f = winFormOf(form);
 		if (f == null)
@@ -3827,7 +3929,7 @@ unsafe internal partial class Module
 		return 1;
 	}
 
-	public unsafe static int aec(uint form)
+	public unsafe static int aec(nint form)
 	{
 		pd_wformx f = winFormOf(form);
 		if (f == null)

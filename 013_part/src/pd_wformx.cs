@@ -153,6 +153,41 @@ setWinWidgetNameChangedHandler(PD_WinWidgetNameChangedHandler* obj)
 
 
 
+/// <summary>
+/// An event that no consuming callback took goes on to the handler that the engine set.
+/// </summary>
+protected unsafe override void
+	winEventHandler(String eventID, String formName, String objName, String selection, int mouseX, int mouseY, int mouseWheel, int keyID, bool shift, bool ctrl, bool alt, String auxData1, String auxData2)
+{
+	if (m_winEvtHandlerObj == null)
+	{
+		return;
+	}
+	// A native handler object starts with its table of functions, whose first one takes the event.
+	fixed (char* e = eventID, f = formName, o = objName, s = selection, a1 = auxData1, a2 = auxData2)
+	{
+		((delegate* unmanaged[Stdcall]<PD_WinEvtHandler*, char*, char*, char*, char*, int, int, int, int, byte, byte, byte, char*, char*, int>)**(void***)m_winEvtHandlerObj)(m_winEvtHandlerObj, e, f, o, s, mouseX, mouseY, mouseWheel, keyID, (byte)(shift ? 1 : 0), (byte)(ctrl ? 1 : 0), (byte)(alt ? 1 : 0), a1, a2);
+	}
+}//----------------------------------------------------------
+
+/// <summary>
+/// An event of a type that a component registered (registerEvent) goes to the engine's callback
+/// object with that component's name.
+/// </summary>
+protected unsafe override void
+	winEventCallback(String compName, String eventID, String formName, String objName, String selection, int mouseX, int mouseY, int mouseWheel, int keyID, bool shift, bool ctrl, bool alt, String auxData1, String auxData2)
+{
+	if (m_winEvtCallbackObj == null)
+	{
+		return;
+	}
+	fixed (char* c = compName, e = eventID, f = formName, o = objName, s = selection, a1 = auxData1, a2 = auxData2)
+	{
+		((delegate* unmanaged[Stdcall]<PD_WinEvtCallback*, char*, char*, char*, char*, char*, int, int, int, int, byte, byte, byte, char*, char*, int>)**(void***)m_winEvtCallbackObj)(m_winEvtCallbackObj, c, e, f, o, s, mouseX, mouseY, mouseWheel, keyID, (byte)(shift ? 1 : 0), (byte)(ctrl ? 1 : 0), (byte)(alt ? 1 : 0), a1, a2);
+	}
+}//----------------------------------------------------------
+
+
 public pd_wformx
 	getOwnerForm()
 {
