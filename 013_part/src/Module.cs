@@ -1352,12 +1352,12 @@ unsafe internal partial class Module
 	/// <summary>
 	/// The handler is always stored in the description so that a form created later can pick it up.
 	/// It is forwarded to the live form only when one exists. The five setters below follow the
-	/// same pattern with slots 20 to 36.
+	/// same pattern; the six slots hold whole pointers, from 128 in steps of 8.
 	/// </summary>
 	public unsafe static int setCmdHandler(PD_WinFormDesc* self, PD_WinFormCmdHandler* obj)
 	{
 		PD_setUserError(0);
-		*(int*)((nint)self + 16) = (int)obj;
+		*(void**)((nint)self + 128) = obj;
 		int result;
 		nint form = *(nint*)((nint)self + 8);
 		if (form != 0)
@@ -1374,7 +1374,7 @@ unsafe internal partial class Module
 	public unsafe static int setEvtHandler(PD_WinFormDesc* self, PD_WinEvtHandler* obj)
 	{
 		PD_setUserError(0);
-		*(int*)((nint)self + 20) = (int)obj;
+		*(void**)((nint)self + 136) = obj;
 		int result;
 		nint form = *(nint*)((nint)self + 8);
 		if (form != 0)
@@ -1391,7 +1391,7 @@ unsafe internal partial class Module
 	public unsafe static int setEvtCallback(PD_WinFormDesc* self, PD_WinEvtCallback* obj)
 	{
 		PD_setUserError(0);
-		*(int*)((nint)self + 24) = (int)obj;
+		*(void**)((nint)self + 144) = obj;
 		int result;
 		nint form = *(nint*)((nint)self + 8);
 		if (form != 0)
@@ -1408,7 +1408,7 @@ unsafe internal partial class Module
 	public unsafe static int setClosingHandler(PD_WinFormDesc* self, PD_WinClosingHandler* obj)
 	{
 		PD_setUserError(0);
-		*(int*)((nint)self + 28) = (int)obj;
+		*(void**)((nint)self + 152) = obj;
 		int result;
 		nint form = *(nint*)((nint)self + 8);
 		if (form != 0)
@@ -1425,7 +1425,7 @@ unsafe internal partial class Module
 	public unsafe static int setClosedHandler(PD_WinFormDesc* self, PD_WinClosedHandler* obj)
 	{
 		PD_setUserError(0);
-		*(int*)((nint)self + 32) = (int)obj;
+		*(void**)((nint)self + 160) = obj;
 		int result;
 		nint form = *(nint*)((nint)self + 8);
 		if (form != 0)
@@ -1442,7 +1442,7 @@ unsafe internal partial class Module
 	public unsafe static int setWidgetNameChangedHandler(PD_WinFormDesc* self, PD_WinWidgetNameChangedHandler* obj)
 	{
 		PD_setUserError(0);
-		*(int*)((nint)self + 36) = (int)obj;
+		*(void**)((nint)self + 168) = obj;
 		int result;
 		nint form = *(nint*)((nint)self + 8);
 		if (form != 0)
@@ -3674,7 +3674,7 @@ unsafe internal partial class Module
 
 	/// <summary>
 	/// Creates the description's form: a pd_wformx in run mode (unless runMode is 0) with the
-	/// description's property list and its widgets. A widget description holds its type name at 48
+	/// description's property list, its widgets and its handlers. A widget description holds its type name at 48
 	/// and, at 8, its property list, whose "Name" names it. The native form takes the form's name at 4
 	/// and its form entry at 16, and its address goes into the description's form slot at 8.
 	/// </summary>
@@ -3708,6 +3708,12 @@ unsafe internal partial class Module
 				form.setWidgetPropertyList(control, ref props);
 			}
 		}
+		form.setWinFormCmdHandler(*(PD_WinFormCmdHandler**)((nint)self + 128));
+		form.setWinEvtHandler(*(PD_WinEvtHandler**)((nint)self + 136));
+		form.setWinEvtCallback(*(PD_WinEvtCallback**)((nint)self + 144));
+		form.setWinClosingHandler(*(PD_WinClosingHandler**)((nint)self + 152));
+		form.setWinClosedHandler(*(PD_WinClosedHandler**)((nint)self + 160));
+		form.setWinWidgetNameChangedHandler(*(PD_WinWidgetNameChangedHandler**)((nint)self + 168));
 		br* entry = construct((br*)Marshal.AllocHGlobal(8));
 		assign(entry, form);
 		PD_WForm* wform = (PD_WForm*)Marshal.AllocHGlobal(24);

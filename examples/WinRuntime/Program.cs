@@ -53,10 +53,11 @@ namespace WinRuntimeExample
 			return list;
 		}
 
-		// A registered form description with its property list and its widgets (type name and property list each).
+		// A registered form description (its handlers from 128) with its property list and its widgets (type name and
+		// property list each).
 		public static IntPtr Describe(string[] formProps, params (string type, string[] props)[] widgets)
 		{
-			IntPtr desc = Zeroed(124);
+			IntPtr desc = Zeroed(176);
 			Call("setPropertyList", desc, (IntPtr)Props(_013_part.NewList(), formProps));
 			void* list = _013_part.NewList();
 			foreach (var w in widgets)
@@ -111,11 +112,11 @@ namespace WinRuntimeExample
 				("Button", new[] { "Name", "okButton", "Text", "OK", "PosX", "20", "PosY", "30", "SizeX", "80", "SizeY", "25" }),
 				("TextBox", new[] { "Name", "amount", "Text", "12", "PosX", "20", "PosY", "80", "SizeX", "100", "SizeY", "20" }));
 			Call("setMainWindow", desc, (byte)1);
+			Call("setEvtHandler", desc, EventHandler());
 			Form form = Form(desc);
 			Call("PD_setMainFormIp", (IntPtr)Call("getWinFormIntPtr", (IntPtr)Call("getForm", desc)));
 			Console.WriteLine("{0} {1}: {2}; main: {3}; windows: {4}", form.GetType().Name, form.Name,
 				string.Join(", ", form.Controls.Cast<Control>().Select(c => c.GetType().Name + " " + c.Name)), Call("isMainWindow", desc), Call("PD_getNumWindowDescs"));
-			Call("setEvtHandler", desc, EventHandler());
 			Call("setEvtCallback", desc, EventCallback());
 			Call("registerEvent", desc, W("okClicked"), W("LeftMouseButtonDownEvent"), W("okButton"), W(""), (byte)1);
 			Call("showForm", desc);

@@ -55,8 +55,9 @@ public unsafe class WinRuntimeTests
 	public void J29_RaisedEventGoesToARegisteredConsumingCallbackElseToTheHandler()
 	{
 		IntPtr desc = Orders();
-		Host.Call("getForm", desc);
+		// The handler is given before the form is made, the callback object after.
 		Host.Call("setEvtHandler", desc, Host.EventHandler());
+		Host.Call("getForm", desc);
 		Host.Call("setEvtCallback", desc, Host.EventCallback());
 		Host.Call("registerEvent", desc, Host.W("okClicked"), Host.W("LeftMouseButtonDownEvent"), Host.W("okButton"), Host.W(""), (byte)1);
 		Host.Events.Clear();
