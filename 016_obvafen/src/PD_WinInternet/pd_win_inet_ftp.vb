@@ -98,7 +98,7 @@ Namespace PD_WinInternet
             End Try
             ' The trailing separator keeps "C:\data" from matching "C:\database". A path equal to
             ' the folder itself is rejected by the length check.
-            If fullDir.EndsWith("\") = False Then fullDir = fullDir & "\"
+            If fullDir.EndsWith(IO.Path.DirectorySeparatorChar) = False Then fullDir = fullDir & IO.Path.DirectorySeparatorChar
             If fullFile.Length <= fullDir.Length Then Return False
             ' The comparison ignores case, as Windows paths do.
             Return String.Compare(fullFile, 0, fullDir, 0, fullDir.Length, True) = 0
@@ -613,6 +613,8 @@ Namespace PD_WinInternet
             sock_data.Shutdown(Net.Sockets.SocketShutdown.Both)
             sock_data.Close()
             fstream.Close()
+            ' The closing reply (226) comes after the data, so it is read here, not by the next command.
+            readLine()
             Return True
         End Function
 
