@@ -137,11 +137,11 @@ Public Class PD_ADODB
         If IsNothing(cnxStr) Then Return False
         If IsNothing(tableName) Then Return False
 
-        Dim Restrictions(3) As [Object]
+        ' The primary keys schema has three restrictions: catalog, schema and table.
+        Dim Restrictions(2) As [Object]
         Restrictions(0) = Nothing
         Restrictions(1) = Nothing
-        Restrictions(2) = Nothing
-        Restrictions(3) = tableName
+        Restrictions(2) = tableName
 
         Dim Cnx As New ADODB.Connection
         Cnx.ConnectionString = cnxStr
@@ -225,7 +225,7 @@ Public Class PD_ADODB
                 Restrictions0(0) = Nothing
                 Restrictions0(1) = Nothing
                 Restrictions0(2) = Nothing
-                Restrictions0(3) = "SYSTEM"
+                Restrictions0(3) = "SYSTEM TABLE"
                 Restrictions = Restrictions0
             Case PD_ADODB.TableTypes.User
                 Dim Restrictions0(3) As [Object]
