@@ -165,7 +165,6 @@ Partial Class VP_Breakpoint
         '
         'Button_OK
         '
-        Me.Button_OK.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.Button_OK.Location = New System.Drawing.Point(198, 229)
         Me.Button_OK.Name = "Button_OK"
         Me.Button_OK.TabIndex = 14

@@ -7,6 +7,9 @@ Public Class VP_Breakpoint
 
         'This call is required by the Windows Form Designer.
         InitializeComponent()
+        ' Mono sizes the window before Text gives it a caption, which then takes the bottom rows of the
+        ' client area; setting the client size again makes room for both.
+        Me.ClientSize = Me.ClientSize
 
         'Add any initialization after the InitializeComponent() call
         initialize()
@@ -220,6 +223,8 @@ Public Class VP_Breakpoint
                 Me.m_cancelCloseForm = True
             End If
         End If
+        ' Set here, after the check: Mono closes the dialog as soon as its DialogResult is set.
+        Me.DialogResult = DialogResult.OK
     End Sub
 
     ''' <summary>

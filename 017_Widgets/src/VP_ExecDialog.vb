@@ -17,6 +17,9 @@ Public Class VP_ExecDialog
         MyBase.New()
         'Required for Windows Form Designer support
         InitializeComponent()
+        ' Mono sizes the window before Text gives it a caption, which then takes the bottom rows of the
+        ' client area; setting the client size again makes room for both.
+        Me.ClientSize = Me.ClientSize
 
         'Default properties
         m_result = Windows.Forms.DialogResult.Cancel

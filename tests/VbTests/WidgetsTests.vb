@@ -12,6 +12,7 @@ Public Class WidgetsTests
         Public Calls As New List(Of String)
         Public Overrides Function query(ByVal strArg As String, ByVal boolArg As Boolean) As Integer
             Calls.Add("query " & strArg & " " & boolArg.ToString())
+            If strArg = "Clock" Then Return 0
             Return If(boolArg, 3, 2)
         End Function
         Public Overrides Sub message(ByVal messageName As String)
@@ -133,6 +134,28 @@ Public Class WidgetsTests
             Dim hits, hitCompare, trigger As Integer
             dlg.getHitValues(hits, hitCompare, trigger)
             Assert.AreEqual(New Integer() {3, 0, 4, 9}, New Integer() {dlg.getBreakType(), hits, hitCompare, trigger})
+        End Using
+    End Sub
+
+    ' Clock has no data ports: OK warns and the dialog stays open, its button row whole; Cancel
+    ' still closes it.
+    <Test>
+    Public Sub BreakpointEditorRefusesAComponentWithoutPorts()
+        Using dlg As New VP_Breakpoint()
+            dlg.setUICallbackObjectHandler(New RecordingCallback())
+            dlg.addCompEntry("Clock")
+            dlg.addCompEntry("Sum")
+            dlg.setBreakType(2)
+            Dim refused As Boolean
+            Later(Sub()
+                      Find(Of ComboBox)(dlg, "ComboBox_CondCompName").SelectedItem = "Clock"
+                      Press("OK")
+                      Find(Of Button)(dlg, "Button_OK").PerformClick()
+                      refused = dlg.Visible AndAlso dlg.ClientRectangle.Contains(Find(Of Button)(dlg, "Button_Help").Bounds)
+                      Find(Of Button)(dlg, "Button_Cancel").PerformClick()
+                  End Sub)
+            Assert.AreEqual(DialogResult.Cancel, dlg.ShowDialog())
+            Assert.IsTrue(refused)
         End Using
     End Sub
 
@@ -309,13 +332,14 @@ Public Class WidgetsTests
             d.setConsoleWindowStatus(False)
             Dim shown As String = Nothing
             Later(Sub()
-                      shown = Find(Of TextBox)(d, "TextBox_ExecName").Text & "|" & Find(Of TextBox)(d, "TextBox_TargetPath").Text
+                      shown = Find(Of TextBox)(d, "TextBox_ExecName").Text & "|" & Find(Of TextBox)(d, "TextBox_TargetPath").Text &
+                          "|" & d.ClientRectangle.Contains(Find(Of Button)(d, "Button_Cancel").Bounds)
                       Find(Of TextBox)(d, "TextBox_ProjectName").Text = "Demo2"
                       Find(Of CheckBox)(d, "CheckBox_Console").Checked = True
                       Find(Of Button)(d, "Button_Build").PerformClick()
                   End Sub)
             d.ShowDialog()
-            Assert.AreEqual("run.exe|" & dir, shown)
+            Assert.AreEqual("run.exe|" & dir & "|True", shown)
             Assert.AreEqual(DialogResult.OK, d.getResult())
             Assert.AreEqual(dir & "\Demo2\run.exe", d.getTargetPath())
             Assert.IsTrue(d.getConsoleWindowStatus())
