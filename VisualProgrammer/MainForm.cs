@@ -16,6 +16,7 @@ namespace VisualProgrammer
     public class MainForm : Form
     {
         public readonly AppManager App = new AppManager();
+        public readonly OGLManager Ogl = new OGLManager();
         public readonly TextBox Console = new TextBox { Multiline = true, ReadOnly = true, ScrollBars = ScrollBars.Both, Dock = DockStyle.Bottom, Height = 120 };
         public readonly StatusBar StatusBar = new StatusBar { ShowPanels = true };
         public readonly Panel Canvas = new Panel { Dock = DockStyle.Fill, BackColor = Color.White };
@@ -69,6 +70,8 @@ namespace VisualProgrammer
             Palette.NodeMouseDoubleClick += (s, e) => AddComponent(e.Node);
             Palette.AfterSelect += (s, e) => ShowComponentHelp(e.Node);
             Canvas.Paint += (s, e) => App.drawProgram();
+            Canvas.Paint += (s, e) => Ogl.renderScene();
+            Canvas.Resize += (s, e) => Ogl.resize(Canvas.Width, Canvas.Height);
             Canvas.Resize += (s, e) => Canvas.Invalidate();
             Canvas.MouseDown += (s, e) => Forward(MouseEvent(e.Button, AppManager.UI_LMOUSE_DOWN), e);
             Canvas.MouseUp += (s, e) => Forward(MouseEvent(e.Button, AppManager.UI_LMOUSE_UP), e);
@@ -89,6 +92,8 @@ namespace VisualProgrammer
             App.setCompViewerIP(Handle(CompViewer));
             App.setBPListViewerIP(Handle(BreakpointList));
             App.initializeHelp();
+            Ogl.open(Canvas.Handle);
+            Ogl.resize(Canvas.Width, Canvas.Height);
             FillPalette();
             UpdateState();
         }
@@ -97,6 +102,7 @@ namespace VisualProgrammer
         {
             App.closeProgram(true);
             App.terminateHelp();
+            Ogl.close();
             App.closeAppLayer();
             foreach (GCHandle handle in m_handles) handle.Free();
             m_handles.Clear();

@@ -19,4 +19,32 @@ internal class VP_CmdStackEditor : VP_CmdStackEditorCallback
 		// given.
 		m_cmdStackViewer = null;
 	}
+
+	// Opens the command-stack viewer, created on first use, with this editor as its callback.
+	public void edit ()
+	{
+		Module.PD_setUserError(0);
+		if (m_cmdStackViewer is null || m_cmdStackViewer.IsDisposed)
+		{
+			m_cmdStackViewer = new VP_CmdStackViewer();
+			m_cmdStackViewer.setEditorObject(this);
+		}
+		m_cmdStackViewer.ShowDialog();
+	}
+
+	// The chosen command becomes the current one, and the program is drawn again with the editor's
+	// system, program, local system and device context.
+	public override unsafe void commandSelected (int index)
+	{
+		Module.PD_setUserError(0);
+		m_cmdStackViewer.setCurCmdIndex(index);
+		Module.VP_drawProgram(m_sys, m_prog, m_localSys, m_hDC, 1);
+	}
+
+	// The viewer leaves its list to the editor: purged commands leave it here.
+	public override void purgeStack ()
+	{
+		Module.PD_setUserError(0);
+		m_cmdStackViewer.deleteAllItems();
+	}
 }

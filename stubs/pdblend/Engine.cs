@@ -154,7 +154,6 @@ namespace pdblend
 		public static int VP_deleteAllBreakpoints() => 0;
 		public static int VP_getCurrentCompPreWait() => 0;
 		public static int VP_getCurrentCompPostWait() => 0;
-		public static void VP_editCmdStack() { }
 		public static void VP_editCurCompArgs() { }
 		public static void VP_compViewerUpdate() { }
 

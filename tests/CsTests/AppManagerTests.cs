@@ -4,7 +4,7 @@ using System.Windows.Forms;
 using AppWrapper;
 using NUnit.Framework;
 
-// AppManager and OGLManager through the binder and the engine's stand-in, as the program drives them.
+// AppManager through the binder and the engine's stand-in, as the program drives them.
 [TestFixture]
 public class AppManagerTests
 {
@@ -55,7 +55,6 @@ public class AppManagerTests
 		app.disableAllBreakpoints();
 		app.deleteAllBreakpoints();
 		Assert.AreEqual(0, app.getCurrentCompPreWait() + app.getCurrentCompPostWait());
-		app.editCmdStack();
 		app.editCurCompArgs();
 		app.compViewerUpdate();
 		app.hardTerminateProgram();
@@ -165,19 +164,5 @@ public class AppManagerTests
 		app.replaceAllDataPort("new", "old", false);
 		app.selectComponent("Comp1", true);
 		app.openDataPortEditor("Comp1", 0, true);
-	}
-
-	[Test]
-	public void J9_OpenGLCanvasKeepsItsWindow()
-	{
-		var ogl = new OGLManager();
-		IntPtr window = Handle(new Panel());
-		ogl.open(window);
-		Assert.AreEqual(window, ogl.getHWND());
-		ogl.resize(640, 480);
-		ogl.renderScene();
-		ogl.getDC();
-		ogl.close();
-		Assert.AreEqual(IntPtr.Zero, ogl.getHWND());
 	}
 }

@@ -1,6 +1,7 @@
 using System;
 using System.Drawing;
 using System.Linq;
+using System.Reflection;
 using System.Windows.Forms;
 using NUnit.Framework;
 using VisualProgrammer;
@@ -59,6 +60,18 @@ public class MainFormTests
 		form.Close();
 		form.App.writeToConsole("closed");
 		Assert.AreEqual("started", console.Text);
+	}
+
+	// The canvas's OpenGL window: opened on the canvas at load, sized with it, closed with the window.
+	[Test]
+	public void J9_CanvasOpensResizesAndClosesItsOpenGLWindow()
+	{
+		Assert.AreEqual(form.Canvas.Handle, form.Ogl.getHWND());
+		form.Width += 100;
+		Application.DoEvents();
+		Assert.AreEqual(form.Canvas.Width, Type.GetType("pdblend.AppWrapper, pdblend").GetField("width", BindingFlags.Static | BindingFlags.NonPublic).GetValue(null));
+		form.Close();
+		Assert.AreEqual(IntPtr.Zero, form.Ogl.getHWND());
 	}
 
 	[Test]
