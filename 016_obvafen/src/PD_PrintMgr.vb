@@ -159,6 +159,7 @@ Public Class PD_PrintMgr
 
         m_printDoc = New PrintDocument
         If Not IsNothing(m_printDoc) Then
+            AddHandler m_printDoc.PrintPage, AddressOf PD_WinPrint.printPageInHundredths
             AddHandler m_printDoc.PrintPage, AddressOf printTextFileHandler
         End If
 

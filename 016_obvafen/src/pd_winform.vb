@@ -192,6 +192,7 @@ Partial Public Class PD_WinForm
         m_dragDropInvokePending = False
         'Init printing
         Me.PrintDocument1.DocumentName = Nothing
+        AddHandler PrintDocument1.PrintPage, AddressOf PD_WinPrint.printPageInHundredths
         m_memoryImage = Nothing
         ' No command is pending at start: the command is undefined, there are no descriptors and
         ' the widget count is zero.

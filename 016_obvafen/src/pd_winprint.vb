@@ -3103,6 +3103,18 @@ Public Class PD_WinPrint
     End Sub
 
     ''' <summary>
+    ''' Mono's printer pages (libgdiplus on a PostScript surface) place shapes and clips in hundredths
+    ''' of an inch but text in points. As a document's first PrintPage handler, this puts all in points
+    ''' scaled to the hundredths that the page bounds and .NET use, so a page keeps its layout; text then
+    ''' prints at 72 % of its size. Previews draw on bitmaps in hundredths already.
+    ''' </summary>
+    Public Shared Sub printPageInHundredths(ByVal sender As Object, ByVal ppeArgs As System.Drawing.Printing.PrintPageEventArgs)
+        If IsNothing(Type.GetType("Mono.Runtime")) Or CType(sender, System.Drawing.Printing.PrintDocument).PrintController.IsPreview Then Return
+        ppeArgs.Graphics.PageUnit = GraphicsUnit.Point
+        ppeArgs.Graphics.Transform = New System.Drawing.Drawing2D.Matrix(0.72F, 0, 0, 0.72F, 0, 0)
+    End Sub
+
+    ''' <summary>
     ''' Prints widget and its descendants. With widget Nothing, it paints the form's client
     ''' background and tiles its BackgroundImage, then starts from the form itself. A parent is
     ''' drawn before its children so they paint over it, which also puts a TabControl's strip before
