@@ -14,7 +14,7 @@ using Mono.Cecil.Cil;
 
 static class Binder
 {
-	static readonly string[] missingLibs = { "pdblend.dll", "obvafen.dll", "mingw/pd.NetLayer" };
+	static readonly string[] missingLibs = { "pdblend.dll", "obvafen.dll", "mingw/pd.NetLayer", "gdi32.dll" };
 
 	static void Main(string[] args)
 	{

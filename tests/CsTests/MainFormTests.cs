@@ -129,4 +129,18 @@ public class MainFormTests
 		Assert.AreEqual(Color.Red, Field<ListView>(dialog, "_ListView").Items[0].ForeColor);
 		Assert.AreEqual(-1, dialog.getSelectionIndex());
 	}
+
+	// File > Print with the print dialog's OK: the job goes to the default printer, cups-pdf (.ci/run), which
+	// writes it to ~/PDF.
+	[Test]
+	public void J4_FilePrintPrintsAPage()
+	{
+		string dir = System.IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF");
+		Func<int> count = () => System.IO.Directory.Exists(dir) ? System.IO.Directory.GetFiles(dir, "*.pdf").Length : 0;
+		int before = count();
+		OnDialog(dialog => dialog.AcceptButton.PerformClick());
+		form.Menu.MenuItems[0].MenuItems.Cast<MenuItem>().First(item => item.Text == "&Print...").PerformClick();
+		for (int i = 0; i < 150 && count() == before; i++) System.Threading.Thread.Sleep(200);
+		Assert.Greater(count(), before);
+	}
 }

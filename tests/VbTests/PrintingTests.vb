@@ -82,4 +82,56 @@ Public Class PrintingTests
         Next
         Assert.That(red, Iz.GreaterThan(10))
     End Sub
+
+    <Test>
+    Public Sub J20_ScreenShotSavesTheForm()
+        Dim origin As Point = form.PointToScreen(Point.Empty)
+        form.screenShot(origin.X, origin.Y, 200, 150)
+        Dim file As String = Path.Combine(Path.GetTempPath(), "form.png")
+        Assert.IsTrue(form.saveScreenShot(file, True))
+        Assert.IsFalse(form.saveScreenShot(file, False))
+        Dim label As Control = form.Controls("Label1")
+        Assert.That(New Bitmap(file).GetPixel(label.Left + 90, label.Top + 10).ToArgb(), Iz.EqualTo(label.BackColor.ToArgb()))
+    End Sub
+
+    ' The preview dialog's document, as it stands while the preview is open, renders the form's page.
+    <Test>
+    Public Sub J20_PreviewRendersTheForm()
+        Dim page As Bitmap = Nothing
+        Dim t As New Timer With {.Interval = 300}
+        AddHandler t.Tick, Sub()
+                               Dim preview As PrintPreviewDialog = Application.OpenForms.OfType(Of PrintPreviewDialog)().FirstOrDefault()
+                               If preview Is Nothing Then Return
+                               t.Stop()
+                               Dim controller As New Printing.PreviewPrintController()
+                               preview.Document.PrintController = controller
+                               preview.Document.Print()
+                               page = controller.GetPreviewPageInfo()(0).Image
+                               preview.Close()
+                           End Sub
+        t.Start()
+        form.printPreviewForm(False)
+        t.Dispose()
+        Dim label As Control = form.Controls("Label1")
+        Assert.That(page.GetPixel(label.Left + 90, label.Top + 10).ToArgb(), Iz.EqualTo(label.BackColor.ToArgb()))
+    End Sub
+
+    ' Page setup as a user does it: Landscape, then OK; the form's next print is a landscape page.
+    <Test>
+    Public Sub J20_PageSetupTurnsThePrintedPage()
+        Dim t As New Timer With {.Interval = 300}
+        AddHandler t.Tick, Sub()
+                               Dim setup As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f IsNot form)
+                               If setup Is Nothing Then Return
+                               t.Stop()
+                               Dim landscape As Control() = setup.Controls.Find("radio_landscape", True)
+                               CType(landscape(0), RadioButton).Checked = True
+                               setup.AcceptButton.PerformClick()
+                           End Sub
+        t.Start()
+        form.printPageSetup()
+        t.Dispose()
+        Dim pdf As String = PrintToPdf(Sub() form.printForm(False))
+        Assert.That(Run("pdfinfo", """" & pdf & """"), Does.Contain("841 x 594"))
+    End Sub
 End Class
