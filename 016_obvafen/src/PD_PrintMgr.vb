@@ -596,6 +596,8 @@ Public Class PD_PrintMgr
         printPreviewDialog.WindowState = FormWindowState.Normal
 
         printPreviewDialog.ShowDialog()
+        ' Mono's preview leaves its own controller on the document: a later Print would only preview.
+        m_printDoc.PrintController = New StandardPrintController()
 
     End Sub
 
@@ -674,6 +676,7 @@ Public Class PD_PrintMgr
         printPreviewDialog.WindowState = FormWindowState.Normal
 
         printPreviewDialog.ShowDialog()
+        m_printDoc.PrintController = New StandardPrintController()
 
     End Sub
 

@@ -225,6 +225,14 @@ Partial Public Class PD_WinForm
 
     End Sub 'printPreviewForm
 
+    ''' <summary>
+    ''' Mono's preview leaves its own controller on the document, so a later Print would only preview
+    ''' again: a closed preview gives the document a printing controller back.
+    ''' </summary>
+    Private Sub PrintPreviewDialog1_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles PrintPreviewDialog1.FormClosed
+        PrintDocument1.PrintController = New StandardPrintController()
+    End Sub
+
     Public Sub printForm(ByVal showDialog As Boolean)
         Dim dialog As New PrintDialog()
 

@@ -55,32 +55,19 @@ Public Class PrintingTests
     End Function
 
     <Test>
-    Public Sub J20_PrintFormPrintsItsWidgets()
-        Dim pdf As String = PrintToPdf(Sub() form.printForm(False))
-        Dim text As String = Run("pdftotext", """" & pdf & """ -")
-        Assert.That(text, Does.Contain("Button1").And.Contain("Label1").And.Contain("CheckBox1"))
-    End Sub
-
-    <Test>
     Public Sub J20_PrintTextWithPageNumbersFontAndColour()
         Dim mgr As New PD_PrintMgr()
         mgr.setFont("DejaVu Serif", 20, True, False, False, False)
         mgr.setColor("Red")
         mgr.setPrintPageNumbers(True, "Top", "Right", True, 7)
+        Preview(Sub() mgr.printPreviewText("Hello"))
         Dim pdf As String = PrintToPdf(Sub() mgr.printText("Hello" & vbCrLf & "second line", False, False, False, False))
         Dim text As String = Run("pdftotext", """" & pdf & """ -")
         Assert.That(text, Does.Contain("Hello").And.Contain("second line").And.Contain("7"))
         Assert.That(Run("pdffonts", """" & pdf & """"), Does.Contain("DejaVuSerif-Bold"))
         Dim png As String = Path.Combine(Path.GetTempPath(), "printed")
         Run("pdftoppm", "-r 20 -png -singlefile """ & pdf & """ " & png)
-        Dim page As New Bitmap(png & ".png")
-        Dim red As Integer = 0
-        For y As Integer = 0 To page.Height - 1
-            For x As Integer = 0 To page.Width - 1
-                If page.GetPixel(x, y).R > 200 And page.GetPixel(x, y).G < 100 Then red += 1
-            Next
-        Next
-        Assert.That(red, Iz.GreaterThan(10))
+        Assert.That(CountPixels(New Bitmap(png & ".png"), Function(c) c.R > 200 And c.G < 100), Iz.GreaterThan(10))
     End Sub
 
     <Test>
@@ -94,43 +81,58 @@ Public Class PrintingTests
         Assert.That(New Bitmap(file).GetPixel(label.Left + 90, label.Top + 10).ToArgb(), Iz.EqualTo(label.BackColor.ToArgb()))
     End Sub
 
-    ' The preview dialog's document, as it stands while the preview is open, renders the form's page.
+    ' Runs show, which opens a modal dialog of type T, and acts on the dialog once it is open.
+    Private Sub WithDialog(Of T As Form)(ByVal show As Action, ByVal act As Action(Of T))
+        Dim timer As New Timer With {.Interval = 300}
+        AddHandler timer.Tick, Sub()
+                                   Dim dialog As T = Application.OpenForms.OfType(Of T)().LastOrDefault(Function(f) f IsNot form)
+                                   If dialog Is Nothing Then Return
+                                   timer.Stop()
+                                   act(dialog)
+                               End Sub
+        timer.Start()
+        show()
+        timer.Dispose()
+    End Sub
+
+    ' What a preview dialog that show opens shows at 100 %.
+    Private Function Preview(ByVal show As Action) As Bitmap
+        Dim shown As Bitmap = Nothing
+        WithDialog(Of PrintPreviewDialog)(show, Sub(dialog)
+                                                    dialog.PrintPreviewControl.Zoom = 1
+                                                    shown = New Bitmap(dialog.PrintPreviewControl.Width, dialog.PrintPreviewControl.Height)
+                                                    dialog.PrintPreviewControl.DrawToBitmap(shown, New Rectangle(Point.Empty, shown.Size))
+                                                    dialog.Close()
+                                                End Sub)
+        Return shown
+    End Function
+
+    Private Shared Function CountPixels(ByVal image As Bitmap, ByVal matches As Func(Of Color, Boolean)) As Integer
+        Dim count As Integer = 0
+        For y As Integer = 0 To image.Height - 1
+            For x As Integer = 0 To image.Width - 1
+                If matches(image.GetPixel(x, y)) Then count += 1
+            Next
+        Next
+        Return count
+    End Function
+
+    ' The preview shows the form's page, and the form then prints with its widgets.
     <Test>
-    Public Sub J20_PreviewRendersTheForm()
-        Dim page As Bitmap = Nothing
-        Dim t As New Timer With {.Interval = 300}
-        AddHandler t.Tick, Sub()
-                               Dim preview As PrintPreviewDialog = Application.OpenForms.OfType(Of PrintPreviewDialog)().FirstOrDefault()
-                               If preview Is Nothing Then Return
-                               t.Stop()
-                               Dim controller As New Printing.PreviewPrintController()
-                               preview.Document.PrintController = controller
-                               preview.Document.Print()
-                               page = controller.GetPreviewPageInfo()(0).Image
-                               preview.Close()
-                           End Sub
-        t.Start()
-        form.printPreviewForm(False)
-        t.Dispose()
-        Dim label As Control = form.Controls("Label1")
-        Assert.That(page.GetPixel(label.Left + 90, label.Top + 10).ToArgb(), Iz.EqualTo(label.BackColor.ToArgb()))
+    Public Sub J20_PreviewAndPrintShowTheForm()
+        Dim shown As Bitmap = Preview(Sub() form.printPreviewForm(False))
+        Assert.That(CountPixels(shown, Function(c) c.ToArgb() = SystemColors.Control.ToArgb()), Iz.GreaterThan(1000))
+        Dim text As String = Run("pdftotext", """" & PrintToPdf(Sub() form.printForm(False)) & """ -")
+        Assert.That(text, Does.Contain("Button1").And.Contain("Label1").And.Contain("CheckBox1"))
     End Sub
 
     ' Page setup as a user does it: Landscape, then OK; the form's next print is a landscape page.
     <Test>
     Public Sub J20_PageSetupTurnsThePrintedPage()
-        Dim t As New Timer With {.Interval = 300}
-        AddHandler t.Tick, Sub()
-                               Dim setup As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f IsNot form)
-                               If setup Is Nothing Then Return
-                               t.Stop()
-                               Dim landscape As Control() = setup.Controls.Find("radio_landscape", True)
-                               CType(landscape(0), RadioButton).Checked = True
-                               setup.AcceptButton.PerformClick()
-                           End Sub
-        t.Start()
-        form.printPageSetup()
-        t.Dispose()
+        WithDialog(Of Form)(Sub() form.printPageSetup(), Sub(setup)
+                                                             CType(setup.Controls.Find("radio_landscape", True)(0), RadioButton).Checked = True
+                                                             setup.AcceptButton.PerformClick()
+                                                         End Sub)
         Dim pdf As String = PrintToPdf(Sub() form.printForm(False))
         Assert.That(Run("pdfinfo", """" & pdf & """"), Does.Contain("841 x 594"))
     End Sub
