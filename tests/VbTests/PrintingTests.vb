@@ -60,7 +60,9 @@ Public Class PrintingTests
         mgr.setFont("DejaVu Serif", 20, True, False, False, False)
         mgr.setColor("Red")
         mgr.setPrintPageNumbers(True, "Top", "Right", True, 7)
-        Preview(Sub() mgr.printPreviewText("Hello"))
+        Dim file As String = Path.Combine(Path.GetTempPath(), "print.txt")
+        IO.File.WriteAllText(file, "Hello")
+        Assert.That(CountPixels(Preview(Sub() mgr.printPreviewFile(file)), Function(c) c.R > 200 And c.G < 100), Iz.GreaterThan(10))
         Dim pdf As String = PrintToPdf(Sub() mgr.printText("Hello" & vbCrLf & "second line", False, False, False, False))
         Dim text As String = Run("pdftotext", """" & pdf & """ -")
         Assert.That(text, Does.Contain("Hello").And.Contain("second line").And.Contain("7"))
@@ -126,14 +128,15 @@ Public Class PrintingTests
         Assert.That(text, Does.Contain("Button1").And.Contain("Label1").And.Contain("CheckBox1"))
     End Sub
 
-    ' Page setup as a user does it: Landscape, then OK; the form's next print is a landscape page.
+    ' Page setup as a user does it: Landscape, then OK; the form's next print, through the print dialog, is a
+    ' landscape page.
     <Test>
     Public Sub J20_PageSetupTurnsThePrintedPage()
         WithDialog(Of Form)(Sub() form.printPageSetup(), Sub(setup)
                                                              CType(setup.Controls.Find("radio_landscape", True)(0), RadioButton).Checked = True
                                                              setup.AcceptButton.PerformClick()
                                                          End Sub)
-        Dim pdf As String = PrintToPdf(Sub() form.printForm(False))
+        Dim pdf As String = PrintToPdf(Sub() WithDialog(Of Form)(Sub() form.printForm(True), Sub(dialog) dialog.AcceptButton.PerformClick()))
         Assert.That(Run("pdfinfo", """" & pdf & """"), Does.Contain("841 x 594"))
     End Sub
 End Class
