@@ -141,6 +141,6 @@ public class MainFormTests
 		OnDialog(dialog => dialog.AcceptButton.PerformClick());
 		form.Menu.MenuItems[0].MenuItems.Cast<MenuItem>().First(item => item.Text == "&Print...").PerformClick();
 		for (int i = 0; i < 150 && count() == before; i++) System.Threading.Thread.Sleep(200);
-		Assert.Greater(count(), before);
+		Assert.Greater(count(), before, "no PDF from the job: cups with its cups-pdf default printer (.ci/run)?");
 	}
 }
