@@ -31,6 +31,7 @@ Partial Public Class PD_WinForm
         RemoveHandler Me.KeyUp, New System.Windows.Forms.KeyEventHandler(AddressOf keyButtonUp)
         RemoveHandler Me.LocationChanged, New System.EventHandler(AddressOf formMoved)
         RemoveHandler Me.SizeChanged, New System.EventHandler(AddressOf formResized)
+        RemoveHandler Me.Closed, New System.EventHandler(AddressOf formClosed)
         RemoveHandler Me.DragEnter, New System.Windows.Forms.DragEventHandler(AddressOf drag_Enter)
         RemoveHandler Me.DragOver, New System.Windows.Forms.DragEventHandler(AddressOf drag_Over)
         RemoveHandler Me.DragLeave, New System.EventHandler(AddressOf drag_Leave)
@@ -450,7 +451,7 @@ Partial Public Class PD_WinForm
         ' Option Strict Off lets sender be late-bound. It must expose a Location property, or this
         ' line fails at run time. The reported position is the sender's Location, which is in its
         ' parent's coordinates, not a point inside the sender.
-        Dim evArg As New System.Windows.Forms.MouseEventArgs(MouseButtons.XButton1, numClicks, CInt(sender.Location.X), CInt(sender.Location.Y), 0)
+        Dim evArg As New System.Windows.Forms.MouseEventArgs(MouseButtons.Left, numClicks, CInt(sender.Location.X), CInt(sender.Location.Y), 0)
 
         ' Down is sent before up, as in a real click. Both handlers receive the same arguments.
         mouseButtonDown(sender, evArg)

@@ -534,7 +534,7 @@ Partial Public Class PD_WinForm
             'this looks weird, but so is VB.net
             'for the simple Char, the press event returns a Char
             'while the key event returns an Int.  No conv prob here.
-            If IsNothing(m_pressedChar) Then
+            If m_pressedChar = Nothing Then
                 key = e.KeyValue
 
             Else

@@ -128,6 +128,7 @@ Partial Public Class PD_WinForm
         Dim the_check As New CheckBox
         the_check.Name = name
         addWidgetEventHandlers(the_check)
+        AddHandler the_check.CheckedChanged, AddressOf widgetCheckedChanged
 
         containerWidget.Controls.Add(the_check)
         the_check.BringToFront()

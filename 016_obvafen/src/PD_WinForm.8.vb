@@ -35,8 +35,8 @@ Partial Public Class PD_WinForm
         If (eventTypeName = "CheckedChangedEvent") Then Return 18
         If (eventTypeName = "LinkClickedEvent") Then Return 19
         If (eventTypeName = "ContextMenuEvent") Then Return 20
-        If (eventTypeName = "FormCloseRequest") Then Return 21
-        If (eventTypeName = "FormClosed") Then Return 22
+        If (eventTypeName = "FormCloseRequestEvent") Then Return 21
+        If (eventTypeName = "FormClosedEvent") Then Return 22
         If (eventTypeName = "TimerEvent") Then Return 23
         If (eventTypeName = "CustomEvent") Then Return 24
         Return (-1)
