@@ -438,10 +438,11 @@ Partial Public Class PD_CompPropEditor
 
         ' fill it up
         Dim i As Integer
+        Dim formName As String
         If m_numWinForms > 0 Then
             For i = 0 To m_numWinForms - 1
-                m_winForms(i).getFormName(Me.Name)
-                dlg.addListBoxString(Me.Name)
+                m_winForms(i).getFormName(formName)
+                dlg.addListBoxString(formName)
             Next i
         End If
         Dim result As System.Windows.Forms.DialogResult = dlg.ShowDialog()

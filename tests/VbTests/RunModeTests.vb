@@ -1,4 +1,5 @@
 Imports System.IO
+Imports System.Linq
 Imports System.Reflection
 Imports obvafen
 
@@ -22,6 +23,36 @@ Public Class RunModeTests
 
     Private Shared Sub Raise(ByVal c As Control, ByVal name As String, ByVal e As EventArgs)
         GetType(Control).GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, New Type() {e.GetType()}, Nothing).Invoke(c, New Object() {e})
+    End Sub
+
+    Private Shared Function Find(Of T As Control)(ByVal parent As Control, ByVal name As String) As T
+        Return CType(parent.Controls.Find(name, True)(0), T)
+    End Function
+
+    Private Shared Function Top() As Form
+        Return Application.OpenForms(Application.OpenForms.Count - 1)
+    End Function
+
+    Private Shared ReadOnly Pending As New List(Of Timer)
+
+    ' Runs the action from the message loop of the modal window that opens next.
+    Private Shared Sub Later(ByVal action As Action)
+        Dim t As New Timer()
+        t.Interval = 50
+        AddHandler t.Tick, Sub()
+                               t.Stop()
+                               action()
+                           End Sub
+        Pending.Add(t)
+        t.Start()
+    End Sub
+
+    <TearDown>
+    Public Sub StopPending()
+        For Each t As Timer In Pending
+            t.Dispose()
+        Next
+        Pending.Clear()
     End Sub
 
     <Test>
@@ -100,6 +131,146 @@ Public Class RunModeTests
             Assert.AreEqual(Path.Combine(dir, "a.txt"), web.LocationURL)
         End Using
         Directory.Delete(dir, True)
+    End Sub
+
+    ' The property editor as 011's function component opens it: a text row edited in PD_EditBox, a
+    ' choice row, a row browsing the program's forms (PD_CompEditorListBox) and one browsing their
+    ' widgets (PD_WidgetListBox).
+    <Test>
+    Public Sub PropertyEditorHandsBackWhatWasEnteredInItsRowsAndBrowsers()
+        Using ed As PD_CompPropEditor = Activator.CreateInstance(Reflection.Assembly.Load("011_part").GetType("PD_CompFuncPropEditor"), True),
+              form As New PD_WinForm()
+            form.setFormName("Main")
+            form.addWidget("", "Button", "OkButton")
+            ed.setNumRows(4)
+            ed.setDesc(0, "File")
+            ed.setPropValue(0, "a.txt")
+            ed.addComboValue(1, "Red")
+            ed.addComboValue(1, "Blue")
+            ed.setPropValue(1, "Blue")
+            ed.setBrowserListType(2, 4, False)
+            ed.setBrowserListType(3, 6, False)
+            ed.addWinForm(form)
+            ed.setPropValue(9, "ignored")
+            Dim panel As Control = Find(Of Panel)(ed, "Panel")
+            Dim values() As TextBox = panel.Controls.OfType(Of TextBox)().Where(Function(t) Not t.ReadOnly).ToArray()
+            Dim browsers() As Button = panel.Controls.OfType(Of Button)().ToArray()
+            Dim shown As String = Nothing
+            Later(Sub()
+                      shown = ed.getPropValue(0) & "|" & ed.getPropValue(1)
+                      Later(Sub()
+                                Find(Of TextBox)(Top(), "TextBox").Text = "b.txt"
+                                Find(Of Button)(Top(), "OK").PerformClick()
+                            End Sub)
+                      Raise(values(0), "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 2, 5, 5, 0))
+                      panel.Controls.OfType(Of ComboBox)()(1).SelectedItem = "Red"
+                      Later(Sub() Find(Of Button)(Top(), "OK").PerformClick())
+                      browsers(2).PerformClick()
+                      Dim unpicked As String = ed.getPropValue(2)
+                      Later(Sub()
+                                Find(Of ListBox)(Top(), "ListBox").SelectedIndex = 0
+                                Find(Of Button)(Top(), "OK").PerformClick()
+                            End Sub)
+                      browsers(2).PerformClick()
+                      Later(Sub()
+                                Find(Of ListView)(Top(), "ListView").Items(0).Selected = True
+                                Find(Of Button)(Top(), "OK").PerformClick()
+                            End Sub)
+                      browsers(3).PerformClick()
+                      shown &= "|" & unpicked
+                      Find(Of Button)(ed, "OK").PerformClick()
+                  End Sub)
+            Assert.IsTrue(ed.showWidget())
+            Assert.AreEqual("a.txt|Blue|", shown)
+            Assert.AreEqual(New String() {"b.txt", "Red", "Main", "OkButton", ""},
+                            New String() {ed.getPropValue(0), ed.getPropValue(1), ed.getPropValue(2), ed.getPropValue(3), ed.getPropValue(9)})
+            Assert.AreEqual("PD_CompPropEditor", ed.Name)
+        End Using
+    End Sub
+
+    <Test>
+    Public Sub BrushEditorHandsBackTheBrushAndKeepsTheGradientWide()
+        Using ed As New PD_CompGraphicBrushEditor()
+            ed.setNameAndDesc("Fill", "background")
+            ed.addServiceNameToList("Paint")
+            ed.setServiceName("Paint")
+            ed.setGradientParameters(0, 0, 10, 10, "Black", "White", "Vertical")
+            ed.setBrush(New Drawing2D.LinearGradientBrush(New Rectangle(0, 0, 10, 10), Color.Black, Color.White, 90), PD_CompGraphicBrushEditor.BRUSH_TYPE.GRADIENT)
+            Later(Sub()
+                      Dim width As TextBox = Find(Of TextBox)(ed, "TextBox_GradientWidth")
+                      width.Text = "-5"
+                      Raise(width, "OnLeave", EventArgs.Empty)
+                      Find(Of RadioButton)(ed, "RadioButton_Hatch").Checked = True
+                      ed.setHatchParameters("Cross", "Red")
+                      Find(Of TextBox)(ed, "TextBox_Name").Text = "Fill2"
+                      Find(Of Button)(ed, "OK").PerformClick()
+                  End Sub)
+            ed.ShowDialog()
+            Dim name, desc, service, style, hatchColor As String
+            Dim x, y, w, h As Double
+            Dim minColor, maxColor, mode As String
+            ed.getNameAndDesc(name, desc)
+            ed.getServiceName(service)
+            ed.getHatchParameters(style, hatchColor)
+            ed.getGradientParameters(x, y, w, h, minColor, maxColor, mode)
+            Assert.IsTrue(ed.okClicked())
+            Assert.AreEqual(PD_CompGraphicBrushEditor.BRUSH_TYPE.HATCH, ed.getBrushType())
+            Assert.AreEqual("Fill2 background Paint Cross Red 1 Vertical", String.Join(" ", name, desc, service, style, hatchColor, w, mode))
+        End Using
+    End Sub
+
+    <Test>
+    Public Sub ImageListEditorReordersImagesAndClampsTheirSize()
+        Dim red As New Bitmap(8, 8), blue As New Bitmap(8, 8)
+        Using ed As New PD_CompImageListEditor()
+            ed.setImageList(New Image() {red, blue}, 2, "Icons", "toolbar", 16, 16)
+            Later(Sub()
+                      Dim size As TextBox = Find(Of TextBox)(ed, "TextBox_ImageSizeX")
+                      size.Text = "300"
+                      Raise(size, "OnLeave", EventArgs.Empty)
+                      Dim tree As TreeView = Find(Of TreeView)(ed, "TreeView_ImageCollection")
+                      tree.SelectedNode = tree.Nodes(1)
+                      Find(Of Button)(ed, "Button_ImageCollection_MoveLeft").PerformClick()
+                      Find(Of Button)(ed, "OK").PerformClick()
+                  End Sub)
+            ed.ShowDialog()
+            Dim images() As Image = Nothing
+            Dim count, sizeX, sizeY As Integer
+            Dim name, desc As String
+            ed.getImageList(images, count, name, desc, sizeX, sizeY)
+            Assert.IsTrue(ed.okClicked())
+            Assert.AreEqual(New Object() {2, blue, red, "Icons", "toolbar", 256, 16}, New Object() {count, images(0), images(1), name, desc, sizeX, sizeY})
+        End Using
+    End Sub
+
+    <Test>
+    Public Sub DateSelectorAndImageViewerHandBackThePick()
+        Using d As New PD_DateSelector()
+            Later(Sub() d.Close())
+            d.ShowDialog()
+            Assert.IsNull(d.getSelectedDate())
+            Later(Sub()
+                      Dim cal As MonthCalendar = Find(Of MonthCalendar)(d, "MonthCalendar")
+                      cal.SetDate(New Date(2024, 3, 5))
+                      GetType(MonthCalendar).GetMethod("OnDateSelected", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(cal, New Object() {New DateRangeEventArgs(cal.SelectionStart, cal.SelectionEnd)})
+                  End Sub)
+            d.ShowDialog()
+            Assert.AreEqual(New Date(2024, 3, 5).ToLongDateString(), d.getSelectedDate())
+        End Using
+        Using v As New PD_ImageViewer()
+            v.setTitle("Images")
+            v.addItem(Nothing, "none")
+            v.addItem(New Bitmap(4, 4), "a")
+            v.addItem(New Bitmap(4, 4), "b")
+            Later(Sub()
+                      Dim tree As TreeView = Find(Of TreeView)(v, "TreeView1")
+                      tree.SelectedNode = tree.Nodes(1)
+                      Raise(tree, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 2, 0, 0, 0))
+                  End Sub)
+            v.ShowDialog()
+            Assert.AreEqual(1, v.getSelectedIndex())
+            Assert.AreEqual(2, Find(Of TreeView)(v, "TreeView1").Nodes.Count)
+        End Using
     End Sub
 
 End Class
