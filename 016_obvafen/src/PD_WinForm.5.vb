@@ -535,7 +535,7 @@ Partial Public Class PD_WinForm
             'for the simple Char, the press event returns a Char
             'while the key event returns an Int.  No conv prob here.
             If m_pressedChar = Nothing Then
-                key = e.KeyValue
+                key = e.KeyCode
 
             Else
                 ' AscW gives the UTF-16 code of the character.

@@ -16,12 +16,12 @@ Partial Public Class PD_WinForm
         If Not m_editMode Then
             Dim key_code As Integer
             ' Comparing a Char with Nothing tests for the default character, code 0. A stored
-            ' character of code 0 therefore counts as none, and the raw KeyValue is sent instead.
+            ' character of code 0 therefore counts as none, and the key code is sent instead.
             If m_pressedChar = Nothing Then
-                key_code = e.KeyValue
+                key_code = e.KeyCode
             Else
                 ' A stored character takes priority over the key value. It is cleared at once, so
-                ' it is reported for one release only, and later releases fall back to KeyValue.
+                ' it is reported for one release only, and later releases fall back to the key code.
                 key_code = AscW(m_pressedChar)
                 m_pressedChar = Nothing
             End If
