@@ -747,6 +747,8 @@ Public Class PD_ListBoxMgr
       If cmp.HorizontalScrollbar = False Then Me.removeProperty("HorizontalScrollbar") Else Me.setProperty("HorizontalScrollbar", "TRUE")
       If cmp.IntegralHeight = True Then Me.removeProperty("IntegralHeight") Else Me.setProperty("IntegralHeight", "FALSE")
       If cmp.ItemHeight = DEF_ITEM_HEIGHT Then Me.removeProperty("ItemHeight") Else Me.setProperty("ItemHeight", cmp.ItemHeight)
+      If cmp.BorderStyle = BorderStyle.Fixed3D Then Me.removeProperty("BorderStyle") Else Me.setProperty("BorderStyle", PD_WinTypeMgr.getBorderStyleName(cmp.BorderStyle))
+      If cmp.ColumnWidth = 0 Then Me.removeProperty("ColumnWidth") Else Me.setProperty("ColumnWidth", cmp.ColumnWidth)
 
       ' Items are joined with vbNewLine, so items "a", "b", "c" become "a" & vbNewLine & "b" &
       ' vbNewLine & "c". With no items the string stays Nothing and the Items entry is removed.
@@ -799,6 +801,11 @@ Public Class PD_ListBoxMgr
       cmp.ItemHeight = CInt(DEF_ITEM_HEIGHT)
     End If
 
+    i = Me.findPropertyIndex("BorderStyle")
+    If i >= 0 Then cmp.BorderStyle = PD_WinTypeMgr.getBorderStyleFromName(Me.m_propList(i).value) Else cmp.BorderStyle = BorderStyle.Fixed3D
+    i = Me.findPropertyIndex("ColumnWidth")
+    If i >= 0 Then cmp.ColumnWidth = PD_WinTypeMgr.strToInt(Me.m_propList(i).value) Else cmp.ColumnWidth = 0
+
     i = Me.findPropertyIndex("Items")
     If i >= 0 Then
       PD_WinFormTools.getCollection(Me.m_propList(i).value, values)
@@ -836,6 +843,8 @@ Public Class PD_ListBoxMgr
     If cmp.HorizontalScrollbar = False Then Me.removeProperty("HorizontalScrollbar") Else Me.setProperty("HorizontalScrollbar", "TRUE")
     If cmp.IntegralHeight = True Then Me.removeProperty("IntegralHeight") Else Me.setProperty("IntegralHeight", "FALSE")
     If cmp.ItemHeight = DEF_ITEM_HEIGHT Then Me.removeProperty("ItemHeight") Else Me.setProperty("ItemHeight", cmp.ItemHeight)
+    If cmp.BorderStyle = BorderStyle.Fixed3D Then Me.removeProperty("BorderStyle") Else Me.setProperty("BorderStyle", PD_WinTypeMgr.getBorderStyleName(cmp.BorderStyle))
+    If cmp.ColumnWidth = 0 Then Me.removeProperty("ColumnWidth") Else Me.setProperty("ColumnWidth", cmp.ColumnWidth)
 
     ucmpItems = Nothing
     If cmp.Items.Count > 0 Then
@@ -865,6 +874,14 @@ Public Class PD_ListBoxMgr
     If IsNothing(cmp) Then Return False
     If StrComp(name, "HorizontalExtent") = 0 Then
       value = CStr(cmp.HorizontalExtent) : Return True
+    End If
+
+    If StrComp(name, "BorderStyle") = 0 Then
+      value = PD_WinTypeMgr.getBorderStyleName(cmp.BorderStyle) : Return True
+    End If
+
+    If StrComp(name, "ColumnWidth") = 0 Then
+      value = CStr(cmp.ColumnWidth) : Return True
     End If
 
     If StrComp(name, "HorizontalScrollbar") = 0 Then
@@ -935,6 +952,12 @@ Public Class PD_ListBoxMgr
       End If
       If StrComp(name, "HorizontalExtent") = 0 Then
         cmp.HorizontalExtent = PD_WinTypeMgr.strToInt(value) : Return True : End If
+
+      If StrComp(name, "BorderStyle") = 0 Then
+        cmp.BorderStyle = PD_WinTypeMgr.getBorderStyleFromName(value) : Return True : End If
+
+      If StrComp(name, "ColumnWidth") = 0 Then
+        cmp.ColumnWidth = PD_WinTypeMgr.strToInt(value) : Return True : End If
 
       If StrComp(name, "HorizontalScrollbar") = 0 Then
         cmp.HorizontalScrollbar = PD_WinTypeMgr.getBoolFromName(value) : Return True : End If

@@ -452,7 +452,7 @@ Public Class PD_WidgetMgr
         If propName = "ToolTip" Then Return ""                  'no default tooltip
         If propName = "Visible" Then Return "TRUE"
 
-        Return ""                           'not a property with default value
+        Return Nothing                      'not a property with default value
     End Function
     ''' <summary>
     ''' Nothing means there is no entry, which is how a property at its default is stored.

@@ -75,6 +75,12 @@ namespace AxSHDocVw
             m_client.DownloadStringAsync(new Uri(LocationURL, UriKind.RelativeOrAbsolute));
         }
 
+        // AxHost's default size, which the ActiveX wrapper has until it is sized.
+        protected override Size DefaultSize
+        {
+            get { return new Size(75, 23); }
+        }
+
         protected override void OnPaint(PaintEventArgs e)
         {
             base.OnPaint(e);
