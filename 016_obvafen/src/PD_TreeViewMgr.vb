@@ -1565,9 +1565,9 @@ Public Class PD_TreeViewMgr
         If IsNothing(treeNodeCollection) Then Return Nothing
 
         ' Validate the node index
-        nodeIndex = CInt(Val(indexArr(indexCnt - 1)))
-        ' The last entry picks the node from the collection reached by the walk, and it gets the
-        ' same range checks.
+        nodeIndex = CInt(Val(indexArr(indexCnt - 2)))
+        ' The last index, before the empty part that the list's trailing separator leaves, picks
+        ' the node from the collection reached by the walk, and it gets the same range checks.
         If nodeIndex < 0 Then Return Nothing
         If nodeIndex >= treeNodeCollection.Count Then Return Nothing
 
