@@ -23,7 +23,9 @@ Public Class PD_CustomPropertyGrid
            'as undo/redo commands.
            AddHandler Me.SelectedGridItemChanged, AddressOf Me.SelectedGridItemChangedEventHandler
 
-           'Set widget not browsable by default.
+           'Set widget not browsable by default. Mono's PropertyGrid keeps an assignment only once its
+           'default list has been read.
+           Dim defaultAttributes As System.ComponentModel.AttributeCollection = Me.BrowsableAttributes
            Me.BrowsableAttributes = New System.ComponentModel.AttributeCollection(New System.Attribute() {New AlwaysVisibleAttribute()})
        End Sub
 

@@ -221,6 +221,8 @@ Public Class DesignerTests
             Assert.IsNotNull(page, kind & " page")
             Dim name As String = If(kind = "ProgressBar", "Maximum", If(kind = "TabControl", "HotTrack", "BackColor"))
             Dim value As String = If(kind = "ProgressBar", "50", If(kind = "TabControl", "True", "Red"))
+            ' The grid lists only the rows its wrapper marks AlwaysVisible, the ones that reach the widget.
+            Assert.IsTrue(Grid(page).BrowsableAttributes.Contains(New AlwaysVisibleAttribute()), kind & " rows")
             Dim wrapper As Object = Grid(page).SelectedObject
             Dim d As PropertyDescriptor = TypeDescriptor.GetProperties(wrapper)(name)
             d.SetValue(wrapper, d.Converter.ConvertFromInvariantString(value))
