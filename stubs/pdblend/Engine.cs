@@ -34,11 +34,17 @@ namespace pdblend
 			return slot = Marshal.StringToHGlobalUni(s);
 		}
 
+		// The type of this name in a part's assembly, where that assembly is in this folder.
+		static Type PartType(string assembly, string type)
+		{
+			string file = Path.Combine(Path.GetDirectoryName(typeof(Engine).Assembly.Location), assembly + ".dll");
+			return File.Exists(file) ? Assembly.LoadFrom(file).GetType(type) : null;
+		}
+
 		// Calls the UI layer's entry point of the same name, as the engine does, where its assembly is in this folder.
 		static void CallUi(string assembly, string name, IntPtr p)
 		{
-			string file = Path.Combine(Path.GetDirectoryName(typeof(Engine).Assembly.Location), assembly + ".dll");
-			MethodInfo method = File.Exists(file) ? Assembly.LoadFrom(file).GetType("Module")?.GetMethod(name, BindingFlags.Static | BindingFlags.Public | BindingFlags.NonPublic) : null;
+			MethodInfo method = PartType(assembly, "Module")?.GetMethod(name, BindingFlags.Static | BindingFlags.Public | BindingFlags.NonPublic);
 			if (method != null) ((SetIP)Delegate.CreateDelegate(typeof(SetIP), method))(p.ToPointer());
 		}
 		delegate void SetIP(void* p);

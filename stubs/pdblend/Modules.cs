@@ -49,12 +49,10 @@ namespace pdblend
 
 		static void LoadModules()
 		{
-			string dir = Path.GetDirectoryName(typeof(Engine).Assembly.Location);
 			foreach (string[] entry in publicModules)
 			{
-				string file = Path.Combine(dir, entry[0] + ".dll");
-				if (!File.Exists(file)) continue;
-				Type module = Assembly.LoadFrom(file).GetType(entry[1]);
+				Type module = PartType(entry[0], entry[1]);
+				if (module == null) continue;
 				bool init = ModuleMethod(module, "PD_initPublicModule") != null;
 				loadingModule = entry[0];
 				if (init)

@@ -2,7 +2,6 @@
 // editor and that it makes back. The stand-in holds no program, so the editor gets no system,
 // program, local system or device context, and its stack has no commands.
 using System;
-using System.IO;
 using System.Reflection;
 
 namespace pdblend
@@ -12,8 +11,7 @@ namespace pdblend
 		// Run and debug (J3): the command stack is edited through 001's VP_CmdStackEditor, as the engine does.
 		public static void VP_editCmdStack()
 		{
-			string file = Path.Combine(Path.GetDirectoryName(typeof(Engine).Assembly.Location), "001_part.dll");
-			Type type = File.Exists(file) ? Assembly.LoadFrom(file).GetType("VP_CmdStackEditor") : null;
+			Type type = PartType("001_part", "VP_CmdStackEditor");
 			if (type == null) return;
 			ConstructorInfo constructor = type.GetConstructors()[0];
 			object editor = constructor.Invoke(new object[constructor.GetParameters().Length]);
