@@ -133,7 +133,7 @@ Public Class PrintingTests
     <Test>
     Public Sub J20_PageSetupTurnsThePrintedPage()
         WithDialog(Of Form)(Sub() form.printPageSetup(), Sub(setup)
-                                                             CType(setup.Controls.Find("radio_landscape", True)(0), RadioButton).Checked = True
+                                                             Find(Of RadioButton)(setup, "radio_landscape").Checked = True
                                                              setup.AcceptButton.PerformClick()
                                                          End Sub)
         Dim pdf As String = PrintToPdf(Sub() WithDialog(Of Form)(Sub() form.printForm(True), Sub(dialog) dialog.AcceptButton.PerformClick()))

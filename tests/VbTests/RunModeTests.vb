@@ -25,34 +25,9 @@ Public Class RunModeTests
         GetType(Control).GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, New Type() {e.GetType()}, Nothing).Invoke(c, New Object() {e})
     End Sub
 
-    Private Shared Function Find(Of T As Control)(ByVal parent As Control, ByVal name As String) As T
-        Return CType(parent.Controls.Find(name, True)(0), T)
-    End Function
-
-    Private Shared Function Top() As Form
-        Return Application.OpenForms(Application.OpenForms.Count - 1)
-    End Function
-
-    Private Shared ReadOnly Pending As New List(Of Timer)
-
-    ' Runs the action from the message loop of the modal window that opens next.
-    Private Shared Sub Later(ByVal action As Action)
-        Dim t As New Timer()
-        t.Interval = 50
-        AddHandler t.Tick, Sub()
-                               t.Stop()
-                               action()
-                           End Sub
-        Pending.Add(t)
-        t.Start()
-    End Sub
-
     <TearDown>
     Public Sub StopPending()
-        For Each t As Timer In Pending
-            t.Dispose()
-        Next
-        Pending.Clear()
+        DisposePending()
     End Sub
 
     <Test>

@@ -34,40 +34,16 @@ Public Class WidgetsTests
         End Sub
     End Class
 
-    Private Shared Function Find(Of T As Control)(ByVal parent As Control, ByVal name As String) As T
-        Return CType(parent.Controls.Find(name, True)(0), T)
-    End Function
-
-    Private Shared ReadOnly Pending As New List(Of Timer)
     Private Shared ReadOnly Dirs As New List(Of String)
-
-    ' Runs the action from the message loop of the modal window that opens next.
-    Private Shared Sub Later(ByVal action As Action)
-        Dim t As New Timer()
-        t.Interval = 50
-        AddHandler t.Tick, Sub()
-                               t.Stop()
-                               action()
-                           End Sub
-        Pending.Add(t)
-        t.Start()
-    End Sub
 
     <TearDown>
     Public Sub StopPending()
-        For Each t As Timer In Pending
-            t.Dispose()
-        Next
-        Pending.Clear()
+        DisposePending()
         For Each d As String In Dirs
             Directory.Delete(d, True)
         Next
         Dirs.Clear()
     End Sub
-
-    Private Shared Function Top() As Form
-        Return Application.OpenForms(Application.OpenForms.Count - 1)
-    End Function
 
     ' Presses the button with this caption on the window that opens next (a message box, a
     ' browser), or closes that window when it has no such button.
