@@ -19,7 +19,7 @@ namespace VisualProgrammer
         public readonly OGLManager Ogl = new OGLManager();
         public readonly TextBox Console = new TextBox { Multiline = true, ReadOnly = true, ScrollBars = ScrollBars.Both, Dock = DockStyle.Bottom, Height = 120 };
         public readonly StatusBar StatusBar = new StatusBar { ShowPanels = true };
-        public readonly Panel Canvas = new Panel { Dock = DockStyle.Fill, BackColor = Color.White };
+        public readonly Panel Canvas = new CanvasPanel { Dock = DockStyle.Fill, BackColor = Color.White };
         public readonly Panel CompViewer = new Panel { Dock = DockStyle.Right, Width = 220 };
         public readonly TreeView Palette = new TreeView { Dock = DockStyle.Left, Width = 200 };
         public readonly VP_BreakpointList BreakpointList = new VP_BreakpointList { TopLevel = false, FormBorderStyle = FormBorderStyle.None, Dock = DockStyle.Bottom, Height = 140, Visible = true };
@@ -261,8 +261,16 @@ namespace VisualProgrammer
         private void ForwardKey(int uiEvent, KeyEventArgs e)
         {
             if (ActiveControl is TextBoxBase || ActiveControl is TreeView) return;
-            App.handleCallback(Canvas.Handle, uiEvent, e.KeyValue, e.Shift, e.Control, e.Alt, 0, 0);
+            App.handleCallback(Canvas.Handle, uiEvent, (int)e.KeyCode, e.Shift, e.Control, e.Alt, 0, 0);
             Canvas.Invalidate();
+        }
+
+        // The canvas takes the keyboard focus when clicked, and keeps every key, arrows included, for the engine.
+        private class CanvasPanel : Panel
+        {
+            public CanvasPanel() { SetStyle(ControlStyles.Selectable, true); }
+            protected override void OnMouseDown(MouseEventArgs e) { Focus(); base.OnMouseDown(e); }
+            protected override bool IsInputKey(Keys keyData) => true;
         }
     }
 }

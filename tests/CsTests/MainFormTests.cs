@@ -130,6 +130,18 @@ public class MainFormTests
 		Assert.AreEqual(-1, dialog.getSelectionIndex());
 	}
 
+	// A click on the canvas, then a key pressed and released there with xdotool: the engine hears both, with the
+	// key's code.
+	[Test]
+	public void J4_KeysAfterACanvasClickReachTheEngine()
+	{
+		Point at = form.Canvas.PointToScreen(new Point(form.Canvas.Width / 2, form.Canvas.Height / 2));
+		NetLayerTests.Xdotool($"mousemove {at.X} {at.Y} click 1 keydown shift+a");
+		Assert.IsTrue(NetLayerTests.Within(() => form.App.keyIsDown((int)Keys.A)));
+		NetLayerTests.Xdotool("keyup shift+a");
+		Assert.IsTrue(NetLayerTests.Within(() => !form.App.keyIsDown((int)Keys.A)));
+	}
+
 	// File > Print with the print dialog's OK: the job goes to the default printer, cups-pdf (.ci/run), which
 	// writes it to ~/PDF.
 	[Test]

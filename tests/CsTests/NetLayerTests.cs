@@ -11,14 +11,14 @@ using NUnit.Framework;
 [TestFixture, Apartment(ApartmentState.STA)]
 public unsafe class NetLayerTests
 {
-	static void Xdotool(string args)
+	internal static void Xdotool(string args)
 	{
 		using (Process p = Process.Start(new ProcessStartInfo("xdotool", args) { UseShellExecute = false }))
 			p.WaitForExit();
 	}
 
 	// Pumps the form's messages until the condition holds, for at most three seconds.
-	static bool Within(Func<bool> condition)
+	internal static bool Within(Func<bool> condition)
 	{
 		for (int i = 0; i < 60 && !condition(); i++)
 		{
