@@ -230,11 +230,10 @@ namespace wellerel
 					numBytesRead = fStream.Read(dataBuffer, 0, 1024 * 10);
 					if (asynchronous)
 					{
-						// The state flags the last block as any read shorter than the full 10K
-						// buffer. A file whose size is an exact multiple of 10K still ends with a
-						// zero-length send that carries the flag. Each pending send keeps its own
-						// buffer, so the next read goes into a new one.
-						m_socket.BeginSend(dataBuffer, 0, numBytesRead, 0, new AsyncCallback(onEndSentFile), (numBytesRead == (1024 * 10)) ? false : true);
+						// The state flags the last block: only the zero-length send that always
+						// ends the loop carries it, so the file is reported sent once. Each pending
+						// send keeps its own buffer, so the next read goes into a new one.
+						m_socket.BeginSend(dataBuffer, 0, numBytesRead, 0, new AsyncCallback(onEndSentFile), numBytesRead == 0);
 						dataBuffer = new byte[1024 * 10];
 					}
 					else

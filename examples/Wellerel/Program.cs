@@ -33,7 +33,7 @@ class Program
 		client.setSocketCallback(callback);
 		server.setAutoAcceptConnections(true);
 
-		bool ok = server.open(port, 1, 1) && client.connect("127.0.0.1", port) && callback.heard.WaitOne(5000)
+		bool ok = File.Exists(file) && server.open(port, 1, 1) && client.connect("127.0.0.1", port) && callback.heard.WaitOne(5000)
 			&& client.sendData("hello, server", true) && callback.heard.WaitOne(5000)
 			&& client.receiveFile(copy, (int)new FileInfo(file).Length) && server.sendFile(0, file, true)
 			&& callback.heard.WaitOne(5000);

@@ -108,11 +108,20 @@ public class WellerelTests
 		Assert.IsTrue(server.sendFile(0, fileIn, true));
 		Assert.IsTrue(cb.Until(() => cb.Count("file from server") == 1 && cb.Count("file sent to 0") >= 1));
 		Assert.AreEqual(bytes, File.ReadAllBytes(fileOut));
-		// The client's last block is short, so it reports the file sent twice: once for it, once for the empty send.
-		Assert.IsTrue(server.receiveFile(0, fileOut, bytes.Length));
-		Assert.IsTrue(client.sendFile(fileIn, true));
-		Assert.IsTrue(cb.Until(() => cb.Count("file from 0") == 1 && cb.Count("file sent to server") == 2));
-		Assert.AreEqual(bytes, File.ReadAllBytes(fileOut));
+		// One short block, full blocks and a short one, exactly one full block: each file is reported sent once.
+		int sent = 0;
+		foreach (int size in new[] { 777, 21257, 10240 })
+		{
+			var part = new byte[size];
+			Array.Copy(bytes, part, size);
+			File.WriteAllBytes(fileIn, part);
+			Assert.IsTrue(server.receiveFile(0, fileOut, size));
+			Assert.IsTrue(client.sendFile(fileIn, true));
+			sent++;
+			Assert.IsTrue(cb.Until(() => cb.Count("file from 0") == sent && cb.Count("file sent to server") >= sent));
+			Assert.AreEqual(sent, cb.Count("file sent to server"), size + " bytes");
+			Assert.AreEqual(part, File.ReadAllBytes(fileOut), size + " bytes");
+		}
 
 		client.close();
 		Assert.IsTrue(cb.Until(() => cb.Count("disconnected 0") == 1));
