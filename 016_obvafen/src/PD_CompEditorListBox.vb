@@ -10,6 +10,9 @@ Public Class PD_CompEditorListBox
 
         ' this call is required by the windows form designer
         Me.InitializeComponent()
+        ' Mono sizes the window before Text gives it a caption, which then takes the bottom rows of the
+        ' client area; setting the client size again makes room for both.
+        Me.ClientSize = Me.ClientSize
 
         ' add any initialization after the InitializeComponent() call
         m_selIndex = -1

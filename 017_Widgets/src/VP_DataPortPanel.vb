@@ -16,6 +16,9 @@ Partial Public Class VP_DataPortPanel
 
         'This call is required by the Windows Form Designer.
         InitializeComponent()
+        ' Mono measures the default font wider than the AutoScaleBaseSize the form was designed with
+        ' and would widen the form at its first show, while resized() lays it out at the design sizes.
+        Me.AutoScale = False
 
         'Add any initialization after the InitializeComponent() call
 

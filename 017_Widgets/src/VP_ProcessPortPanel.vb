@@ -32,6 +32,9 @@ Public Class VP_ProcessPortPanel
            ' Required for Windows Form Designer support
            '
            InitializeComponent()
+           ' Mono measures the default font wider than the AutoScaleBaseSize the form was designed with
+           ' and would widen the form at its first show, while resized() lays it out at the design sizes.
+           Me.AutoScale = False
 
            m_initialized = False
            m_numRows = 0

@@ -1,4 +1,5 @@
 Imports System.IO
+Imports System.Linq
 Imports System.Reflection
 Imports Widgets
 
@@ -237,6 +238,10 @@ Public Class WidgetsTests
             If TypeOf c Is Button Then browsers.Add(CType(c, Button))
         Next
         Assert.AreEqual(New Boolean() {True, True, True, False}, browsers.ConvertAll(Function(b) b.Enabled))
+        ' At the default size the browsers, the last row and the opacity slider lie inside the window.
+        Dim inside As Predicate(Of Control) = Function(c) p.ClientRectangle.Contains(p.RectangleToClient(c.RectangleToScreen(c.ClientRectangle)))
+        Dim lastRow As Control = Find(Of Panel)(p, "Panel").Controls.OfType(Of TextBox)().First(Function(t) t.Text = "4")
+        Assert.IsTrue(browsers.TrueForAll(inside) AndAlso inside(lastRow) AndAlso p.ClientRectangle.Contains(Find(Of TrackBar)(p, "TrackBar_Opacity").Location))
         Press("Cancel")
         browsers(0).PerformClick()
         Dim listed As Integer
@@ -247,12 +252,15 @@ Public Class WidgetsTests
                   Find(Of Button)(Top(), "OK").PerformClick()
               End Sub)
         browsers(1).PerformClick()
+        Dim browserRowWhole As Boolean
         Later(Sub()
+                  browserRowWhole = Top().ClientRectangle.Contains(Find(Of Button)(Top(), "Cancel").Bounds)
                   Find(Of ListBox)(Top(), "ListBox").SelectedIndex = 0
                   Find(Of Button)(Top(), "OK").PerformClick()
               End Sub)
         browsers(2).PerformClick()
         Assert.AreEqual(1, listed)
+        Assert.IsTrue(browserRowWhole)
         Assert.AreEqual(New String() {"file|String|", "comp|String|Sum", "form|String|MainForm", "count|Integer|4"},
                         New List(Of Integer)({0, 1, 2, 3}).ConvertAll(Function(r) p.getVarName(r) & "|" & p.getVarType(r) & "|" & p.getVarValue(r)))
         Assert.AreEqual("VP_DataPortPanel", p.Name)
@@ -284,6 +292,8 @@ Public Class WidgetsTests
             p.setVarName(2, "Error", True)
             Dim shown As New List(Of String)
             Later(Sub()
+                      Dim desc As Label = Find(Of Label)(p, "Label_Desc")
+                      If p.ClientRectangle.Contains(p.RectangleToClient(desc.RectangleToScreen(desc.ClientRectangle))) Then shown.Add("whole")
                       For Each c As Control In Find(Of Panel)(p, "Panel").Controls
                           If TypeOf c Is Label AndAlso c.Text.EndsWith("Ports") Then shown.Add(c.Text)
                           If TypeOf c Is TextBox AndAlso c.Text = "starts" Then c.Text = "begins"
@@ -291,7 +301,7 @@ Public Class WidgetsTests
                       Find(Of Button)(p, "Button_OK").PerformClick()
                   End Sub)
             Assert.IsTrue(p.showWidget())
-            Assert.AreEqual(New String() {"Input Ports", "Output Ports"}, shown)
+            Assert.AreEqual(New String() {"whole", "Input Ports", "Output Ports"}, shown)
             Assert.AreEqual(New String() {"begins", "ends", "Error"}, New String() {p.getDesc(0), p.getDesc(1), p.getVarName(2)})
             Later(Sub() Find(Of Button)(p, "Button_Cancel").PerformClick())
             Assert.IsFalse(p.showWidget())
