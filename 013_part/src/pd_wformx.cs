@@ -187,6 +187,85 @@ protected unsafe override void
 	}
 }//----------------------------------------------------------
 
+/// <summary>
+/// A close request goes to the closing handler that the engine set; an answer of 0 keeps the form
+/// open. The files don't show the handler's arguments: it takes the form's name, as the event
+/// handler does.
+/// </summary>
+protected unsafe override void
+	OnClosing(System.ComponentModel.CancelEventArgs e)
+{
+	base.OnClosing(e);
+	if (m_winClosingCallBackObj == null)
+	{
+		return;
+	}
+	fixed (char* f = m_name)
+	{
+		if (((delegate* unmanaged[Stdcall]<PD_WinClosingHandler*, char*, int>)**(void***)m_winClosingCallBackObj)(m_winClosingCallBackObj, f) == 0)
+		{
+			e.Cancel = true;
+		}
+	}
+}//----------------------------------------------------------
+
+/// <summary>
+/// The close goes to the closed handler, with the form's name as the closing handler takes it, once:
+/// a close that comes while the handler runs is not handed on again.
+/// </summary>
+protected unsafe override void
+	OnClosed(EventArgs e)
+{
+	base.OnClosed(e);
+	if (m_winClosedCallBackObj == null || m_handlingOnClosed != 0)
+	{
+		return;
+	}
+	m_handlingOnClosed = 1;
+	fixed (char* f = m_name)
+	{
+		((delegate* unmanaged[Stdcall]<PD_WinClosedHandler*, char*, int>)**(void***)m_winClosedCallBackObj)(m_winClosedCallBackObj, f);
+	}
+	m_handlingOnClosed = 0;
+}//----------------------------------------------------------
+
+/// <summary>
+/// A designer command goes to the command handler. The files don't show the handler's arguments:
+/// it takes the form's name first, as the event handler does, then the command's type and the
+/// command, handed as a GCHandle (as getWinFormIntPtr hands the form) that is freed on return.
+/// </summary>
+protected unsafe override void
+	addWinFormCommand(WFORM_CMD_TYPE cmdType, String formName, ref WFORM_CMD_STRUCT cmd)
+{
+	if (m_winFormCmdHandlerObj == null)
+	{
+		return;
+	}
+	GCHandle h = GCHandle.Alloc(cmd);
+	fixed (char* f = formName)
+	{
+		((delegate* unmanaged[Stdcall]<PD_WinFormCmdHandler*, char*, int, void*, int>)**(void***)m_winFormCmdHandlerObj)(m_winFormCmdHandlerObj, f, (int)cmdType, (void*)(IntPtr)h);
+	}
+	h.Free();
+}//----------------------------------------------------------
+
+/// <summary>
+/// A renamed widget goes to the name-changed handler with the form's name first, then the old and
+/// the new name, as this method takes them (the files don't show the handler's arguments).
+/// </summary>
+protected unsafe override void
+	winWidgetNameChanged(String formName, String oldName, String newName)
+{
+	if (m_winWidgetNameChangedCallBackObj == null)
+	{
+		return;
+	}
+	fixed (char* f = formName, o = oldName, n = newName)
+	{
+		((delegate* unmanaged[Stdcall]<PD_WinWidgetNameChangedHandler*, char*, char*, char*, int>)**(void***)m_winWidgetNameChangedCallBackObj)(m_winWidgetNameChangedCallBackObj, f, o, n);
+	}
+}//----------------------------------------------------------
+
 
 public pd_wformx
 	getOwnerForm()

@@ -31,6 +31,7 @@ Partial Public Class PD_WinForm
         RemoveHandler Me.KeyUp, New System.Windows.Forms.KeyEventHandler(AddressOf keyButtonUp)
         RemoveHandler Me.LocationChanged, New System.EventHandler(AddressOf formMoved)
         RemoveHandler Me.SizeChanged, New System.EventHandler(AddressOf formResized)
+        RemoveHandler Me.Closing, New System.ComponentModel.CancelEventHandler(AddressOf formCloseRequest)
         RemoveHandler Me.Closed, New System.EventHandler(AddressOf formClosed)
         RemoveHandler Me.DragEnter, New System.Windows.Forms.DragEventHandler(AddressOf drag_Enter)
         RemoveHandler Me.DragOver, New System.Windows.Forms.DragEventHandler(AddressOf drag_Over)

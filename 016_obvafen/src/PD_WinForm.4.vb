@@ -494,6 +494,14 @@ Partial Public Class PD_WinForm
       handleEvent("FormClosedEvent", m_name, "", "", 0, 0, 0, 0, False, False, False, Nothing, Nothing)
    End Sub
 
+   Private Sub formCloseRequest(ByVal sender As Object, ByVal e As CancelEventArgs)
+      ' This event handler is used to generate an event when the form is asked to close
+
+      If IsNothing(sender) Then Return
+      If m_editMode Then Return
+      handleEvent("FormCloseRequestEvent", m_name, "", "", 0, 0, 0, 0, False, False, False, Nothing, Nothing)
+   End Sub
+
    Private Sub widgetSelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
       ' This event handler is used to generate a selection changed event
       ' with the text of the selected item

@@ -1030,6 +1030,7 @@ Partial Public Class PD_WinForm
 
         AddHandler LocationChanged, AddressOf formMoved
         AddHandler SizeChanged, AddressOf formResized
+        AddHandler Closing, AddressOf formCloseRequest
         AddHandler Closed, AddressOf formClosed
 
         'allow controls in this form to be placed inside PD_WinForm

@@ -93,6 +93,26 @@ namespace WinRuntimeExample
 		public static IntPtr EventHandler() => NativeObject(new EventFunc((self, id, form, obj, sel, x, y, w, k, s, c, a, a1, a2) => { Events.Add($"handler {form} {obj} {id} {x},{y}"); return 1; }));
 		public static IntPtr EventCallback() => NativeObject(new CallbackFunc((self, comp, id, form, obj, sel, x, y, w, k, s, c, a, a1, a2) => { Events.Add($"{comp} {form} {obj} {id}"); return 1; }));
 
+		[UnmanagedFunctionPointer(CallingConvention.StdCall, CharSet = CharSet.Unicode)]
+		delegate int FormFunc(IntPtr self, string formName);
+		[UnmanagedFunctionPointer(CallingConvention.StdCall, CharSet = CharSet.Unicode)]
+		delegate int CommandFunc(IntPtr self, string formName, int cmdType, IntPtr cmd);
+		[UnmanagedFunctionPointer(CallingConvention.StdCall, CharSet = CharSet.Unicode)]
+		delegate int RenameFunc(IntPtr self, string formName, string oldName, string newName);
+
+		// The closing handler's answer: 0 keeps the form open.
+		public static int CloseAnswer;
+		public static IntPtr ClosingHandler() => NativeObject(new FormFunc((self, form) => { Events.Add($"closing {form}: {(CloseAnswer == 0 ? "kept open" : "closes")}"); return CloseAnswer; }));
+		public static IntPtr ClosedHandler() => NativeObject(new FormFunc((self, form) => { Events.Add($"closed {form}"); return 1; }));
+		// A command comes as a GCHandle of the form's command.
+		public static IntPtr CommandHandler() => NativeObject(new CommandFunc((self, form, type, cmd) =>
+		{
+			var c = (obvafen.PD_WinForm.WFORM_CMD_STRUCT)GCHandle.FromIntPtr(cmd).Target;
+			Events.Add($"command {form} {(obvafen.PD_WinForm.WFORM_CMD_TYPE)type} {c.mCmd} {c.newDescs?[0].widgetName}");
+			return 1;
+		}));
+		public static IntPtr NameChangedHandler() => NativeObject(new RenameFunc((self, form, oldName, newName) => { Events.Add($"renamed {form} {oldName} {newName}"); return 1; }));
+
 		// A wide string of the engine's, for the entry points that take characters.
 		public static IntPtr W(string s) => Marshal.StringToHGlobalUni(s);
 
@@ -136,10 +156,36 @@ namespace WinRuntimeExample
 			Call("hideForm", desc);
 			Console.WriteLine("hidden: {0}", !form.Visible);
 
+			// In edit mode, a widget added and one renamed go to the command and name-changed handlers.
+			Call("setCmdHandler", desc, CommandHandler());
+			Call("setWidgetNameChangedHandler", desc, NameChangedHandler());
+			var wform = (obvafen.PD_WinForm)form;
+			Events.Clear();
+			wform.setEditMode(true);
+			int[] windex = null;
+			wform.widgetNameToWindex(wform.addWidget("Label", 20, 120, true), ref windex);
+			var newName = new obvafen.PD_WidgetMgr.WidgetProperty { name = "Name", value = "total" };
+			wform.setWidgetProperty(windex, "Name", ref newName);
+			wform.setEditMode(false);
+			Console.WriteLine(string.Join("\n", Events));
+			// Back in run mode, a close request goes to a registered component and to the closing handler, which
+			// refuses the first and allows the second; the close goes to the closed handler.
+			Call("setClosingHandler", desc, ClosingHandler());
+			Call("setClosedHandler", desc, ClosedHandler());
+			Call("registerEvent", desc, W("closeAsked"), W("FormCloseRequestEvent"), W(""), W(""), (byte)1);
+			Call("showForm", desc);
+			Pump();
+			Events.Clear();
+			form.Close();
+			Console.WriteLine("{0}\nstill shown: {1}", string.Join("\n", Events), form.Visible);
+			Events.Clear();
+			CloseAnswer = 1;
+			form.Close();
+			Console.WriteLine("{0}\nclosed: {1}", string.Join("\n", Events), form.IsDisposed);
+
 			int pen = (int)Call("addPen", new Pen(Color.Red, 2)), brush;
 			Call("PD_addNewBrushToBrushDepository", 2, (IntPtr)(&brush));
 			Console.WriteLine("pen {0}: {1}; brush {2}: {3}", pen, ((Pen)Call("getPen", pen)).Color, brush, Call("getBrush", brush));
-			var wform = (obvafen.PD_WinForm)form;
 			int image = wform.addImageToImageDepository(new Bitmap(8, 8));
 			Console.WriteLine("image {0}, the same content again: {1}; images: {2}", image, wform.addImageToImageDepository(new Bitmap(8, 8)), wform.getNumImagesInImageDepository());
 			Call("destroyForm", desc);

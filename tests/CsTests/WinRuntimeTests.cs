@@ -70,6 +70,41 @@ public unsafe class WinRuntimeTests
 		Host.Call("destroyForm", desc);
 	}
 
+	// The engine's command and name-changed handlers hear of the designer's edits once set; its closing handler may
+	// keep the form open, its closed handler hears of the close once, and a component registered for the close request
+	// gets it in run mode.
+	[Test]
+	public void J29_CommandsRenamesAndClosesGoToTheEnginesHandlers()
+	{
+		IntPtr desc = Orders();
+		var form = (obvafen.PD_WinForm)Host.Form(desc);
+		Host.Events.Clear();
+		form.setEditMode(true);
+		form.addWidget("Label", 20, 120, true);
+		Host.Call("setCmdHandler", desc, Host.CommandHandler());
+		Host.Call("setWidgetNameChangedHandler", desc, Host.NameChangedHandler());
+		int[] windex = null;
+		form.widgetNameToWindex(form.addWidget("Label", 20, 150, true), ref windex);
+		var name = new obvafen.PD_WidgetMgr.WidgetProperty { name = "Name", value = "total" };
+		form.setWidgetProperty(windex, "Name", ref name);
+		form.setEditMode(false);
+		Host.Call("setClosingHandler", desc, Host.ClosingHandler());
+		Host.Call("setClosedHandler", desc, Host.ClosedHandler());
+		Host.Call("setEvtCallback", desc, Host.EventCallback());
+		Host.Call("registerEvent", desc, Host.W("closeAsked"), Host.W("FormCloseRequestEvent"), Host.W(""), Host.W(""), (byte)1);
+		Host.Call("showForm", desc);
+		Host.CloseAnswer = 0;
+		form.Close();
+		Assert.IsTrue(form.Visible);
+		Host.CloseAnswer = 1;
+		form.Close();
+		Assert.IsTrue(form.IsDisposed);
+		Assert.AreEqual(new[] { "command Orders CMD_TYPE_EXECUTED CMD_ADD_WIDGETS Label2", "renamed Orders Label2 total",
+			"closeAsked Orders  FormCloseRequestEvent", "closing Orders: kept open", "closeAsked Orders  FormCloseRequestEvent",
+			"closing Orders: closes", "closed Orders" }, Host.Events);
+		Host.Call("destroyForm", desc);
+	}
+
 	// Without a live form, events and window commands give 0 and updates 1; showing creates the form.
 	[Test]
 	public void FormCallsWithoutALiveForm()
