@@ -131,6 +131,9 @@ Partial Public Class PD_WinForm
         MyBase.New()
         'This call is required by the Windows Form Designer.
         InitializeComponent()
+        ' Mono measures the default font wider than the AutoScaleBaseSize (5, 13) that the form was designed
+        ' with, and would widen the form and its widgets at first show: the base is the font's own size.
+        Me.AutoScaleBaseSize = Size.Round(GetAutoScaleSize(Me.Font))
         ' This turns on user painting.
         '
         Me.SetStyle(ControlStyles.UserPaint, True)

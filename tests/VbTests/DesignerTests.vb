@@ -228,16 +228,28 @@ Public Class DesignerTests
             d.SetValue(wrapper, d.Converter.ConvertFromInvariantString(value))
             Assert.AreEqual(value, PropertyText(w, name), kind & " edited")
             page.Close()
-            Dim list() As PD_WidgetMgr.WidgetProperty = Nothing
+            Dim formList(), list(), formList2(), list2() As PD_WidgetMgr.WidgetProperty
             Dim n As Integer
+            f.getPropertyList(formList, n)
             f.getWidgetPropertyList(w, list, n)
             Dim bounds As Rectangle = w.Bounds
             f.Hide()
-            Dim f2 As pd_wformx = NewForm()
+            ' Rebuilt from its lists before it shows, as the engine does, the form shows their sizes and
+            ' gives the same lists back, so a second save and rebuild changes nothing.
+            Dim f2 As New pd_wformx()
+            f2.setEditMode(True)
+            f2.setPropertyList(formList)
+            f2.setFormName("Form1")
             Dim w2 As Control = Add(f2, kind)
             f2.setWidgetPropertyList(w2, list)
+            f2.Show()
+            Forms.Add(f2)
+            Pump(300)
             Assert.AreEqual(value, PropertyText(w2, name), kind & " rebuilt")
-            Assert.AreEqual(bounds, w2.Bounds, kind & " bounds")
+            Assert.AreEqual({f.Size, bounds}, {f2.Size, w2.Bounds}, kind & " sizes")
+            f2.getPropertyList(formList2, n)
+            f2.getWidgetPropertyList(w2, list2, n)
+            Assert.AreEqual({formList, list}, {formList2, list2}, kind & " saved again")
             f2.Hide()
         Next
     End Sub
