@@ -792,4 +792,11 @@ Partial Public Class PD_WinForm
 
     End Sub
 
+    ' Mono's forms take arrow keys to move the focus even with Ctrl or Alt held, so the key goes no
+    ' further; Windows leaves those to the focused widget, whose KeyDown nudges the selection.
+    Protected Overrides Function ProcessDialogKey(ByVal keyData As Keys) As Boolean
+        If (keyData And (Keys.Control Or Keys.Alt)) <> Keys.None Then Return False
+        Return MyBase.ProcessDialogKey(keyData)
+    End Function
+
 End Class

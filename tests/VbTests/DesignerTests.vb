@@ -45,11 +45,22 @@ Public Class DesignerTests
         Next
     End Sub
 
-    Private Shared Sub Xdotool(ByVal args As String)
+    ' inLoop handles the input in Application.Run's message loop, the program's: unlike DoEvents, it
+    ' hands a key to the focused widget's ProcessDialogKey first.
+    Private Shared Sub Xdotool(ByVal args As String, Optional ByVal inLoop As Boolean = False)
         Using p As Process = Process.Start(New ProcessStartInfo("xdotool", args) With {.UseShellExecute = False})
             p.WaitForExit()
         End Using
-        Pump(150)
+        If Not inLoop Then
+            Pump(150)
+            Return
+        End If
+        Dim context As New ApplicationContext()
+        Using t As New Windows.Forms.Timer() With {.Interval = 150}
+            AddHandler t.Tick, Sub() context.ExitThread()
+            t.Start()
+            Application.Run(context)
+        End Using
     End Sub
 
     Private Shared Sub Click(ByVal c As Control, ByVal pt As Point, Optional ByVal clicks As Integer = 1)
@@ -194,10 +205,13 @@ Public Class DesignerTests
         Dim a As Control = Add(f, "Button")
         Dim b As Control = PD_WidgetTools.nameToWidget(f.addWidget("TextBox", 100, 200, True), f, f)
         SelectWidget(f, a)
+        ' The clicked button has the focus: Ctrl/Alt+arrows go to its KeyDown, not on to the text box.
+        Xdotool("key ctrl+Right alt+Down", True)
+        Assert.AreEqual(New Point(101, 110), a.Location, "nudged")
         Xdotool("keydown ctrl")
         SelectWidget(f, b)
         Xdotool("keyup ctrl key ctrl+Down")
-        Assert.AreEqual({101, 201}, {a.Top, b.Top})
+        Assert.AreEqual({111, 201}, {a.Top, b.Top})
         Xdotool("keydown shift")
         Drag(f, New Point(a.Left + 5, a.Top + 5), New Point(b.Left + 5, b.Top + 5))
         Xdotool("keyup shift key Delete")
