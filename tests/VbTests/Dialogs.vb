@@ -12,6 +12,11 @@ Friend Module Dialogs
         Return Application.OpenForms(Application.OpenForms.Count - 1)
     End Function
 
+    ' Whether the control lies whole inside the window's client area.
+    Function Inside(ByVal window As Form, ByVal c As Control) As Boolean
+        Return window.ClientRectangle.Contains(window.RectangleToClient(c.RectangleToScreen(c.ClientRectangle)))
+    End Function
+
     ' Runs the action from the message loop of the modal window that opens next.
     Sub Later(ByVal action As Action)
         Dim t As New Timer()

@@ -239,7 +239,7 @@ Public Class WidgetsTests
         Next
         Assert.AreEqual(New Boolean() {True, True, True, False}, browsers.ConvertAll(Function(b) b.Enabled))
         ' At the default size the browsers, the last row and the opacity slider lie inside the window.
-        Dim inside As Predicate(Of Control) = Function(c) p.ClientRectangle.Contains(p.RectangleToClient(c.RectangleToScreen(c.ClientRectangle)))
+        Dim inside As Predicate(Of Control) = Function(c) Dialogs.Inside(p, c)
         Dim lastRow As Control = Find(Of Panel)(p, "Panel").Controls.OfType(Of TextBox)().First(Function(t) t.Text = "4")
         Assert.IsTrue(browsers.TrueForAll(inside) AndAlso inside(lastRow) AndAlso p.ClientRectangle.Contains(Find(Of TrackBar)(p, "TrackBar_Opacity").Location))
         Press("Cancel")
@@ -292,8 +292,7 @@ Public Class WidgetsTests
             p.setVarName(2, "Error", True)
             Dim shown As New List(Of String)
             Later(Sub()
-                      Dim desc As Label = Find(Of Label)(p, "Label_Desc")
-                      If p.ClientRectangle.Contains(p.RectangleToClient(desc.RectangleToScreen(desc.ClientRectangle))) Then shown.Add("whole")
+                      If Inside(p, Find(Of Label)(p, "Label_Desc")) Then shown.Add("whole")
                       For Each c As Control In Find(Of Panel)(p, "Panel").Controls
                           If TypeOf c Is Label AndAlso c.Text.EndsWith("Ports") Then shown.Add(c.Text)
                           If TypeOf c Is TextBox AndAlso c.Text = "starts" Then c.Text = "begins"
