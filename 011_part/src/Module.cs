@@ -3144,6 +3144,7 @@ partial class Module
             obj = o.Target;
             // "as" yields null rather than throwing when the target is not a print manager.
             printMgr = obj as obvafen.PD_PrintMgr;
+            o.Free();
             (*((int*)((byte*)h + 116))) = 0;
         }
         // Always returns 1, whether or not a handle was present.
