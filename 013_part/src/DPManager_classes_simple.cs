@@ -698,6 +698,7 @@ class PD_imageListDepositoryManager {
 	/// </summary>
 	public bool deleteImageList(ImageList imgList, bool dispose) {
 		int i, j;
+		bool found = false;
 		PD_ImageListEntry[] oldImgListSet;
 		if (null == m_imgListSet) return false;
 		// hasImageList guarantees a match, so m_num is at least 1 below.
@@ -706,7 +707,8 @@ class PD_imageListDepositoryManager {
 		m_imgListSet = new PD_ImageListEntry[m_num - 1];
 		if (null == m_imgListSet) return false;
 		for (i = 0, j = 0; i < m_num; i++) {
-			if (imgList == oldImgListSet[i].imgList) {
+			if (!found && imgList == oldImgListSet[i].imgList) {
+				found = true;
 				if (dispose) {
 					oldImgListSet[i].imgList.Images.Clear();
 					oldImgListSet[i].imgList.Dispose();

@@ -214,8 +214,13 @@ public unsafe class WinRuntimeTests
 		Assert.IsTrue(form.getImageListEntryFromImageListDepository(lists, ref found, ref name));
 		Assert.AreEqual("toolbar", name);
 		Assert.AreSame(list, found);
+		// The same list under a second name: a delete takes out its first entry only.
+		Assert.IsTrue((bool)Host.Call("pd_addImageListToImageListDepository", list, "menu"));
+		Assert.IsTrue((bool)Host.Call("pd_deleteImageListFromImageListDepository", list, false));
+		Assert.AreSame(list, Host.Call("pd_getImageListFromImageListDepository", "menu"));
 		Assert.IsTrue((bool)Host.Call("pd_deleteImageListFromImageListDepository", list, true));
 		Assert.IsNull(Host.Call("pd_getImageListFromImageListDepository", "toolbar"));
+		Assert.AreEqual(lists, form.getNumImageListsInImageListDepository());
 		Host.Call("destroyForm", desc);
 	}
 }
