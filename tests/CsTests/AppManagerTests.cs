@@ -13,7 +13,7 @@ public class AppManagerTests
 	static IntPtr Handle(object o) => GCHandle.ToIntPtr(GCHandle.Alloc(o));
 
 	[Test]
-	public void J2_ProgramFilesKeepTheModifiedFlag()
+	public void ProgramFilesKeepTheModifiedFlag()
 	{
 		app.newProgram();
 		Assert.IsFalse(app.programIsModified());
@@ -37,7 +37,7 @@ public class AppManagerTests
 	}
 
 	[Test]
-	public void J3_RunStepContinueTerminate()
+	public void RunStepContinueTerminate()
 	{
 		app.newProgram();
 		app.setBPListViewerIP(Handle(new ListView()));
@@ -62,7 +62,7 @@ public class AppManagerTests
 	}
 
 	[Test]
-	public void J4_CanvasKeysTogglesAndSelection()
+	public void CanvasKeysTogglesAndSelection()
 	{
 		app.handleCallback(IntPtr.Zero, AppManager.UI_KEY_DOWN, 17, false, true, false, 5, 5);
 		Assert.IsTrue(app.keyIsDown(17));
@@ -91,7 +91,7 @@ public class AppManagerTests
 	}
 
 	[Test]
-	public void J5_EmptyPaletteAddsNothing()
+	public void EmptyPaletteAddsNothing()
 	{
 		app.newProgram();
 		Assert.AreEqual(0, app.getNumDictCat());
@@ -111,7 +111,7 @@ public class AppManagerTests
 	}
 
 	[Test]
-	public void J6_ConsoleWriteAppendAboutHelp()
+	public void ConsoleWriteAppendAboutHelp()
 	{
 		var console = new TextBox();
 		app.setTextBoxIP(Handle(console));
@@ -155,7 +155,7 @@ public class AppManagerTests
 	}
 
 	[Test]
-	public void J8_SearchAndReplaceFindNothing()
+	public void SearchAndReplaceFindNothing()
 	{
 		var dialog = new Form();
 		app.searchDataPortText(Handle(dialog), "text", true, false);

@@ -51,7 +51,7 @@ public class MainFormTests
 		(T)owner.GetType().GetField(name, System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Public).GetValue(owner);
 
 	[Test]
-	public void J1_StartHandsOverTheConsoleAndCloseTakesItBack()
+	public void StartHandsOverTheConsoleAndCloseTakesItBack()
 	{
 		form.App.writeToConsole("started");
 		Assert.AreEqual("started", form.Console.Text);
@@ -64,7 +64,7 @@ public class MainFormTests
 
 	// The canvas's OpenGL window: opened on the canvas at load, sized with it, closed with the window.
 	[Test]
-	public void J9_CanvasOpensResizesAndClosesItsOpenGLWindow()
+	public void CanvasOpensResizesAndClosesItsOpenGLWindow()
 	{
 		Assert.AreEqual(form.Canvas.Handle, form.Ogl.getHWND());
 		form.Width += 100;
@@ -86,7 +86,7 @@ public class MainFormTests
 	}
 
 	[Test]
-	public void J3_RunMenuShowsTheProgramState()
+	public void RunMenuShowsTheProgramState()
 	{
 		MenuItem run = form.Menu.MenuItems[1];
 		run.MenuItems[0].PerformClick();
@@ -96,7 +96,7 @@ public class MainFormTests
 	}
 
 	[Test]
-	public void J7_SettingsDialogSetsStartDirAndArguments()
+	public void SettingsDialogSetsStartDirAndArguments()
 	{
 		string dir = AppDomain.CurrentDomain.BaseDirectory;
 		OnDialog(dialog =>
@@ -115,7 +115,7 @@ public class MainFormTests
 	}
 
 	[Test]
-	public void J8_SearchDialogEventsReachTheEngine()
+	public void SearchDialogEventsReachTheEngine()
 	{
 		VP_SearchDialog dialog = form.ShowSearchDialog();
 		Field<TextBox>(dialog, "_TextBox_Search").Text = "old";
@@ -133,7 +133,7 @@ public class MainFormTests
 	// A click on the canvas, then a key pressed and released there with xdotool: the engine hears both, with the
 	// key's code.
 	[Test]
-	public void J4_KeysAfterACanvasClickReachTheEngine()
+	public void KeysAfterACanvasClickReachTheEngine()
 	{
 		Point at = form.Canvas.PointToScreen(new Point(form.Canvas.Width / 2, form.Canvas.Height / 2));
 		NetLayerTests.Xdotool($"mousemove {at.X} {at.Y} click 1 keydown shift+a");
@@ -145,7 +145,7 @@ public class MainFormTests
 	// File > Print with the print dialog's OK: the job goes to the default printer, cups-pdf (.ci/run), which
 	// writes it to ~/PDF.
 	[Test]
-	public void J4_FilePrintPrintsAPage()
+	public void FilePrintPrintsAPage()
 	{
 		string dir = System.IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF");
 		Func<int> count = () => System.IO.Directory.Exists(dir) ? System.IO.Directory.GetFiles(dir, "*.pdf").Length : 0;

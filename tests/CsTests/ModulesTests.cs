@@ -32,7 +32,7 @@ public unsafe class ModulesTests
 	}
 
 	[Test]
-	public void J31_StartEntersEveryModulesComponentsInThePaletteAndCloseTakesThemOut()
+	public void StartEntersEveryModulesComponentsInThePaletteAndCloseTakesThemOut()
 	{
 		var form = new MainForm();
 		form.Show();
@@ -48,7 +48,7 @@ public unsafe class ModulesTests
 	}
 
 	[Test]
-	public void J31_ComponentsFillTheirInterfaceAndAnswerStartAndEndOfProgramOnly()
+	public void ComponentsFillTheirInterfaceAndAnswerStartAndEndOfProgramOnly()
 	{
 		Type module = Module("011_part");
 		foreach (var (owner, filler) in new[] { (module, "bmc"), (Module("PD428NsModulecppcs", "PD428Ns.Module_cpp_cs.Module"), "auo") })
@@ -83,7 +83,7 @@ public unsafe class ModulesTests
 	}
 
 	[Test]
-	public void J31_WaveReaderReadsAWaveFilesFormatAndLength()
+	public void WaveReaderReadsAWaveFilesFormatAndLength()
 	{
 		string path = Path.Combine(Path.GetTempPath(), "modules-test.wav");
 		using (var w = new BinaryWriter(File.Create(path)))
@@ -106,7 +106,7 @@ public unsafe class ModulesTests
 	}
 
 	[Test]
-	public void J31_WaveReaderRefusesAFileThatIsNotRiffWaveOrIsMissing()
+	public void WaveReaderRefusesAFileThatIsNotRiffWaveOrIsMissing()
 	{
 		string path = Path.Combine(Path.GetTempPath(), "modules-test.txt");
 		File.WriteAllText(path, "not a wave file, only text");

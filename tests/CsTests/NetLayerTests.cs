@@ -48,7 +48,7 @@ public unsafe class NetLayerTests
 	}
 
 	[Test]
-	public void J27_KeysHeldOnTheWindowAreDownAndCapsLockToggles()
+	public void KeysHeldOnTheWindowAreDownAndCapsLockToggles()
 	{
 		using (Form form = Window(new TextBox()))
 		{
@@ -65,7 +65,7 @@ public unsafe class NetLayerTests
 	}
 
 	[Test]
-	public void J27_RectangleShowsOnTheControlsDeviceContextAndXorTwiceLeavesNone()
+	public void RectangleShowsOnTheControlsDeviceContextAndXorTwiceLeavesNone()
 	{
 		var panel = new Panel { Dock = DockStyle.Fill, BackColor = Color.White };
 		using (Window(panel))
@@ -83,7 +83,7 @@ public unsafe class NetLayerTests
 	}
 
 	[Test]
-	public void J27_SplitStringGivesLinesThenFields()
+	public void SplitStringGivesLinesThenFields()
 	{
 		string[] lines;
 		Assert.AreEqual(3, NetLayer.splitString("a b\r\n\r\nc\nd\r", out lines));

@@ -27,7 +27,7 @@ public class SoapTests
 	}
 
 	[Test]
-	public void J26_BabelFishAnswersSyncAndAsyncAndFaultsOnAnUnknownMode()
+	public void BabelFishAnswersSyncAndAsyncAndFaultsOnAnUnknownMode()
 	{
 		var fish = new BabelFishService { Url = url };
 		Assert.AreEqual("[en_fr] cheese & <bread>", fish.BabelFish("en_fr", "cheese & <bread>"));
@@ -38,7 +38,7 @@ public class SoapTests
 	unsafe delegate float BookPrice(sbyte* isbn);
 
 	[Test]
-	public unsafe void J26_BookPriceQuotesKnownIdentifiersAndMinusOneForOthers()
+	public unsafe void BookPriceQuotesKnownIdentifiersAndMinusOneForOthers()
 	{
 		var price = (BookPrice)Delegate.CreateDelegate(typeof(BookPrice),
 			typeof(BNQuoteService).Assembly.GetType("Module").GetMethod("BN_getBookPrice"));

@@ -9,7 +9,7 @@ using NUnit.Framework;
 using VisualProgrammer;
 using Widgets;
 
-// The UI layer (001, 002, 004, 007), called by name as the engine calls it, on real windows (J28).
+// The UI layer (001, 002, 004, 007), called by name as the engine calls it, on real windows.
 [TestFixture]
 public unsafe class UiLayerTests
 {
@@ -46,7 +46,7 @@ public unsafe class UiLayerTests
 	}
 
 	[Test]
-	public void J28_StatusBarWritesShowInPanelsAndInRedOrBlack()
+	public void StatusBarWritesShowInPanelsAndInRedOrBlack()
 	{
 		var panels = new StatusBar { ShowPanels = true };
 		panels.Panels.Add("");
@@ -163,7 +163,7 @@ public unsafe class UiLayerTests
 	// Command Stack opens the viewer through 001's editor; with no program its list is empty. The
 	// editor redraws on a chosen command and clears the list on a purge.
 	[Test]
-	public void J3_CommandStackOpensTheViewerThroughTheEditor()
+	public void CommandStackOpensTheViewerThroughTheEditor()
 	{
 		using (var form = new MainForm())
 		{

@@ -87,7 +87,7 @@ public class WellerelTests
 	}
 
 	[Test]
-	public void J25_TextBothWaysAFileAndClose()
+	public void TextBothWaysAFileAndClose()
 	{
 		int port = FreePort();
 		server.setAutoAcceptConnections(true);

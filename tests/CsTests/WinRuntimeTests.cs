@@ -7,7 +7,7 @@ using NUnit.Framework;
 using WinRuntimeExample;
 
 // The window runtime (013) as the engine drives it, through the example's engine part: form descriptions to
-// pd_wformx forms, their events and the window globals (J29); the depositories (J30).
+// pd_wformx forms, their events and the window globals; the depositories.
 [TestFixture]
 public unsafe class WinRuntimeTests
 {
@@ -24,7 +24,7 @@ public unsafe class WinRuntimeTests
 		("Button", new[] { "Name", "okButton", "Text", "OK" }), ("TextBox", new[] { "Name", "amount", "Text", "12" }));
 
 	[Test]
-	public void J29_DescribedFormComesUpWithItsWidgetsAndFollowsTheWindowCommands()
+	public void DescribedFormComesUpWithItsWidgetsAndFollowsTheWindowCommands()
 	{
 		IntPtr desc = Orders();
 		Form form = Host.Form(desc);
@@ -52,7 +52,7 @@ public unsafe class WinRuntimeTests
 	}
 
 	[Test]
-	public void J29_RaisedEventGoesToARegisteredConsumingCallbackElseToTheHandler()
+	public void RaisedEventGoesToARegisteredConsumingCallbackElseToTheHandler()
 	{
 		IntPtr desc = Orders();
 		// The handler is given before the form is made, the callback object after.
@@ -74,7 +74,7 @@ public unsafe class WinRuntimeTests
 	// keep the form open, its closed handler hears of the close once, and a component registered for the close request
 	// gets it in run mode.
 	[Test]
-	public void J29_CommandsRenamesAndClosesGoToTheEnginesHandlers()
+	public void CommandsRenamesAndClosesGoToTheEnginesHandlers()
 	{
 		IntPtr desc = Orders();
 		var form = (obvafen.PD_WinForm)Host.Form(desc);
@@ -121,7 +121,7 @@ public unsafe class WinRuntimeTests
 	}
 
 	[Test]
-	public void J29_WindowCountAndMainWindowGlobals()
+	public void WindowCountAndMainWindowGlobals()
 	{
 		uint count = (uint)Host.Call("PD_getNumWindowDescs");
 		IntPtr first = Orders(), second = Orders();
@@ -138,7 +138,7 @@ public unsafe class WinRuntimeTests
 	}
 
 	[Test]
-	public void J30_PensAndBrushesAreAddedFoundAndDeleted()
+	public void PensAndBrushesAreAddedFoundAndDeleted()
 	{
 		Pen pen = new Pen(Color.Red, 2);
 		int handle = (int)Host.Call("addPen", pen), brush;
@@ -185,7 +185,7 @@ public unsafe class WinRuntimeTests
 
 	// The form's image and icon functions go to the shared depositories, which keep one entry per content.
 	[Test]
-	public void J30_IconsImagesAndImageListsThroughTheForm()
+	public void IconsImagesAndImageListsThroughTheForm()
 	{
 		IntPtr desc = Orders();
 		var form = (obvafen.PD_WinForm)Host.Form(desc);

@@ -1,4 +1,4 @@
-' J22: obvafen's PD_ADODB over stubs/ADODB (ODBC) against PostgreSQL on 127.0.0.1 (role and database vptest,
+' obvafen's PD_ADODB over stubs/ADODB (ODBC) against PostgreSQL on 127.0.0.1 (role and database vptest,
 ' started by tests/services/start.sh), on a table and a view that the test makes.
 Imports System.Data.Odbc
 Imports obvafen

@@ -3,7 +3,7 @@ Imports System.Diagnostics
 Imports System.Threading
 Imports obvafen
 
-' obvafen's form designer (J16) and property pages and lists (J17), tried on real windows under Xvfb
+' obvafen's form designer and property pages and lists, tried on real windows under Xvfb
 ' with the mouse and keys driven by xdotool.
 <TestFixture, Apartment(ApartmentState.STA)>
 Public Class DesignerTests
@@ -158,7 +158,7 @@ Public Class DesignerTests
     End Sub
 
     <Test>
-    Public Sub J16_EachWidgetKindIsSelectedMovedResizedNudgedDeletedUndoneAndPasted()
+    Public Sub EachWidgetKindIsSelectedMovedResizedNudgedDeletedUndoneAndPasted()
         For Each kind As String In Kinds
             Dim f As pd_wformx = NewForm()
             If kind = "Button" Then Assert.AreSame(f.getGridImage(), f.BackgroundImage, "the grid")
@@ -200,7 +200,7 @@ Public Class DesignerTests
     End Sub
 
     <Test>
-    Public Sub J16_CtrlClickAndShiftRectangleSelectSeveralWidgets()
+    Public Sub CtrlClickAndShiftRectangleSelectSeveralWidgets()
         Dim f As pd_wformx = NewForm()
         Dim a As Control = Add(f, "Button")
         Dim b As Control = PD_WidgetTools.nameToWidget(f.addWidget("TextBox", 100, 200, True), f, f)
@@ -224,7 +224,7 @@ Public Class DesignerTests
     ' page); a value set through its grid changes the widget, and the widget's property list set on
     ' a new form's widget of that kind gives the same value.
     <Test>
-    Public Sub J17_EachKindsPropertyPageEditsTheWidgetAndItsPropertyListRebuildsIt()
+    Public Sub EachKindsPropertyPageEditsTheWidgetAndItsPropertyListRebuildsIt()
         For Each kind As String In Kinds
             Dim f As pd_wformx = NewForm()
             Dim w As Control = Add(f, kind)
@@ -269,7 +269,7 @@ Public Class DesignerTests
     End Sub
 
     <Test>
-    Public Sub J17_ManagersGiveTheirOwnDefaultsAfterTheCommonOnes()
+    Public Sub ManagersGiveTheirOwnDefaultsAfterTheCommonOnes()
         Using f As New PD_WinForm()
             Assert.AreEqual("10", f.getWidgetDefPropValue("TrackBar", "Maximum"))
             Assert.AreEqual("13", f.getWidgetDefPropValue("ListBox", "ItemHeight"))

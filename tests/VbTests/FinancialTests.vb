@@ -1,4 +1,4 @@
-' J23: the financial functions of obvafen's PD_VBFinancial, through the class's own wrappers.
+' The financial functions of obvafen's PD_VBFinancial, through the class's own wrappers.
 Imports obvafen
 
 <TestFixture>

@@ -1,4 +1,4 @@
-' J21: obvafen's FTP client PD_WinNetFTP against a real vsftpd on 127.0.0.1 (user vptest, started by
+' obvafen's FTP client PD_WinNetFTP against a real vsftpd on 127.0.0.1 (user vptest, started by
 ' tests/services/start.sh), traced by 012's pd_WinTraceObject. Each test works in a new remote folder; the
 ' server is on this machine, so the test reads what arrived there from the disk.
 Imports System.IO

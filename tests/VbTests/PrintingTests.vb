@@ -1,4 +1,4 @@
-' J20: obvafen's printing, to the default queue of cups (a cups-pdf printer, set up by .ci/run), whose jobs end
+' obvafen's printing, to the default queue of cups (a cups-pdf printer, set up by .ci/run), whose jobs end
 ' as PDF files in ~/PDF; read back with poppler's pdftotext, pdffonts and pdftoppm.
 Imports System.IO
 Imports obvafen
@@ -55,7 +55,7 @@ Public Class PrintingTests
     End Function
 
     <Test>
-    Public Sub J20_PrintTextWithPageNumbersFontAndColour()
+    Public Sub PrintTextWithPageNumbersFontAndColour()
         Dim mgr As New PD_PrintMgr()
         mgr.setFont("DejaVu Serif", 20, True, False, False, False)
         mgr.setColor("Red")
@@ -73,7 +73,7 @@ Public Class PrintingTests
     End Sub
 
     <Test>
-    Public Sub J20_ScreenShotSavesTheForm()
+    Public Sub ScreenShotSavesTheForm()
         Dim origin As Point = form.PointToScreen(Point.Empty)
         form.screenShot(origin.X, origin.Y, 200, 150)
         Dim file As String = Path.Combine(Path.GetTempPath(), "form.png")
@@ -121,7 +121,7 @@ Public Class PrintingTests
 
     ' The preview shows the form's page, and the form then prints with its widgets.
     <Test>
-    Public Sub J20_PreviewAndPrintShowTheForm()
+    Public Sub PreviewAndPrintShowTheForm()
         Dim shown As Bitmap = Preview(Sub() form.printPreviewForm(False))
         Assert.That(CountPixels(shown, Function(c) c.ToArgb() = SystemColors.Control.ToArgb()), Iz.GreaterThan(1000))
         Dim text As String = Run("pdftotext", """" & PrintToPdf(Sub() form.printForm(False)) & """ -")
@@ -131,7 +131,7 @@ Public Class PrintingTests
     ' Page setup as a user does it: Landscape, then OK; the form's next print, through the print dialog, is a
     ' landscape page.
     <Test>
-    Public Sub J20_PageSetupTurnsThePrintedPage()
+    Public Sub PageSetupTurnsThePrintedPage()
         WithDialog(Of Form)(Sub() form.printPageSetup(), Sub(setup)
                                                              Find(Of RadioButton)(setup, "radio_landscape").Checked = True
                                                              setup.AcceptButton.PerformClick()

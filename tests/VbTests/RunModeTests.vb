@@ -3,7 +3,7 @@ Imports System.Linq
 Imports System.Reflection
 Imports obvafen
 
-' obvafen's run mode (J18), component editors (J19) and web-browser widget (J24), each on a real
+' obvafen's run mode, component editors and web-browser widget, each on a real
 ' window under Xvfb. The host form below stands in for the engine's window runtime: it records the
 ' events that PD_WinForm hands to its registered callbacks.
 <TestFixture, Apartment(Threading.ApartmentState.STA)>

@@ -3,7 +3,7 @@ Imports System.Linq
 Imports System.Reflection
 Imports Widgets
 
-' Widgets' dialogs (J10-J15, program settings, search), each opened under Xvfb with the callback
+' Widgets' dialogs (breakpoints, command stack, ports, exec, program settings, search), each opened under Xvfb with the callback
 ' objects and delegates the program hands them; the test ones below record what they are told.
 <TestFixture, Apartment(Threading.ApartmentState.STA)>
 Public Class WidgetsTests
