@@ -51,7 +51,7 @@ namespace pdblend
 
 		public static void PD_setUserError(int e) => userError = e;
 
-		// Start and close (J1)
+		// Start and close
 		public static void VP_setApplicationStartupPath(IntPtr path) => startupPath = Str(path);
 		public static void VP_initializeAppLayer(IntPtr form) { mainForm = form; CallUi("002_part", "VP_setMainFormIP", form); LoadModules(); }
 		public static void VP_setTextBoxIP(IntPtr p) { textBox = p; CallUi("002_part", "VP_setTextBoxIP", p); }
@@ -71,7 +71,7 @@ namespace pdblend
 		public static void VP_showHelp(IntPtr topic) { }
 		public static void VP_showHelpIndex(IntPtr topic) { }
 
-		// Program files (J2); with no program content there is nothing to write into a file.
+		// Program files; with no program content there is nothing to write into a file.
 		public static void VP_newProgram()
 		{
 			programPath = startDir = commandLineArgs = null;
@@ -125,7 +125,7 @@ namespace pdblend
 			return VP_doShowProgCommentOnLoad();
 		}
 
-		// Run and debug (J3): a step halts; continue goes on from a halt.
+		// Run and debug: a step halts; continue goes on from a halt.
 		public static byte VP_programIsRunning() => (byte)(running ? 1 : 0);
 		public static byte VP_programIsAtBreakpoint(IntPtr comp)
 		{
@@ -163,7 +163,7 @@ namespace pdblend
 		public static void VP_editCurCompArgs() { }
 		public static void VP_compViewerUpdate() { }
 
-		// Canvas and selection (J4): keys are down between UI_KEY_DOWN (0) and UI_KEY_UP (1).
+		// Canvas and selection: keys are down between UI_KEY_DOWN (0) and UI_KEY_UP (1).
 		public static int VP_drawProgram() => 0;
 		public static void VP_handleCallback(IntPtr hwnd, int uiEvent, int key, byte shift, byte ctrl, byte alt, int x, int y)
 		{
@@ -191,7 +191,7 @@ namespace pdblend
 		public static void VP_frameSelectedComponents() { }
 		public static void VP_printProgram(IntPtr hdc, byte print, byte whiteBackground, int left, int top, int right, int bottom) { }
 
-		// Component palette (J5): the dictionary holds what the modules entered (names only), so the rest finds nothing.
+		// Component palette: the dictionary holds what the modules entered (names only), so the rest finds nothing.
 		public static int VP_getNumDictCat() => categories.Count;
 		public static IntPtr VP_getDictCatName(uint cat) => cat < categories.Count ? Out(ref catNameOut, categories[(int)cat]) : IntPtr.Zero;
 		public static int VP_getDictionaryCatIndex(IntPtr name) => categories.IndexOf(Str(name));
@@ -211,7 +211,7 @@ namespace pdblend
 		}
 		public static int VP_runSCPIP() => 0;
 
-		// Console and about (J6): the console is the TextBox behind the GCHandle from VP_setTextBoxIP.
+		// Console and about: the console is the TextBox behind the GCHandle from VP_setTextBoxIP.
 		static TextBox Console() => textBox == IntPtr.Zero ? null : GCHandle.FromIntPtr(textBox).Target as TextBox;
 		public static void VP_writeToConsole(IntPtr str)
 		{
@@ -221,13 +221,13 @@ namespace pdblend
 		public static void VP_appendToConsole(IntPtr str) => Console()?.AppendText(Str(str));
 		public static IntPtr VP_getAboutMessage() => Out(ref aboutOut, typeof(Engine).Assembly.GetName().ToString());
 
-		// Program settings (J7)
+		// Program settings
 		public static IntPtr VP_getStartDir() => startDir == null ? IntPtr.Zero : Out(ref startDirOut, startDir);
 		public static void VP_setStartDir(IntPtr path) { startDir = Str(path); modified = true; }
 		public static IntPtr VP_getCommandLineArgs() => commandLineArgs == null ? IntPtr.Zero : Out(ref argsOut, commandLineArgs);
 		public static void VP_setCommandLineArgs(IntPtr args) { commandLineArgs = Str(args); modified = true; }
 
-		// Search and replace in data ports (J8): with no components nothing is found or replaced.
+		// Search and replace in data ports: with no components nothing is found or replaced.
 		public static void VP_searchDataPortText(IntPtr dialog, IntPtr search, byte inDataPorts, byte caseSensitive) { }
 		public static byte VP_replaceDataPortText(IntPtr comp, int port, IntPtr replace, IntPtr search, byte caseSensitive) => 0;
 		public static byte VP_replaceDataPortAllText(IntPtr replace, IntPtr search, byte caseSensitive) => 0;

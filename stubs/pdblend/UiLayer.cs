@@ -8,7 +8,7 @@ namespace pdblend
 {
 	public static unsafe partial class Engine
 	{
-		// Run and debug (J3): the command stack is edited through 001's VP_CmdStackEditor, as the engine does.
+		// Run and debug: the command stack is edited through 001's VP_CmdStackEditor, as the engine does.
 		public static void VP_editCmdStack()
 		{
 			Type type = PartType("001_part", "VP_CmdStackEditor");
