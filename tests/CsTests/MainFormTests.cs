@@ -48,7 +48,7 @@ public class MainFormTests
 	}
 
 	static T Field<T>(object owner, string name) =>
-		(T)owner.GetType().GetField(name, System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Public).GetValue(owner);
+		(T)owner.GetType().GetField(name, BindingFlags.Instance | BindingFlags.NonPublic | BindingFlags.Public).GetValue(owner);
 
 	[Test]
 	public void StartHandsOverTheConsoleAndCloseTakesItBack()

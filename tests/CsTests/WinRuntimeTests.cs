@@ -194,7 +194,7 @@ public unsafe class WinRuntimeTests
 		Assert.AreEqual(icon, form.addIconToIconDepository(IconOf(Color.Blue)));
 		int other = form.addIconToIconDepository(IconOf(Color.Green));
 		Assert.AreNotEqual(icon, other);
-		Assert.AreEqual(icons + 2, (int)Host.Call("pd_getNumIconsInIconDepository"));
+		Assert.AreEqual(icons + 2, Host.Call("pd_getNumIconsInIconDepository"));
 		Assert.IsTrue(form.deleteIconFromIconDepository(icon, true));
 		Assert.IsNull(form.getIconFromIconDepository(icon));
 		Assert.AreEqual(other, form.getIconHandleFromIconDepository(form.getIconFromIconDepository(other)));
