@@ -63,8 +63,7 @@ Public Class WidgetsTests
 
     ' A double-click as the list views see it: the second press arrives with Clicks = 2.
     Private Shared Sub DoubleClick(ByVal c As Control)
-        Dim down As MethodInfo = GetType(Control).GetMethod("OnMouseDown", BindingFlags.NonPublic Or BindingFlags.Instance)
-        down.Invoke(c, New Object() {New MouseEventArgs(MouseButtons.Left, 2, 5, 5, 0)})
+        GetType(Control).GetMethod("OnMouseDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, New Object() {New MouseEventArgs(MouseButtons.Left, 2, 5, 5, 0)})
         GetType(Control).GetMethod("OnDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, New Object() {EventArgs.Empty})
     End Sub
 
