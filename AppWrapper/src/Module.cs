@@ -886,9 +886,8 @@ internal partial class Module
 	{
 		Module.PD_setUserError(0);
 		// Comparing addresses, not contents: the same object passed twice skips the copy.
-		bool flag = h == entry;
 		PD_FileBinrecTblEntry* result;
-		if (flag)
+		if (h == entry)
 		{
 			result = h;
 		}
@@ -907,18 +906,15 @@ internal partial class Module
 	public unsafe static byte ni(PD_FileBinrecTblEntry* h, PD_FileBinrecTblEntry* entry)
 	{
 		Module.PD_setUserError(0);
-		bool flag = h == entry;
 		byte result;
-		if (flag)
+		if (h == entry)
 		{
 			result = 1;
 		}
 		else
 		{
 			// Both ints at offsets 0 and 4 must match; a difference in either one gives 0.
-			bool flag2 = *(int*)h == *(int*)entry && *(int*)((IntPtr)h + 4) == *(int*)((IntPtr)entry + 4);
-			bool flag3 = flag2;
-			if (flag3)
+			if (*(int*)h == *(int*)entry && *(int*)((IntPtr)h + 4) == *(int*)((IntPtr)entry + 4))
 			{
 				result = 1;
 			}
@@ -1018,9 +1014,8 @@ internal partial class Module
 	public unsafe static VP_CTX_MENU_ENTRY_DESC* oq(VP_CTX_MENU_ENTRY_DESC* h, VP_CTX_MENU_ENTRY_DESC* obj)
 	{
 		Module.PD_setUserError(0);
-		bool flag = h == obj;
 		VP_CTX_MENU_ENTRY_DESC* result;
-		if (flag)
+		if (h == obj)
 		{
 			result = h;
 		}
@@ -1040,18 +1035,15 @@ internal partial class Module
 	public unsafe static byte os(VP_CTX_MENU_ENTRY_DESC* h, VP_CTX_MENU_ENTRY_DESC* obj)
 	{
 		Module.PD_setUserError(0);
-		bool flag = h == obj;
 		byte result;
-		if (flag)
+		if (h == obj)
 		{
 			result = 1;
 		}
 		else
 		{
 			// Short-circuit evaluation: offset 12 is compared only when the strings already match.
-			bool flag2 = Module.aly((PD_StringW*)h, (PD_StringW*)obj) != 0 && *(int*)((IntPtr)h + 12) == *(int*)((IntPtr)obj + 12);
-			bool flag3 = flag2;
-			if (flag3)
+			if (Module.aly((PD_StringW*)h, (PD_StringW*)obj) != 0 && *(int*)((IntPtr)h + 12) == *(int*)((IntPtr)obj + 12))
 			{
 				result = 1;
 			}
@@ -1108,13 +1100,11 @@ internal partial class Module
 		Module.alz(pdstr, (sbyte*)0);
 		// A null string and an empty string take the same path, giving an empty pdstr and result
 		// 1.
-		bool flag = str != null && str.Length != 0;
 		int result;
-		if (flag)
+		if (str != null && str.Length != 0)
 		{
 			sbyte* ptr = Module.ov(str);
-			bool flag2 = ptr == null;
-			if (flag2)
+			if (ptr == null)
 			{
 				result = 4;
 			}
@@ -1355,9 +1345,8 @@ internal partial class Module
 	public unsafe static int afc(z* h)
 	{
 		Module.PD_setUserError(0);
-		bool flag = *(sbyte*)((IntPtr)h + 5) == 0;
 		int result;
-		if (flag)
+		if (*(sbyte*)((IntPtr)h + 5) == 0)
 		{
 			result = 0;
 		}
@@ -1398,9 +1387,8 @@ internal partial class Module
 	public unsafe static int afl(af* h)
 	{
 		Module.PD_setUserError(0);
-		bool flag = *(sbyte*)((IntPtr)h + 5) == 0;
 		int result;
-		if (flag)
+		if (*(sbyte*)((IntPtr)h + 5) == 0)
 		{
 			result = 0;
 		}
@@ -1434,9 +1422,8 @@ internal partial class Module
 	public unsafe static int afu(al* h)
 	{
 		Module.PD_setUserError(0);
-		bool flag = *(sbyte*)((IntPtr)h + 5) == 0;
 		int result;
-		if (flag)
+		if (*(sbyte*)((IntPtr)h + 5) == 0)
 		{
 			result = 0;
 		}
@@ -1470,9 +1457,8 @@ internal partial class Module
 	public unsafe static int agd(ar* h)
 	{
 		Module.PD_setUserError(0);
-		bool flag = *(sbyte*)((IntPtr)h + 5) == 0;
 		int result;
-		if (flag)
+		if (*(sbyte*)((IntPtr)h + 5) == 0)
 		{
 			result = 0;
 		}
@@ -1506,9 +1492,8 @@ internal partial class Module
 	public unsafe static int agq(ay* h)
 	{
 		Module.PD_setUserError(0);
-		bool flag = *(sbyte*)((IntPtr)h + 5) == 0;
 		int result;
-		if (flag)
+		if (*(sbyte*)((IntPtr)h + 5) == 0)
 		{
 			result = 0;
 		}
@@ -1542,9 +1527,8 @@ internal partial class Module
 	public unsafe static int agz(be* h)
 	{
 		Module.PD_setUserError(0);
-		bool flag = *(sbyte*)((IntPtr)h + 5) == 0;
 		int result;
-		if (flag)
+		if (*(sbyte*)((IntPtr)h + 5) == 0)
 		{
 			result = 0;
 		}
@@ -1578,9 +1562,8 @@ internal partial class Module
 	public unsafe static int ahm(bk* h)
 	{
 		Module.PD_setUserError(0);
-		bool flag = *(sbyte*)((IntPtr)h + 5) == 0;
 		int result;
-		if (flag)
+		if (*(sbyte*)((IntPtr)h + 5) == 0)
 		{
 			result = 0;
 		}
@@ -1614,9 +1597,8 @@ internal partial class Module
 	public unsafe static int ahr(bq* h)
 	{
 		Module.PD_setUserError(0);
-		bool flag = *(sbyte*)((IntPtr)h + 5) == 0;
 		int result;
-		if (flag)
+		if (*(sbyte*)((IntPtr)h + 5) == 0)
 		{
 			result = 0;
 		}
@@ -1650,9 +1632,8 @@ internal partial class Module
 	public unsafe static int aia(bw* h)
 	{
 		Module.PD_setUserError(0);
-		bool flag = *(sbyte*)((IntPtr)h + 5) == 0;
 		int result;
-		if (flag)
+		if (*(sbyte*)((IntPtr)h + 5) == 0)
 		{
 			result = 0;
 		}
@@ -1686,9 +1667,8 @@ internal partial class Module
 	public unsafe static int aij(db* h)
 	{
 		Module.PD_setUserError(0);
-		bool flag = *(sbyte*)((IntPtr)h + 5) == 0;
 		int result;
-		if (flag)
+		if (*(sbyte*)((IntPtr)h + 5) == 0)
 		{
 			result = 0;
 		}
