@@ -1004,7 +1004,7 @@ internal partial class Module
 
 	public unsafe static void oo(bz* h)
 	{
-		Module.abv(h, 0u, (byte)0);
+		Module.abv(h, 0u, 0);
 	}
 
 	/// <summary>
@@ -1113,7 +1113,7 @@ internal partial class Module
 				// The buffer is freed straight after alz, so alz must copy the text and not keep
 				// ptr.
 				Module.alz(pdstr, ptr);
-				Module.free((void*)ptr);
+				Module.free(ptr);
 				result = 1;
 			}
 		}
