@@ -328,8 +328,6 @@ public class AppManager
    int x, int y)
     {
      void *nativeHwnd = ipHwnd.ToPointer();
-     int nativeUIEvent = @event;
-     int nativeKey = key;
      byte nativeShift;
      if (shift == false)
       nativeShift = 0;
@@ -345,7 +343,7 @@ public class AppManager
       nativeAlt = 0;
      else
       nativeAlt = 1;
-     Module.VP_handleCallback(nativeHwnd, nativeUIEvent, nativeKey,
+     Module.VP_handleCallback(nativeHwnd, @event, key,
       nativeShift, nativeCtrl, nativeAlt, x, y);
     }
      
@@ -694,8 +692,7 @@ public class AppManager
      Module.PD_setUserError(0);
      char *returnValNative = Module.VP_getStartDir();
      if (returnValNative == null) return null;
-     string returnVal = new string(returnValNative);
-     return returnVal;
+     return new string(returnValNative);
     }
     
   public unsafe void setStartDir(string path)
@@ -713,8 +710,7 @@ public class AppManager
      Module.PD_setUserError(0);
      char *returnValNative = Module.VP_getCommandLineArgs();
      if (returnValNative == null) return null;
-     string returnVal = new string(returnValNative);
-     return returnVal;
+     return new string(returnValNative);
     }
 
   public unsafe void setCommandLineArgs(string commandLine)
@@ -792,9 +788,8 @@ public class AppManager
       nativeCaseSensitive = 1;     
      // The native call takes replace before search, the reverse of the order in which the buffers
      // were converted.
-     int replaceFunctionVal = Module.VP_replaceDataPortText(nativeCompName,
-      portIndex, nativeReplaceStr, nativeSearchStr, nativeCaseSensitive);
-     if (replaceFunctionVal == 0)
+     if (Module.VP_replaceDataPortText(nativeCompName,
+      portIndex, nativeReplaceStr, nativeSearchStr, nativeCaseSensitive) == 0)
       returnVal = false;
      else
       returnVal = true;
