@@ -22,19 +22,14 @@ namespace AppWrapper
    public unsafe IntPtr getHWND()
     {
      Module.PD_setUserError(0);
-     // The first IntPtr is overwritten at once. Only the native handle is returned, and it may be
-     // zero.
-     IntPtr retPtr = new IntPtr();
-     retPtr = new IntPtr(Module.ogl_getHWND());
-     return retPtr;
+     // Only the native handle is returned, and it may be zero.
+     return new IntPtr(Module.ogl_getHWND());
     }
     
    public unsafe IntPtr getDC()
     {
      Module.PD_setUserError(0);
-     IntPtr retPtr = new IntPtr();
-     retPtr = new IntPtr(Module.ogl_getDC());
-     return retPtr;
+     return new IntPtr(Module.ogl_getDC());
     }
 
    public void renderScene()
