@@ -156,7 +156,7 @@ namespace wellerel
 
 				if (asynchronous)
 				{
-					m_socket.BeginSend(byData, 0, byData.Length, 0, new AsyncCallback(onEndSentData), m_socket);
+					m_socket.BeginSend(byData, 0, byData.Length, SocketFlags.None, new AsyncCallback(onEndSentData), m_socket);
 				}
 				else
 				{
@@ -233,12 +233,12 @@ namespace wellerel
 						// The state flags the last block: only the zero-length send that always
 						// ends the loop carries it, so the file is reported sent once. Each pending
 						// send keeps its own buffer, so the next read goes into a new one.
-						m_socket.BeginSend(dataBuffer, 0, numBytesRead, 0, new AsyncCallback(onEndSentFile), numBytesRead == 0);
+						m_socket.BeginSend(dataBuffer, 0, numBytesRead, SocketFlags.None, new AsyncCallback(onEndSentFile), numBytesRead == 0);
 						dataBuffer = new byte[1024 * 10];
 					}
 					else
 					{
-						m_socket.Send(dataBuffer, numBytesRead, 0);
+						m_socket.Send(dataBuffer, numBytesRead, SocketFlags.None);
 					}
 				}
 				while(numBytesRead > 0);
