@@ -145,12 +145,10 @@ namespace wellerel
 
 			try
 			{
-				Object objdata = data;
-
 				if (m_encodingSend == null)
 					return false;
 
-				Byte[] byData = m_encodingSend.GetBytes(objdata.ToString());
+				Byte[] byData = m_encodingSend.GetBytes(data);
 				if (byData == null)
 					return false;
 

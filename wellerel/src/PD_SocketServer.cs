@@ -527,15 +527,13 @@ namespace wellerel
 
             try
             {
-                object dataPacket = data;
-
                 // A connection with no send encoding set sends nothing. The encoding is taken from
                 // SocketConnection, which is not shown here.
                 if (m_sockets[socketIndex].m_encodingSend == null)
                 {
                     return false;
                 }
-                byte[] byteData = m_sockets[socketIndex].m_encodingSend.GetBytes(dataPacket.ToString());
+                byte[] byteData = m_sockets[socketIndex].m_encodingSend.GetBytes(data);
                 if (byteData == null)
                 {
                     // Out of memory. Fail out.
