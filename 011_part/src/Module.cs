@@ -2450,7 +2450,7 @@ partial class Module
     public static unsafe  byte bdp(PD_CompAppInterface* h) {
         
         // The user error is cleared before the byte at offset 116 is returned.
-        PD_setUserError(((int)(0))) ;
+        PD_setUserError(0);
         return  (*((byte*)h + 116)) ;
     }
     
@@ -2487,7 +2487,7 @@ partial class Module
     
     public static unsafe  sbyte* bfe() {
         // Clears the user error state, then returns the static name string.
-        PD_setUserError(((int)(0))) ;
+        PD_setUserError(0);
         return   tp;
     }
     
@@ -2496,7 +2496,7 @@ partial class Module
         
         // Fills the three 32-bit slots of the interface block from module statics, and always
         // returns 1.
-        PD_setUserError(((int)(0))) ;
+        PD_setUserError(0);
         (*((int*)(iStruct))) = ya;
         (*((int*)((byte*)iStruct + 4))) = xr;
         (*((int*)((byte*)iStruct + 8))) = xs;
@@ -2512,13 +2512,13 @@ partial class Module
     
     /// Return Type: _Bool
     public static unsafe  byte bgp(ef* h) {
-        PD_setUserError(((int)(0))) ;
+        PD_setUserError(0);
         return  (*((byte*)h + 28)) ;
     }
     
     /// Return Type: _Bool
     public static unsafe  byte bgx(ef* h) {
-        PD_setUserError(((int)(0))) ;
+        PD_setUserError(0);
         // A zero byte at offset 20 makes the result true at once, without looking at the count.
         if (((*((byte*)h + 20)) == 0)) {
             return 1;
@@ -2532,7 +2532,7 @@ partial class Module
     public static unsafe    int bhx(ej* h) {
         
         // Resets the 8 bytes at offsets 8 to 15 and the bytes at 5 and 4, and always returns 1.
-        PD_setUserError(((int)(0))) ;
+        PD_setUserError(0);
         (*((int*)((byte*)h + 8))) = 0;
         (*((int*)((byte*)h + 8 + 4))) = 0;
         (*((sbyte*)h + 5)) = 0;
@@ -2543,7 +2543,7 @@ partial class Module
     /// Return Type: int
     public static unsafe    int bia(ej* h) {
         
-        PD_setUserError(((int)(0))) ;
+        PD_setUserError(0);
         // This is a one-shot test-and-clear of the byte at offset 5. It returns 0 when the byte is
         // already clear, and otherwise clears it and returns 1, so a second call returns 0.
         if (((*((byte*)h + 5)) == 0)) {
@@ -2565,7 +2565,7 @@ partial class Module
     public static unsafe    int bii(ej* h) {
         
         // Identical to the reset above, except that byte 4 is left set to 1 instead of 0.
-        PD_setUserError(((int)(0))) ;
+        PD_setUserError(0);
         (*((int*)((byte*)h + 8))) = 0;
         (*((int*)((byte*)h + 8 + 4))) = 0;
         (*((sbyte*)h + 5)) = 0;
@@ -2593,7 +2593,7 @@ partial class Module
     
     /// Return Type: void
     public static unsafe  void bjm(ha* h) {
-        boe(h, 0, (byte)(0));
+        boe(h, 0, 0);
     }
     
     /// Return Type: PD_DbReadCBStruct*
@@ -2641,7 +2641,7 @@ partial class Module
     /// Return Type: _Bool
     ///h: PD_CompDbAccess*
     public static unsafe  byte bkr(PD_CompDbAccess* h) {
-        PD_setUserError(((int)(0))) ;
+        PD_setUserError(0);
         // Reads the component flag at offset 112, the same offset as in the ODBC, OLE DB, print
         // and formula components.
         return  (*((byte*)h + 112)) ;
@@ -2674,18 +2674,18 @@ partial class Module
     
     /// Return Type: void
     public static unsafe  void bls(hu* h) {
-        bro(h, 0, (byte)(0));
+        bro(h, 0, 0);
     }
     
     public static unsafe  sbyte* blw() {
-        PD_setUserError(((int)(0))) ;
+        PD_setUserError(0);
         return   afy;
     }
     
     ///iStruct: PD_PubInterface*
     public static unsafe    int bmc(PD_PubInterface* iStruct) {
         
-        PD_setUserError(((int)(0))) ;
+        PD_setUserError(0);
         (*((int*)(iStruct))) = ajq;
         (*((int*)((byte*)iStruct + 4))) = aic;
         (*((int*)((byte*)iStruct + 8))) = aid;
@@ -2699,7 +2699,7 @@ partial class Module
         
         // The user error is cleared before dispatch, so any error seen afterwards comes from this
         // message.
-        PD_setUserError(((int)(0))) ;
+        PD_setUserError(0);
         int i;
         // The base process component parses the message and its public arguments first. Any result
         // above 2 is passed straight back, and the name checks below are skipped.
@@ -2745,13 +2745,13 @@ partial class Module
     
     /// Return Type: _Bool
     public static unsafe  byte bog(ha* h) {
-        PD_setUserError(((int)(0))) ;
+        PD_setUserError(0);
         return  (*((byte*)h + 28)) ;
     }
     
     /// Return Type: _Bool
     public static unsafe  byte bop(ha* h) {
-        PD_setUserError(((int)(0))) ;
+        PD_setUserError(0);
         if (((*((byte*)h + 20)) == 0)) {
             return 1;
         }
@@ -2760,13 +2760,13 @@ partial class Module
     
     /// Return Type: _Bool
     public static unsafe  byte bpi(hg* h) {
-        PD_setUserError(((int)(0))) ;
+        PD_setUserError(0);
         return  (*((byte*)h + 28)) ;
     }
     
     /// Return Type: _Bool
     public static unsafe  byte bps(hg* h) {
-        PD_setUserError(((int)(0))) ;
+        PD_setUserError(0);
         if (((*((byte*)h + 20)) == 0)) {
             return 1;
         }
@@ -2775,13 +2775,13 @@ partial class Module
     
     /// Return Type: _Bool
     public static unsafe  byte bqp(hy* h) {
-        PD_setUserError(((int)(0))) ;
+        PD_setUserError(0);
         return  (*((byte*)h + 28)) ;
     }
     
     /// Return Type: _Bool
     public static unsafe  byte bqx(hy* h) {
-        PD_setUserError(((int)(0))) ;
+        PD_setUserError(0);
         if (((*((byte*)h + 20)) == 0)) {
             return 1;
         }
@@ -2790,13 +2790,13 @@ partial class Module
     
     /// Return Type: _Bool
     public static unsafe  byte brq(hu* h) {
-        PD_setUserError(((int)(0))) ;
+        PD_setUserError(0);
         return  (*((byte*)h + 28)) ;
     }
     
     /// Return Type: _Bool
     public static unsafe  byte bsa(hu* h) {
-        PD_setUserError(((int)(0))) ;
+        PD_setUserError(0);
         if (((*((byte*)h + 20)) == 0)) {
             return 1;
         }
@@ -2806,7 +2806,7 @@ partial class Module
     /// Return Type: int
     public static unsafe    int bsz(gy* h) {
         
-        PD_setUserError(((int)(0))) ;
+        PD_setUserError(0);
         (*((int*)((byte*)h + 8))) = 0;
         (*((int*)((byte*)h + 8 + 4))) = 0;
         (*((sbyte*)h + 5)) = 0;
@@ -2817,7 +2817,7 @@ partial class Module
     /// Return Type: int
     public static unsafe    int btc(gy* h) {
         
-        PD_setUserError(((int)(0))) ;
+        PD_setUserError(0);
         if (((*((byte*)h + 5)) == 0)) {
             return 0;
         }
@@ -2835,7 +2835,7 @@ partial class Module
     /// Return Type: int
     public static unsafe    int bti(he* h) {
         
-        PD_setUserError(((int)(0))) ;
+        PD_setUserError(0);
         (*((int*)((byte*)h + 8))) = 0;
         (*((int*)((byte*)h + 8 + 4))) = 0;
         (*((sbyte*)h + 5)) = 0;
@@ -2846,7 +2846,7 @@ partial class Module
     /// Return Type: int
     public static unsafe    int btl(he* h) {
         
-        PD_setUserError(((int)(0))) ;
+        PD_setUserError(0);
         if (((*((byte*)h + 5)) == 0)) {
             return 0;
         }
@@ -2864,7 +2864,7 @@ partial class Module
     /// Return Type: int
     public static unsafe    int bty(ij* h) {
         
-        PD_setUserError(((int)(0))) ;
+        PD_setUserError(0);
         (*((int*)((byte*)h + 8))) = 0;
         (*((int*)((byte*)h + 8 + 4))) = 0;
         (*((sbyte*)h + 5)) = 0;
@@ -2875,7 +2875,7 @@ partial class Module
     /// Return Type: int
     public static unsafe    int bub(ij* h) {
         
-        PD_setUserError(((int)(0))) ;
+        PD_setUserError(0);
         if (((*((byte*)h + 5)) == 0)) {
             return 0;
         }
@@ -2893,7 +2893,7 @@ partial class Module
     /// Return Type: int
     public static unsafe    int buh(ip* h) {
         
-        PD_setUserError(((int)(0))) ;
+        PD_setUserError(0);
         (*((int*)((byte*)h + 8))) = 0;
         (*((int*)((byte*)h + 8 + 4))) = 0;
         (*((sbyte*)h + 5)) = 0;
@@ -2904,7 +2904,7 @@ partial class Module
     /// Return Type: int
     public static unsafe    int buk(ip* h) {
         
-        PD_setUserError(((int)(0))) ;
+        PD_setUserError(0);
         if (((*((byte*)h + 5)) == 0)) {
             return 0;
         }
@@ -2922,7 +2922,7 @@ partial class Module
     /// Return Type: int
     public static unsafe    int bum(gy* h) {
         
-        PD_setUserError(((int)(0))) ;
+        PD_setUserError(0);
         (*((int*)((byte*)h + 8))) = 0;
         (*((int*)((byte*)h + 8 + 4))) = 0;
         (*((sbyte*)h + 5)) = 0;
@@ -2941,7 +2941,7 @@ partial class Module
     /// Return Type: int
     public static unsafe    int buq(he* h) {
         
-        PD_setUserError(((int)(0))) ;
+        PD_setUserError(0);
         (*((int*)((byte*)h + 8))) = 0;
         (*((int*)((byte*)h + 8 + 4))) = 0;
         (*((sbyte*)h + 5)) = 0;
@@ -2968,7 +2968,7 @@ partial class Module
     /// Return Type: int
     public static unsafe    int bux(ij* h) {
         
-        PD_setUserError(((int)(0))) ;
+        PD_setUserError(0);
         (*((int*)((byte*)h + 8))) = 0;
         (*((int*)((byte*)h + 8 + 4))) = 0;
         (*((sbyte*)h + 5)) = 0;
@@ -2987,7 +2987,7 @@ partial class Module
     /// Return Type: int
     public static unsafe    int bvb(ip* h) {
         
-        PD_setUserError(((int)(0))) ;
+        PD_setUserError(0);
         (*((int*)((byte*)h + 8))) = 0;
         (*((int*)((byte*)h + 8 + 4))) = 0;
         (*((sbyte*)h + 5)) = 0;
@@ -3009,19 +3009,19 @@ partial class Module
     /// Return Type: _Bool
     ///h: PD_CompOdbc*
     public static unsafe  byte bws(PD_CompOdbc* h) {
-        PD_setUserError(((int)(0))) ;
+        PD_setUserError(0);
         return  (*((byte*)h + 112)) ;
     }
     
     public static unsafe  sbyte* bxb() {
-        PD_setUserError(((int)(0))) ;
+        PD_setUserError(0);
         return   alc;
     }
     
     ///iStruct: PD_PubInterface*
     public static unsafe    int bxh(PD_PubInterface* iStruct) {
         
-        PD_setUserError(((int)(0))) ;
+        PD_setUserError(0);
         (*((int*)(iStruct))) = amx;
         (*((int*)((byte*)iStruct + 4))) = amn;
         (*((int*)((byte*)iStruct + 8))) = amo;
@@ -3035,7 +3035,7 @@ partial class Module
         
         // Same dispatch as the database-access component: the base result wins when above 2, and
         // init/end both call one routine.
-        PD_setUserError(((int)(0))) ;
+        PD_setUserError(0);
         int i;
         // Results above 2 from the base parse end handling here.
         i = csk(((PD_ProcessComponent*)(h)), pubMesg);
@@ -3068,19 +3068,19 @@ partial class Module
     /// Return Type: _Bool
     ///h: PD_CompOleDB*
     public static unsafe  byte byq(PD_CompOleDB* h) {
-        PD_setUserError(((int)(0))) ;
+        PD_setUserError(0);
         return  (*((byte*)h + 112)) ;
     }
     
     public static unsafe  sbyte* byz() {
-        PD_setUserError(((int)(0))) ;
+        PD_setUserError(0);
         return   aod;
     }
     
     ///iStruct: PD_PubInterface*
     public static unsafe    int bzf(PD_PubInterface* iStruct) {
         
-        PD_setUserError(((int)(0))) ;
+        PD_setUserError(0);
         (*((int*)(iStruct))) = apz;
         (*((int*)((byte*)iStruct + 4))) = app;
         (*((int*)((byte*)iStruct + 8))) = apq;
@@ -3093,7 +3093,7 @@ partial class Module
     public static unsafe    int bzj(PD_CompOleDB* h, PD_PublicObjMesg* pubMesg) {
         
         // Same dispatch pattern as the ODBC component.
-        PD_setUserError(((int)(0))) ;
+        PD_setUserError(0);
         int i;
         i = csk(((PD_ProcessComponent*)(h)), pubMesg);
         if ((i > 2)) {
@@ -3127,7 +3127,7 @@ partial class Module
         
         // Clears the user error state first. The handle is then released at most once, because the
         // slot is zeroed after use.
-        PD_setUserError(((int)(0))) ;
+        PD_setUserError(0);
         uint i;
         System.IntPtr p;
         System.Runtime.InteropServices.GCHandle o;
@@ -3154,19 +3154,19 @@ partial class Module
     /// Return Type: _Bool
     ///h: PD_CompPrint*
     public static unsafe  byte cab(PD_CompPrint* h) {
-        PD_setUserError(((int)(0))) ;
+        PD_setUserError(0);
         return  (*((byte*)h + 112)) ;
     }
     
     public static unsafe  sbyte* cak() {
-        PD_setUserError(((int)(0))) ;
+        PD_setUserError(0);
         return   asw;
     }
     
     ///iStruct: PD_PubInterface*
     public static unsafe    int caq(PD_PubInterface* iStruct) {
         
-        PD_setUserError(((int)(0))) ;
+        PD_setUserError(0);
         (*((int*)(iStruct))) = aty;
         (*((int*)((byte*)iStruct + 4))) = atv;
         (*((int*)((byte*)iStruct + 8))) = atw;
@@ -3185,7 +3185,7 @@ partial class Module
     
     /// Return Type: void
     public static unsafe  void cbi(jn* h) {
-        cew(h, 0, (byte)(0));
+        cew(h, 0, 0);
     }
     
     public static unsafe  jo* cbl(jo* h, jo* i) {
@@ -3233,19 +3233,19 @@ partial class Module
     /// Return Type: _Bool
     ///h: PD_CompFormula*
     public static unsafe  byte cdd(PD_CompFormula* h) {
-        PD_setUserError(((int)(0))) ;
+        PD_setUserError(0);
         return  (*((byte*)h + 112)) ;
     }
     
     public static unsafe  sbyte* cdm() {
-        PD_setUserError(((int)(0))) ;
+        PD_setUserError(0);
         return   axv;
     }
     
     ///iStruct: PD_PubInterface*
     public static unsafe    int cds(PD_PubInterface* iStruct) {
         
-        PD_setUserError(((int)(0))) ;
+        PD_setUserError(0);
         (*((int*)(iStruct))) = azr;
         (*((int*)((byte*)iStruct + 4))) = ayx;
         (*((int*)((byte*)iStruct + 8))) = ayy;
@@ -3264,13 +3264,13 @@ partial class Module
     
     /// Return Type: _Bool
     public static unsafe  byte cey(jn* h) {
-        PD_setUserError(((int)(0))) ;
+        PD_setUserError(0);
         return  (*((byte*)h + 28)) ;
     }
     
     /// Return Type: _Bool
     public static unsafe  byte cfg(jn* h) {
-        PD_setUserError(((int)(0))) ;
+        PD_setUserError(0);
         if (((*((byte*)h + 20)) == 0)) {
             return 1;
         }
@@ -3279,13 +3279,13 @@ partial class Module
     
     /// Return Type: _Bool
     public static unsafe  byte cfz(jt* h) {
-        PD_setUserError(((int)(0))) ;
+        PD_setUserError(0);
         return  (*((byte*)h + 28)) ;
     }
     
     /// Return Type: _Bool
     public static unsafe  byte cgj(jt* h) {
-        PD_setUserError(((int)(0))) ;
+        PD_setUserError(0);
         if (((*((byte*)h + 20)) == 0)) {
             return 1;
         }
@@ -3295,7 +3295,7 @@ partial class Module
     /// Return Type: int
     public static unsafe    int chb(jl* h) {
         
-        PD_setUserError(((int)(0))) ;
+        PD_setUserError(0);
         (*((int*)((byte*)h + 8))) = 0;
         (*((int*)((byte*)h + 8 + 4))) = 0;
         (*((sbyte*)h + 5)) = 0;
@@ -3306,7 +3306,7 @@ partial class Module
     /// Return Type: int
     public static unsafe    int che(jl* h) {
         
-        PD_setUserError(((int)(0))) ;
+        PD_setUserError(0);
         if (((*((byte*)h + 5)) == 0)) {
             return 0;
         }
@@ -3324,7 +3324,7 @@ partial class Module
     /// Return Type: int
     public static unsafe    int chl(jr* h) {
         
-        PD_setUserError(((int)(0))) ;
+        PD_setUserError(0);
         (*((int*)((byte*)h + 8))) = 0;
         (*((int*)((byte*)h + 8 + 4))) = 0;
         (*((sbyte*)h + 5)) = 0;
@@ -3335,7 +3335,7 @@ partial class Module
     /// Return Type: int
     public static unsafe    int cho(jr* h) {
         
-        PD_setUserError(((int)(0))) ;
+        PD_setUserError(0);
         if (((*((byte*)h + 5)) == 0)) {
             return 0;
         }
@@ -3353,7 +3353,7 @@ partial class Module
     /// Return Type: int
     public static unsafe    int chu(jl* h) {
         
-        PD_setUserError(((int)(0))) ;
+        PD_setUserError(0);
         (*((int*)((byte*)h + 8))) = 0;
         (*((int*)((byte*)h + 8 + 4))) = 0;
         (*((sbyte*)h + 5)) = 0;
@@ -3372,7 +3372,7 @@ partial class Module
     /// Return Type: int
     public static unsafe    int chy(jr* h) {
         
-        PD_setUserError(((int)(0))) ;
+        PD_setUserError(0);
         (*((int*)((byte*)h + 8))) = 0;
         (*((int*)((byte*)h + 8 + 4))) = 0;
         (*((sbyte*)h + 5)) = 0;
@@ -3439,7 +3439,7 @@ partial class Module
     /// Return Type: _Bool
     ///h: PD_CompFunc*
     public static unsafe  byte cjn(PD_CompFunc* h) {
-        PD_setUserError(((int)(0))) ;
+        PD_setUserError(0);
         // This component's flag sits at offset 136, not the 112 used by the other components.
         return  (*((byte*)h + 136)) ;
     }
@@ -3447,19 +3447,19 @@ partial class Module
     /// Return Type: wchar_t*
     public static unsafe  char* cjq() {
         // Clears the user error state before returning the static wide string.
-        PD_setUserError(((int)(0))) ;
+        PD_setUserError(0);
         return  bbk;
     }
     
     /// Return Type: wchar_t*
     public static unsafe  char* cjr() {
-        PD_setUserError(((int)(0))) ;
+        PD_setUserError(0);
         return  bbo;
     }
     
     /// Return Type: wchar_t*
     public static unsafe  char* cjs() {
-        PD_setUserError(((int)(0))) ;
+        PD_setUserError(0);
         return  bas;
     }
     
@@ -3478,10 +3478,10 @@ partial class Module
     public static unsafe    int cjy(PD_CompFunc* h, PD_ProcessPort** lastProcPort, byte* error, PD_String* exceptionMesg) {
         
         // The user error is cleared before the caller's buffers are filled.
-        PD_setUserError(((int)(0))) ;
+        PD_setUserError(0);
         // lastProcPort is optional and is skipped when null. error is always written to and must
         // not be null.
-        if (((PD_ProcessPort**)(lastProcPort) != null)) {
+        if ((lastProcPort != null)) {
             (*((int*)(lastProcPort))) = (*((int*)((byte*)h + 12)));
         }
         (error[0]) = (*((byte*)h + 16));
@@ -3496,19 +3496,19 @@ partial class Module
     public static unsafe    int cka(PD_CompFunc* h) {
         
         // Does nothing beyond clearing the error state, and always returns 1.
-        PD_setUserError(((int)(0))) ;
+        PD_setUserError(0);
         return 1;
     }
     
     public static unsafe  sbyte* ckg() {
-        PD_setUserError(((int)(0))) ;
+        PD_setUserError(0);
         return   bbg;
     }
     
     ///iStruct: PD_PubInterface*
     public static unsafe    int ckl(PD_PubInterface* iStruct) {
         
-        PD_setUserError(((int)(0))) ;
+        PD_setUserError(0);
         (*((int*)(iStruct))) = bdf;
         (*((int*)((byte*)iStruct + 4))) = bch;
         (*((int*)((byte*)iStruct + 8))) = bci;
@@ -3518,7 +3518,7 @@ partial class Module
     public static unsafe    int ckv(ks* h) {
         
         // Zeroes the two ints at 28 and 32 and always returns 1.
-        PD_setUserError(((int)(0))) ;
+        PD_setUserError(0);
         (*((int*)((byte*)h + 28))) = 0;
         (*((int*)((byte*)h + 32))) = 0;
         return 1;
@@ -3561,13 +3561,13 @@ partial class Module
     
     /// Return Type: _Bool
     public static unsafe  byte cmw(lc* h) {
-        PD_setUserError(((int)(0))) ;
+        PD_setUserError(0);
         return  (*((byte*)h + 28)) ;
     }
     
     /// Return Type: _Bool
     public static unsafe  byte cne(lc* h) {
-        PD_setUserError(((int)(0))) ;
+        PD_setUserError(0);
         if (((*((byte*)h + 20)) == 0)) {
             return 1;
         }
@@ -3576,13 +3576,13 @@ partial class Module
     
     /// Return Type: _Bool
     public static unsafe  byte cnx(kv* h) {
-        PD_setUserError(((int)(0))) ;
+        PD_setUserError(0);
         return  (*((byte*)h + 28)) ;
     }
     
     /// Return Type: _Bool
     public static unsafe  byte coj(kv* h) {
-        PD_setUserError(((int)(0))) ;
+        PD_setUserError(0);
         // A zero byte at offset 20 short-circuits to true.
         if (((*((byte*)h + 20)) == 0)) {
             return 1;
@@ -3604,7 +3604,7 @@ partial class Module
     /// Return Type: int
     public static unsafe    int cpm(la* h) {
         
-        PD_setUserError(((int)(0))) ;
+        PD_setUserError(0);
         (*((int*)((byte*)h + 8))) = 0;
         (*((int*)((byte*)h + 8 + 4))) = 0;
         (*((sbyte*)h + 5)) = 0;
@@ -3615,7 +3615,7 @@ partial class Module
     /// Return Type: int
     public static unsafe    int cpp(la* h) {
         
-        PD_setUserError(((int)(0))) ;
+        PD_setUserError(0);
         if (((*((byte*)h + 5)) == 0)) {
             return 0;
         }
@@ -3627,7 +3627,7 @@ partial class Module
         
         // Clears the ints at 32 and 36 and sets the byte at 28 to 1. That byte is the one read
         // back by the getter on the same type.
-        PD_setUserError(((int)(0))) ;
+        PD_setUserError(0);
         (*((int*)((byte*)h + 32))) = 0;
         (*((int*)((byte*)h + 36))) = 0;
         (*((sbyte*)h + 28)) = 1;
@@ -3644,7 +3644,7 @@ partial class Module
     /// Return Type: int
     public static unsafe    int cpx(lg* h) {
         
-        PD_setUserError(((int)(0))) ;
+        PD_setUserError(0);
         (*((int*)((byte*)h + 8))) = 0;
         (*((int*)((byte*)h + 8 + 4))) = 0;
         (*((sbyte*)h + 5)) = 0;
@@ -3655,7 +3655,7 @@ partial class Module
     /// Return Type: int
     public static unsafe    int cqa(lg* h) {
         
-        PD_setUserError(((int)(0))) ;
+        PD_setUserError(0);
         if (((*((byte*)h + 5)) == 0)) {
             return 0;
         }
@@ -3666,14 +3666,14 @@ partial class Module
     public static unsafe    int cqb(kw* h) {
         
         // Sets the flag that the getter below reads from offset 4.
-        PD_setUserError(((int)(0))) ;
+        PD_setUserError(0);
         (*((sbyte*)h + 4)) = 1;
         return 1;
     }
     
     /// Return Type: _Bool
     public static unsafe  byte cqd(kw* h) {
-        PD_setUserError(((int)(0))) ;
+        PD_setUserError(0);
         return  (*((byte*)h + 4)) ;
     }
     
@@ -3687,7 +3687,7 @@ partial class Module
     /// Return Type: int
     public static unsafe    int cqh(lg* h) {
         
-        PD_setUserError(((int)(0))) ;
+        PD_setUserError(0);
         (*((int*)((byte*)h + 8))) = 0;
         (*((int*)((byte*)h + 8 + 4))) = 0;
         (*((sbyte*)h + 5)) = 0;
@@ -3706,7 +3706,7 @@ partial class Module
     /// Return Type: int
     public static unsafe    int cql(la* h) {
         
-        PD_setUserError(((int)(0))) ;
+        PD_setUserError(0);
         (*((int*)((byte*)h + 8))) = 0;
         (*((int*)((byte*)h + 8 + 4))) = 0;
         (*((sbyte*)h + 5)) = 0;
@@ -3726,7 +3726,7 @@ partial class Module
         
         // Clears the ints at 32 and 36 and sets the byte at 4 to 1. This matches the layout copied
         // by the assignment on the same type.
-        PD_setUserError(((int)(0))) ;
+        PD_setUserError(0);
         (*((int*)((byte*)h + 32))) = 0;
         (*((int*)((byte*)h + 36))) = 0;
         (*((sbyte*)h + 4)) = 1;
