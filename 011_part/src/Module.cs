@@ -3129,21 +3129,17 @@ partial class Module
         // slot is zeroed after use.
         PD_setUserError(0);
         uint i;
-        System.IntPtr p;
         System.Runtime.InteropServices.GCHandle o;
-        object obj;
         obvafen.PD_PrintMgr printMgr;
         // The int at offset 116 holds a GCHandle stored as a 32-bit value. Zero means no print
         // manager is attached.
         i = ((uint)(*((int*)((byte*)h + 116)))) ;
         if ((i != 0)) {
-            p = new System.IntPtr(i) ;
             // The handle is rebuilt from the raw value. This only works while the stored value
             // came from a GCHandle of this same process.
-            o = ((System.Runtime.InteropServices.GCHandle)(p)) ;
-            obj = o.Target;
+            o = ((System.Runtime.InteropServices.GCHandle)(new System.IntPtr(i))) ;
             // "as" yields null rather than throwing when the target is not a print manager.
-            printMgr = obj as obvafen.PD_PrintMgr;
+            printMgr = o.Target as obvafen.PD_PrintMgr;
             o.Free();
             (*((int*)((byte*)h + 116))) = 0;
         }
