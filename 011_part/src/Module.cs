@@ -2700,12 +2700,12 @@ partial class Module
         // The user error is cleared before dispatch, so any error seen afterwards comes from this
         // message.
         PD_setUserError(0);
-        int i;
+        int result;
         // The base process component parses the message and its public arguments first. Any result
         // above 2 is passed straight back, and the name checks below are skipped.
-        i = csk(((PD_ProcessComponent*)(h)), pubMesg);
-        if ((i > 2)) {
-            return i;
+        result = csk(((PD_ProcessComponent*)(h)), pubMesg);
+        if ((result > 2)) {
+            return result;
         }
         // The import slot holds the address of the message name string.
         if ((PD_strsEqual(csj(((PD_String*)(pubMesg))), (*__imp_PD_PUBMSG_INIT_PROGRAM), 0) != 0)) {
@@ -2720,7 +2720,7 @@ partial class Module
         }
         // Any message that is neither init nor end returns the base result unchanged, which is 2
         // or less here.
-        return i;
+        return result;
     }
     
     /// Return Type: unsigned int
@@ -3036,11 +3036,11 @@ partial class Module
         // Same dispatch as the database-access component: the base result wins when above 2, and
         // init/end both call one routine.
         PD_setUserError(0);
-        int i;
+        int result;
         // Results above 2 from the base parse end handling here.
-        i = csk(((PD_ProcessComponent*)(h)), pubMesg);
-        if ((i > 2)) {
-            return i;
+        result = csk(((PD_ProcessComponent*)(h)), pubMesg);
+        if ((result > 2)) {
+            return result;
         }
         // The message name is read through its import slot.
         if ((PD_strsEqual(csj(((PD_String*)(pubMesg))), (*__imp_PD_PUBMSG_INIT_PROGRAM), 0) != 0)) {
@@ -3051,7 +3051,7 @@ partial class Module
             bwn(h);
             return 1;
         }
-        return i;
+        return result;
     }
     
     /// Return Type: void
@@ -3094,10 +3094,10 @@ partial class Module
         
         // Same dispatch pattern as the ODBC component.
         PD_setUserError(0);
-        int i;
-        i = csk(((PD_ProcessComponent*)(h)), pubMesg);
-        if ((i > 2)) {
-            return i;
+        int result;
+        result = csk(((PD_ProcessComponent*)(h)), pubMesg);
+        if ((result > 2)) {
+            return result;
         }
         // Both the init and end messages call the same routine and return 1.
         if ((PD_strsEqual(csj(((PD_String*)(pubMesg))), (*__imp_PD_PUBMSG_INIT_PROGRAM), 0) != 0)) {
@@ -3108,7 +3108,7 @@ partial class Module
             byl(h);
             return 1;
         }
-        return i;
+        return result;
     }
     
     /// Return Type: void
@@ -3128,19 +3128,19 @@ partial class Module
         // Clears the user error state first. The handle is then released at most once, because the
         // slot is zeroed after use.
         PD_setUserError(0);
-        uint i;
-        System.Runtime.InteropServices.GCHandle o;
+        uint handleValue;
+        System.Runtime.InteropServices.GCHandle handle;
         obvafen.PD_PrintMgr printMgr;
         // The int at offset 116 holds a GCHandle stored as a 32-bit value. Zero means no print
         // manager is attached.
-        i = ((uint)(*((int*)((byte*)h + 116)))) ;
-        if ((i != 0)) {
+        handleValue = ((uint)(*((int*)((byte*)h + 116)))) ;
+        if ((handleValue != 0)) {
             // The handle is rebuilt from the raw value. This only works while the stored value
             // came from a GCHandle of this same process.
-            o = ((System.Runtime.InteropServices.GCHandle)(new System.IntPtr(i))) ;
+            handle = ((System.Runtime.InteropServices.GCHandle)(new System.IntPtr(handleValue))) ;
             // "as" yields null rather than throwing when the target is not a print manager.
-            printMgr = o.Target as obvafen.PD_PrintMgr;
-            o.Free();
+            printMgr = handle.Target as obvafen.PD_PrintMgr;
+            handle.Free();
             (*((int*)((byte*)h + 116))) = 0;
         }
         // Always returns 1, whether or not a handle was present.
