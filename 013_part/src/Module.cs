@@ -3743,7 +3743,7 @@ unsafe internal partial class Module
 		getWinForm(entry)?.Dispose();
 		((GCHandle)new IntPtr(*(int*)entry)).Free();
 		Marshal.FreeHGlobal((IntPtr)entry);
-		Marshal.FreeHGlobal((IntPtr)form);
+		Marshal.FreeHGlobal(form);
 		*(nint*)((nint)self + 8) = 0;
 		return 1;
 	}
@@ -3754,7 +3754,7 @@ unsafe internal partial class Module
 	/// </summary>
 	unsafe static pd_wformx winFormOf(nint form)
 	{
-		br* ptr = aaq(*(int*)((nint)form + 16), *(int*)((nint)form + 20));
+		br* ptr = aaq(*(int*)(form + 16), *(int*)(form + 20));
 		return (ptr == null) ? null : getWinForm(ptr);
 	}
 
@@ -3842,7 +3842,7 @@ unsafe internal partial class Module
 	/// </summary>
 	public unsafe static int ads(nint form, void* formIntPtr)
 	{
-		br* ptr = aaq(*(int*)((nint)form + 16), *(int*)((nint)form + 20));
+		br* ptr = aaq(*(int*)(form + 16), *(int*)(form + 20));
 		if (ptr == null)
 		{
 			return 0;
