@@ -1109,8 +1109,7 @@ unsafe internal partial class Module
 		{
 			return null;
 		}
-		nint handlePtr = new IntPtr(*(int*)ptr);
-		GCHandle handle = (GCHandle)handlePtr;
+		GCHandle handle = (GCHandle)new IntPtr(*(int*)ptr);
 		return ((pd_wformx)handle.Target).getWinFormIntPtr();
 	}
 
@@ -1750,15 +1749,13 @@ unsafe internal partial class Module
 	public unsafe static br* construct(br* self)
 	{
 		GCHandle handle = GCHandle.Alloc(null);
-		IntPtr intPtr = (IntPtr)handle;
-		*(int*)self = intPtr.ToInt32();
+		*(int*)self = ((IntPtr)handle).ToInt32();
 		return self;
 	}
 
 	public unsafe static br* assign(br* self, pd_wformx target)
 	{
-		nint handlePtr = new IntPtr(*(int*)self);
-		GCHandle handle = (GCHandle)handlePtr;
+		GCHandle handle = (GCHandle)new IntPtr(*(int*)self);
 		handle.Target = target;
 		return self;
 	}
@@ -1768,11 +1765,9 @@ unsafe internal partial class Module
 	/// </summary>
 	public unsafe static br* assign(br* self, br* other)
 	{
-		nint otherPtr = new IntPtr(*(int*)other);
-		GCHandle otherHandle = (GCHandle)otherPtr;
+		GCHandle otherHandle = (GCHandle)new IntPtr(*(int*)other);
 		pd_wformx obj = (pd_wformx)otherHandle.Target;
-		nint handlePtr = new IntPtr(*(int*)self);
-		GCHandle handle = (GCHandle)handlePtr;
+		GCHandle handle = (GCHandle)new IntPtr(*(int*)self);
 		handle.Target = obj;
 		return self;
 	}
@@ -1783,15 +1778,13 @@ unsafe internal partial class Module
 	/// </summary>
 	public unsafe static pd_wformx getWinForm(br* self)
 	{
-		nint handlePtr = new IntPtr(*(int*)self);
-		GCHandle handle = (GCHandle)handlePtr;
+		GCHandle handle = (GCHandle)new IntPtr(*(int*)self);
 		return (pd_wformx)handle.Target;
 	}
 
 	public unsafe static pd_wformx toWinForm(br* self)
 	{
-		nint handlePtr = new IntPtr(*(int*)self);
-		GCHandle handle = (GCHandle)handlePtr;
+		GCHandle handle = (GCHandle)new IntPtr(*(int*)self);
 		return (pd_wformx)handle.Target;
 	}
 
@@ -2707,8 +2700,7 @@ unsafe internal partial class Module
 		{
 			return -1;
 		}
-		nint handlePtr = new IntPtr(*(int*)Module.si);
-		GCHandle handle = (GCHandle)handlePtr;
+		GCHandle handle = (GCHandle)new IntPtr(*(int*)Module.si);
 		return ((PD_brushDepositoryManager)handle.Target).getNewHandle();
 	}
 
@@ -2726,8 +2718,7 @@ unsafe internal partial class Module
 		{
 			return -1;
 		}
-		nint handlePtr = new IntPtr(*(int*)Module.si);
-		GCHandle handle = (GCHandle)handlePtr;
+		GCHandle handle = (GCHandle)new IntPtr(*(int*)Module.si);
 		return ((PD_brushDepositoryManager)handle.Target).addBrush(brush, type);
 	}
 
@@ -2763,8 +2754,7 @@ unsafe internal partial class Module
 		{
 			return null;
 		}
-		nint handlePtr = new IntPtr(*(int*)Module.si);
-		GCHandle handle = (GCHandle)handlePtr;
+		GCHandle handle = (GCHandle)new IntPtr(*(int*)Module.si);
 		return ((PD_brushDepositoryManager)handle.Target).getBrush(brushHandle);
 	}
 
@@ -2782,8 +2772,7 @@ unsafe internal partial class Module
 		{
 			return false;
 		}
-		nint handlePtr = new IntPtr(*(int*)Module.si);
-		GCHandle handle = (GCHandle)handlePtr;
+		GCHandle handle = (GCHandle)new IntPtr(*(int*)Module.si);
 		return ((PD_brushDepositoryManager)handle.Target).deleteBrush(brushHandle, dispose);
 	}
 
@@ -2794,8 +2783,7 @@ unsafe internal partial class Module
 		{
 			return false;
 		}
-		nint handlePtr = new IntPtr(*(int*)Module.si);
-		GCHandle handle = (GCHandle)handlePtr;
+		GCHandle handle = (GCHandle)new IntPtr(*(int*)Module.si);
 		return ((PD_brushDepositoryManager)handle.Target).deleteAllBrushes(dispose);
 	}
 
@@ -2861,8 +2849,7 @@ unsafe internal partial class Module
 	/// </summary>
 	public unsafe static PD_brushDepositoryManager getBrushManager(gb* self)
 	{
-		nint handlePtr = new IntPtr(*(int*)self);
-		GCHandle handle = (GCHandle)handlePtr;
+		GCHandle handle = (GCHandle)new IntPtr(*(int*)self);
 		return (PD_brushDepositoryManager)handle.Target;
 	}
 
@@ -2881,8 +2868,7 @@ unsafe internal partial class Module
 		{
 			return -1;
 		}
-		nint handlePtr = new IntPtr(*(int*)Module.sk);
-		GCHandle handle = (GCHandle)handlePtr;
+		GCHandle handle = (GCHandle)new IntPtr(*(int*)Module.sk);
 		return ((PD_penDepositoryManager)handle.Target).addPen(pen);
 	}
 
@@ -2911,8 +2897,7 @@ unsafe internal partial class Module
 		{
 			return null;
 		}
-		nint handlePtr = new IntPtr(*(int*)Module.sk);
-		GCHandle handle = (GCHandle)handlePtr;
+		GCHandle handle = (GCHandle)new IntPtr(*(int*)Module.sk);
 		return ((PD_penDepositoryManager)handle.Target).getPen(penHandle);
 	}
 
@@ -2927,8 +2912,7 @@ unsafe internal partial class Module
 		{
 			return -1;
 		}
-		nint handlePtr = new IntPtr(*(int*)Module.sk);
-		GCHandle handle = (GCHandle)handlePtr;
+		GCHandle handle = (GCHandle)new IntPtr(*(int*)Module.sk);
 		return ((PD_penDepositoryManager)handle.Target).getPenListIndex(penHandle);
 	}
 
@@ -2943,8 +2927,7 @@ unsafe internal partial class Module
 		{
 			return false;
 		}
-		nint handlePtr = new IntPtr(*(int*)Module.sk);
-		GCHandle handle = (GCHandle)handlePtr;
+		GCHandle handle = (GCHandle)new IntPtr(*(int*)Module.sk);
 		return ((PD_penDepositoryManager)handle.Target).deletePen(penHandle, dispose);
 	}
 
@@ -2955,8 +2938,7 @@ unsafe internal partial class Module
 		{
 			return false;
 		}
-		nint handlePtr = new IntPtr(*(int*)Module.sk);
-		GCHandle handle = (GCHandle)handlePtr;
+		GCHandle handle = (GCHandle)new IntPtr(*(int*)Module.sk);
 		return ((PD_penDepositoryManager)handle.Target).deleteAllPens(dispose);
 	}
 
@@ -2987,8 +2969,7 @@ unsafe internal partial class Module
 
 	public unsafe static PD_penDepositoryManager getPenManager(gc* self)
 	{
-		nint handlePtr = new IntPtr(*(int*)self);
-		GCHandle handle = (GCHandle)handlePtr;
+		GCHandle handle = (GCHandle)new IntPtr(*(int*)self);
 		return (PD_penDepositoryManager)handle.Target;
 	}
 
@@ -3002,8 +2983,7 @@ unsafe internal partial class Module
 		{
 			return 0;
 		}
-		nint handlePtr = new IntPtr(*(int*)Module.tj);
-		GCHandle handle = (GCHandle)handlePtr;
+		GCHandle handle = (GCHandle)new IntPtr(*(int*)Module.tj);
 		return ((PD_iconDepositoryManager)handle.Target).getNumIcons();
 	}
 
@@ -3018,8 +2998,7 @@ unsafe internal partial class Module
 		{
 			return -1;
 		}
-		nint handlePtr = new IntPtr(*(int*)Module.tj);
-		GCHandle handle = (GCHandle)handlePtr;
+		GCHandle handle = (GCHandle)new IntPtr(*(int*)Module.tj);
 		return ((PD_iconDepositoryManager)handle.Target).addIcon(img);
 	}
 
@@ -3048,8 +3027,7 @@ unsafe internal partial class Module
 		{
 			return null;
 		}
-		nint handlePtr = new IntPtr(*(int*)Module.tj);
-		GCHandle handle = (GCHandle)handlePtr;
+		GCHandle handle = (GCHandle)new IntPtr(*(int*)Module.tj);
 		return ((PD_iconDepositoryManager)handle.Target).getIcon(icHandle);
 	}
 
@@ -3064,8 +3042,7 @@ unsafe internal partial class Module
 		{
 			return -1;
 		}
-		nint handlePtr = new IntPtr(*(int*)Module.tj);
-		GCHandle handle = (GCHandle)handlePtr;
+		GCHandle handle = (GCHandle)new IntPtr(*(int*)Module.tj);
 		return ((PD_iconDepositoryManager)handle.Target).getIconHandle(img, false);
 	}
 
@@ -3079,8 +3056,7 @@ unsafe internal partial class Module
 		{
 			return -1;
 		}
-		nint handlePtr = new IntPtr(*(int*)Module.tj);
-		GCHandle handle = (GCHandle)handlePtr;
+		GCHandle handle = (GCHandle)new IntPtr(*(int*)Module.tj);
 		return ((PD_iconDepositoryManager)handle.Target).getIconHandleFromListIndex(index);
 	}
 
@@ -3094,8 +3070,7 @@ unsafe internal partial class Module
 		{
 			return 0;
 		}
-		nint handlePtr = new IntPtr(*(int*)Module.tj);
-		GCHandle handle = (GCHandle)handlePtr;
+		GCHandle handle = (GCHandle)new IntPtr(*(int*)Module.tj);
 		return ((PD_iconDepositoryManager)handle.Target).getPersistableCount();
 	}
 
@@ -3106,8 +3081,7 @@ unsafe internal partial class Module
 		{
 			return false;
 		}
-		nint handlePtr = new IntPtr(*(int*)Module.tj);
-		GCHandle handle = (GCHandle)handlePtr;
+		GCHandle handle = (GCHandle)new IntPtr(*(int*)Module.tj);
 		return ((PD_iconDepositoryManager)handle.Target).setIconHandlePersistable(icHandle, persistable);
 	}
 
@@ -3118,8 +3092,7 @@ unsafe internal partial class Module
 		{
 			return false;
 		}
-		nint handlePtr = new IntPtr(*(int*)Module.tj);
-		GCHandle handle = (GCHandle)handlePtr;
+		GCHandle handle = (GCHandle)new IntPtr(*(int*)Module.tj);
 		return ((PD_iconDepositoryManager)handle.Target).resetAllIconHandlePersistable();
 	}
 
@@ -3130,8 +3103,7 @@ unsafe internal partial class Module
 		{
 			return false;
 		}
-		nint handlePtr = new IntPtr(*(int*)Module.tj);
-		GCHandle handle = (GCHandle)handlePtr;
+		GCHandle handle = (GCHandle)new IntPtr(*(int*)Module.tj);
 		return ((PD_iconDepositoryManager)handle.Target).deleteNonPersistableIcons();
 	}
 
@@ -3146,8 +3118,7 @@ unsafe internal partial class Module
 		{
 			return false;
 		}
-		nint handlePtr = new IntPtr(*(int*)Module.tj);
-		GCHandle handle = (GCHandle)handlePtr;
+		GCHandle handle = (GCHandle)new IntPtr(*(int*)Module.tj);
 		return ((PD_iconDepositoryManager)handle.Target).deleteIcon(icHandle, dispose);
 	}
 
@@ -3162,8 +3133,7 @@ unsafe internal partial class Module
 		{
 			return false;
 		}
-		nint handlePtr = new IntPtr(*(int*)Module.tj);
-		GCHandle handle = (GCHandle)handlePtr;
+		GCHandle handle = (GCHandle)new IntPtr(*(int*)Module.tj);
 		return ((PD_iconDepositoryManager)handle.Target).deleteIcon(img, dispose);
 	}
 
@@ -3174,15 +3144,13 @@ unsafe internal partial class Module
 		{
 			return false;
 		}
-		nint handlePtr = new IntPtr(*(int*)Module.tj);
-		GCHandle handle = (GCHandle)handlePtr;
+		GCHandle handle = (GCHandle)new IntPtr(*(int*)Module.tj);
 		return ((PD_iconDepositoryManager)handle.Target).deleteAllIcons(dispose);
 	}
 
 	public unsafe static PD_iconDepositoryManager getIconManager(ge* self)
 	{
-		nint handlePtr = new IntPtr(*(int*)self);
-		GCHandle handle = (GCHandle)handlePtr;
+		GCHandle handle = (GCHandle)new IntPtr(*(int*)self);
 		return (PD_iconDepositoryManager)handle.Target;
 	}
 
@@ -3216,30 +3184,26 @@ unsafe internal partial class Module
 	public unsafe static gp* construct(gp* self)
 	{
 		GCHandle handle = GCHandle.Alloc(null);
-		IntPtr intPtr = (IntPtr)handle;
-		*(int*)self = intPtr.ToInt32();
+		*(int*)self = ((IntPtr)handle).ToInt32();
 		return self;
 	}
 
 	public unsafe static gp* assign(gp* self, PD_imageDepositoryManager target)
 	{
-		nint handlePtr = new IntPtr(*(int*)self);
-		GCHandle handle = (GCHandle)handlePtr;
+		GCHandle handle = (GCHandle)new IntPtr(*(int*)self);
 		handle.Target = target;
 		return self;
 	}
 
 	public unsafe static PD_imageDepositoryManager getImageManager(gp* self)
 	{
-		nint handlePtr = new IntPtr(*(int*)self);
-		GCHandle handle = (GCHandle)handlePtr;
+		GCHandle handle = (GCHandle)new IntPtr(*(int*)self);
 		return (PD_imageDepositoryManager)handle.Target;
 	}
 
 	public unsafe static PD_imageDepositoryManager toImageManager(gp* self)
 	{
-		nint handlePtr = new IntPtr(*(int*)self);
-		GCHandle handle = (GCHandle)handlePtr;
+		GCHandle handle = (GCHandle)new IntPtr(*(int*)self);
 		return (PD_imageDepositoryManager)handle.Target;
 	}
 
@@ -3364,8 +3328,7 @@ unsafe internal partial class Module
 		{
 			return 0;
 		}
-		nint handlePtr = new IntPtr(*(int*)Module.uu);
-		GCHandle handle = (GCHandle)handlePtr;
+		GCHandle handle = (GCHandle)new IntPtr(*(int*)Module.uu);
 		return ((PD_imageListDepositoryManager)handle.Target).getNumImageLists();
 	}
 
@@ -3402,8 +3365,7 @@ unsafe internal partial class Module
 		{
 			return null;
 		}
-		nint handlePtr = new IntPtr(*(int*)Module.uu);
-		GCHandle handle = (GCHandle)handlePtr;
+		GCHandle handle = (GCHandle)new IntPtr(*(int*)Module.uu);
 		return ((PD_imageListDepositoryManager)handle.Target).getImageList(name);
 	}
 
@@ -3421,8 +3383,7 @@ unsafe internal partial class Module
 		{
 			return null;
 		}
-		nint handlePtr = new IntPtr(*(int*)Module.uu);
-		GCHandle handle = (GCHandle)handlePtr;
+		GCHandle handle = (GCHandle)new IntPtr(*(int*)Module.uu);
 		return ((PD_imageListDepositoryManager)handle.Target).getImageListNameFromIndex(index);
 	}
 
@@ -3454,8 +3415,7 @@ unsafe internal partial class Module
 		{
 			return false;
 		}
-		nint handlePtr = new IntPtr(*(int*)Module.uu);
-		GCHandle handle = (GCHandle)handlePtr;
+		GCHandle handle = (GCHandle)new IntPtr(*(int*)Module.uu);
 		return ((PD_imageListDepositoryManager)handle.Target).deleteImageList(imgList, dispose);
 	}
 
@@ -3466,15 +3426,13 @@ unsafe internal partial class Module
 		{
 			return false;
 		}
-		nint handlePtr = new IntPtr(*(int*)Module.uu);
-		GCHandle handle = (GCHandle)handlePtr;
+		GCHandle handle = (GCHandle)new IntPtr(*(int*)Module.uu);
 		return ((PD_imageListDepositoryManager)handle.Target).deleteAllImageLists(dispose);
 	}
 
 	public unsafe static PD_imageListDepositoryManager getImageListManager(gs* self)
 	{
-		nint handlePtr = new IntPtr(*(int*)self);
-		GCHandle handle = (GCHandle)handlePtr;
+		GCHandle handle = (GCHandle)new IntPtr(*(int*)self);
 		return (PD_imageListDepositoryManager)handle.Target;
 	}
 
