@@ -83,8 +83,7 @@ getWinFormIntPtr()
 	// GCHandle.Alloc(this) gives a normal handle, which keeps the form from being collected but
 	// does not pin it. Nothing here frees it, so every call adds one more live handle, and each
 	// handle keeps the form alive until it is freed.
-	GCHandle pinnedObj = GCHandle.Alloc(this);
-	h = (GCHandle)pinnedObj;
+	h = GCHandle.Alloc(this);
 
 	// The IntPtr is the handle value, not the form's address; convert it back with
 	// GCHandle.FromIntPtr.
