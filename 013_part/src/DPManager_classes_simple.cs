@@ -14,29 +14,29 @@ class PD_iconDepositoryManager {
 	/// costs m_num passes per candidate.
 	/// </summary>
 	private int getNewHandle() {
-		int c;
+		int foundHandle;
 		int i;
-		bool u;
-		bool f;
-		c = 0;
-		f = false;
+		bool handleExists;
+		bool alreadyReset;
+		foundHandle = 0;
+		alreadyReset = false;
 		while (true) {
 			i = 0;
-			u = false;
+			handleExists = false;
 			for (; i < m_num; i++) {
-				if (c == m_icSet[i].handle) u = true;
+				if (foundHandle == m_icSet[i].handle) handleExists = true;
 			}
-			if (!u) break;
-			c++;
+			if (!handleExists) break;
+			foundHandle++;
 			// The counter wrapping past int.MaxValue restarts at 0 once; a second wrap means every
 			// handle is taken and -1 is returned.
-			if (c < 0) {
-				if (f) return -1;
-				c = 0;
-				f = true;
+			if (foundHandle < 0) {
+				if (alreadyReset) return -1;
+				foundHandle = 0;
+				alreadyReset = true;
 			}
 		}
-		return c;
+		return foundHandle;
 	}
 	private int getIconIndexFromHandle(int icHandle) {
 		int i;
@@ -306,27 +306,27 @@ class PD_imageDepositoryManager {
 	private int m_num;
 	private PD_ImageEntry[] m_imgSet;
 	private int getNewHandle() {
-		int c;
+		int foundHandle;
 		int i;
-		bool u;
-		bool f;
-		c = 0;
-		f = false;
+		bool handleExists;
+		bool alreadyReset;
+		foundHandle = 0;
+		alreadyReset = false;
 		while (true) {
 			i = 0;
-			u = false;
+			handleExists = false;
 			for (; i < m_num; i++) {
-				if (c == m_imgSet[i].handle) u = true;
+				if (foundHandle == m_imgSet[i].handle) handleExists = true;
 			}
-			if (!u) break;
-			c++;
-			if (c < 0) {
-				if (f) return -1;
-				c = 0;
-				f = true;
+			if (!handleExists) break;
+			foundHandle++;
+			if (foundHandle < 0) {
+				if (alreadyReset) return -1;
+				foundHandle = 0;
+				alreadyReset = true;
 			}
 		}
-		return c;
+		return foundHandle;
 	}
 	/// <summary>
 	/// As with icons, a negative handle yields index 0 rather than -1, so callers check the sign
