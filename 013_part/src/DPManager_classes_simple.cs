@@ -68,7 +68,7 @@ class PD_iconDepositoryManager {
 		if (icHandle < 0) return false;
 		// The handle is checked through getIcon, so a slot whose icon is null would not count as
 		// taken.
-		if (null != getIcon(i = icHandle)) return false;
+		if (null != getIcon(icHandle)) return false;
 		oldIcSet = m_icSet;
 		m_icSet = new PD_IconEntry[m_num + 1];
 		if (null == m_icSet) return false;
@@ -354,7 +354,7 @@ class PD_imageDepositoryManager {
 		if (null == img) return false;
 		if (null == m_imgSet) return false;
 		if (imgHandle < 0) return false;
-		if (null != getImage(i = imgHandle)) return false;
+		if (null != getImage(imgHandle)) return false;
 		oldImgSet = m_imgSet;
 		m_imgSet = new PD_ImageEntry[m_num + 1];
 		if (null == m_imgSet) return false;
