@@ -2821,7 +2821,6 @@ unsafe internal partial class Module
 	public unsafe static int PD_deleteBrushFromBrushDepository(int brushHandle, byte dispose)
 	{
 		PD_setUserError(0);
-		int handle = brushHandle;
 		int disposeFlag;
 		if (dispose != 0)
 		{
@@ -2832,7 +2831,7 @@ unsafe internal partial class Module
 			disposeFlag = 0;
 		}
 		int result;
-		if (Module.deleteBrush(handle, disposeFlag != 0))
+		if (Module.deleteBrush(brushHandle, disposeFlag != 0))
 		{
 			result = 1;
 		}
@@ -2945,7 +2944,6 @@ unsafe internal partial class Module
 	public unsafe static int PD_deletePenFromPenDepository(int penHandle, byte dispose)
 	{
 		PD_setUserError(0);
-		int handle = penHandle;
 		int disposeFlag;
 		if (dispose != 0)
 		{
@@ -2956,7 +2954,7 @@ unsafe internal partial class Module
 			disposeFlag = 0;
 		}
 		int result;
-		if (Module.deletePen(handle, disposeFlag != 0))
+		if (Module.deletePen(penHandle, disposeFlag != 0))
 		{
 			result = 1;
 		}
