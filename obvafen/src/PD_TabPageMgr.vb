@@ -87,7 +87,7 @@ Public Class PD_TabPageMgr
                 ' widget's identity itself changes.
                 oldPropValues(0) = m_widget.Name
                 m_widget.Name = Value
-                newPropValues(0) = CStr(Value)
+                newPropValues(0) = Value
                 m_form.addEditPropCommand( _
                     oldPropValues(0), newPropValues(0), propNames, _
                     oldPropValues, newPropValues, 1)
@@ -114,7 +114,7 @@ Public Class PD_TabPageMgr
                 ' order.
                 m_widgetMgr.getDynamicPropertyValue( _
                     propNames(0), Nothing, oldPropValues(0))
-                m_widget.Text = CStr(Value)
+                m_widget.Text = Value
                 m_widgetMgr.getDynamicPropertyValue( _
                     propNames(0), Nothing, newPropValues(0))
                 m_form.addEditPropCommand( _
@@ -151,8 +151,8 @@ Public Class PD_TabPageMgr
                 propNames(0) = "ToolTip"
                 oldPropValues(0) = curToolTip
                 m_widgetMgr.setDynamicPropertyValue( _
-                    "ToolTip", Nothing, CStr(Value))
-                newPropValues(0) = CStr(Value)
+                    "ToolTip", Nothing, Value)
+                newPropValues(0) = Value
                 m_form.addEditPropCommand( _
                     m_widget.Name, m_widget.Name, propNames, _
                     oldPropValues, newPropValues, 1)
@@ -182,7 +182,7 @@ Public Class PD_TabPageMgr
                 ' the page shows no image.
                 m_widgetMgr.getDynamicPropertyValue( _
                     propNames(0), Nothing, oldPropValues(0))
-                m_widget.ImageIndex = CInt(Value)
+                m_widget.ImageIndex = Value
                 m_widgetMgr.getDynamicPropertyValue( _
                     propNames(0), Nothing, newPropValues(0))
                 m_form.addEditPropCommand( _
@@ -235,7 +235,7 @@ Public Class PD_TabPageMgr
                 Return (m_widget.AllowDrop)
             End Get
             Set(ByVal Value As System.Boolean)
-                m_widget.AllowDrop = CBool(Value)
+                m_widget.AllowDrop = Value
             End Set
         End Property
         <Browsable(False)> _
@@ -244,7 +244,7 @@ Public Class PD_TabPageMgr
                 Return (m_widget.Anchor)
             End Get
             Set(ByVal Value As System.Windows.Forms.AnchorStyles)
-                m_widget.Anchor = CType(Value, System.Windows.Forms.AnchorStyles)
+                m_widget.Anchor = Value
             End Set
         End Property
         <AlwaysVisible()> _
@@ -263,7 +263,7 @@ Public Class PD_TabPageMgr
                 propNames(0) = "AutoScroll"
                 m_widgetMgr.getDynamicPropertyValue( _
                     propNames(0), Nothing, oldPropValues(0))
-                m_widget.AutoScroll = CBool(Value)
+                m_widget.AutoScroll = Value
                 m_widgetMgr.getDynamicPropertyValue( _
                     propNames(0), Nothing, newPropValues(0))
                 m_form.addEditPropCommand( _
@@ -278,7 +278,7 @@ Public Class PD_TabPageMgr
                 Return (m_widget.AutoScrollMargin)
             End Get
             Set(ByVal Value As System.Drawing.Size)
-                m_widget.AutoScrollMargin = CType(Value, System.Drawing.Size)
+                m_widget.AutoScrollMargin = Value
             End Set
         End Property
         <Browsable(False)> _
@@ -287,7 +287,7 @@ Public Class PD_TabPageMgr
                 Return (m_widget.AutoScrollMinSize)
             End Get
             Set(ByVal Value As System.Drawing.Size)
-                m_widget.AutoScrollMinSize = CType(Value, System.Drawing.Size)
+                m_widget.AutoScrollMinSize = Value
             End Set
         End Property
         <AlwaysVisible()> _
@@ -306,7 +306,7 @@ Public Class PD_TabPageMgr
                 propNames(0) = "BackColor"
                 m_widgetMgr.getDynamicPropertyValue( _
                     propNames(0), Nothing, oldPropValues(0))
-                m_widget.BackColor = CType(Value, System.Drawing.Color)
+                m_widget.BackColor = Value
                 m_widgetMgr.getDynamicPropertyValue( _
                     propNames(0), Nothing, newPropValues(0))
                 m_form.addEditPropCommand( _
@@ -333,15 +333,15 @@ Public Class PD_TabPageMgr
                 propNames(0) = "BackgroundImage"
                 m_widgetMgr.getDynamicPropertyValue( _
                     propNames(0), Nothing, oldPropValues(0))
-                m_widget.BackgroundImage = CType(Value, System.Drawing.Image)
+                m_widget.BackgroundImage = Value
                 ' The new value is recorded as the image's depository handle rather than the image
                 ' itself. An image already in the depository reuses its handle instead of being
                 ' added a second time.
                 Dim prevHandle As Integer = m_form.getImageHandleFromImageDepository( _
-                    CType(Value, System.Drawing.Image))
+                    Value)
                 If (prevHandle < 0) Then
                     prevHandle = m_form.addImageToImageDepository( _
-                        CType(Value, System.Drawing.Image))
+                        Value)
                 End If
                 newPropValues(0) = CStr(PD_WinTypeMgr.strToInt(CStr(prevHandle)))
                 m_form.addEditPropCommand( _
@@ -366,7 +366,7 @@ Public Class PD_TabPageMgr
                 propNames(0) = "BorderStyle"
                 m_widgetMgr.getDynamicPropertyValue( _
                     propNames(0), Nothing, oldPropValues(0))
-                m_widget.BorderStyle = CType(Value, System.Windows.Forms.BorderStyle)
+                m_widget.BorderStyle = Value
                 m_widgetMgr.getDynamicPropertyValue( _
                     propNames(0), Nothing, newPropValues(0))
                 m_form.addEditPropCommand( _
@@ -381,7 +381,7 @@ Public Class PD_TabPageMgr
                 Return (m_widget.CausesValidation)
             End Get
             Set(ByVal Value As System.Boolean)
-                m_widget.CausesValidation = CBool(Value)
+                m_widget.CausesValidation = Value
             End Set
         End Property
         <Browsable(False)> _
@@ -390,7 +390,7 @@ Public Class PD_TabPageMgr
                 Return (m_widget.ContextMenu)
             End Get
             Set(ByVal Value As System.Windows.Forms.ContextMenu)
-                m_widget.ContextMenu = CType(Value, System.Windows.Forms.ContextMenu)
+                m_widget.ContextMenu = Value
             End Set
         End Property
         <AlwaysVisible()> _
@@ -409,7 +409,7 @@ Public Class PD_TabPageMgr
                 propNames(0) = "Cursor"
                 m_widgetMgr.getDynamicPropertyValue( _
                     propNames(0), Nothing, oldPropValues(0))
-                m_widget.Cursor = CType(Value, System.Windows.Forms.Cursor)
+                m_widget.Cursor = Value
                 m_widgetMgr.getDynamicPropertyValue( _
                     propNames(0), Nothing, newPropValues(0))
                 m_form.addEditPropCommand( _
@@ -460,7 +460,7 @@ Public Class PD_TabPageMgr
                     propNames(3), Nothing, oldPropValues(3))
                 m_widgetMgr.getDynamicPropertyValue( _
                     propNames(4), Nothing, oldPropValues(4))
-                m_widget.Dock = CType(Value, System.Windows.Forms.DockStyle)
+                m_widget.Dock = Value
                 m_widgetMgr.getDynamicPropertyValue( _
                     propNames(0), Nothing, newPropValues(0))
                 m_widgetMgr.getDynamicPropertyValue( _
@@ -507,7 +507,7 @@ Public Class PD_TabPageMgr
                 Else
                     oldPropValues(0) = "FALSE"
                 End If
-                PD_WidgetMgr.setEnabledControlStr(m_widget, CBool(Value))
+                PD_WidgetMgr.setEnabledControlStr(m_widget, Value)
                 If (PD_WidgetMgr.isEnabledControl(m_widget) = True) Then
                     newPropValues(0) = "TRUE"
                 Else
@@ -535,7 +535,7 @@ Public Class PD_TabPageMgr
                 propNames(0) = "Font"
                 m_widgetMgr.getDynamicPropertyValue( _
                     propNames(0), Nothing, oldPropValues(0))
-                m_widget.Font = CType(Value, System.Drawing.Font)
+                m_widget.Font = Value
                 m_widgetMgr.getDynamicPropertyValue( _
                     propNames(0), Nothing, newPropValues(0))
                 m_form.addEditPropCommand( _
@@ -560,7 +560,7 @@ Public Class PD_TabPageMgr
                 propNames(0) = "ForeColor"
                 m_widgetMgr.getDynamicPropertyValue( _
                     propNames(0), Nothing, oldPropValues(0))
-                m_widget.ForeColor = CType(Value, System.Drawing.Color)
+                m_widget.ForeColor = Value
                 m_widgetMgr.getDynamicPropertyValue( _
                     propNames(0), Nothing, newPropValues(0))
                 m_form.addEditPropCommand( _
@@ -575,7 +575,7 @@ Public Class PD_TabPageMgr
                 Return (m_widget.ImeMode)
             End Get
             Set(ByVal Value As System.Windows.Forms.ImeMode)
-                m_widget.ImeMode = CType(Value, System.Windows.Forms.ImeMode)
+                m_widget.ImeMode = Value
             End Set
         End Property
         <AlwaysVisible()> _
@@ -599,7 +599,7 @@ Public Class PD_TabPageMgr
                     propNames(0), Nothing, oldPropValues(0))
                 m_widgetMgr.getDynamicPropertyValue( _
                     propNames(1), Nothing, oldPropValues(1))
-                m_widget.Location = CType(Value, System.Drawing.Point)
+                m_widget.Location = Value
                 m_widgetMgr.getDynamicPropertyValue( _
                     propNames(0), Nothing, newPropValues(0))
                 m_widgetMgr.getDynamicPropertyValue( _
@@ -616,7 +616,7 @@ Public Class PD_TabPageMgr
                 Return (m_widget.RightToLeft)
             End Get
             Set(ByVal Value As System.Windows.Forms.RightToLeft)
-                m_widget.RightToLeft = CType(Value, System.Windows.Forms.RightToLeft)
+                m_widget.RightToLeft = Value
             End Set
         End Property
         <AlwaysVisible()> _
@@ -640,7 +640,7 @@ Public Class PD_TabPageMgr
                     propNames(0), Nothing, oldPropValues(0))
                 m_widgetMgr.getDynamicPropertyValue( _
                     propNames(1), Nothing, oldPropValues(1))
-                m_widget.Size = CType(Value, System.Drawing.Size)
+                m_widget.Size = Value
                 m_widgetMgr.getDynamicPropertyValue( _
                     propNames(0), Nothing, newPropValues(0))
                 m_widgetMgr.getDynamicPropertyValue( _
@@ -668,7 +668,7 @@ Public Class PD_TabPageMgr
                 propNames(0) = "TabIndex"
                 m_widgetMgr.getDynamicPropertyValue( _
                     propNames(0), Nothing, oldPropValues(0))
-                m_widget.TabIndex = CInt(Value)
+                m_widget.TabIndex = Value
                 m_widgetMgr.getDynamicPropertyValue( _
                     propNames(0), Nothing, newPropValues(0))
                 m_form.addEditPropCommand( _
@@ -683,7 +683,7 @@ Public Class PD_TabPageMgr
                 Return (m_widget.TabStop)
             End Get
             Set(ByVal Value As System.Boolean)
-                m_widget.TabStop = CBool(Value)
+                m_widget.TabStop = Value
             End Set
         End Property
         <Browsable(False)> _
@@ -692,7 +692,7 @@ Public Class PD_TabPageMgr
                 Return (m_widget.Tag)
             End Get
             Set(ByVal Value As Object)
-                m_widget.Tag = CType(Value, Object)
+                m_widget.Tag = Value
             End Set
         End Property
         <Browsable(False)> _
@@ -701,7 +701,7 @@ Public Class PD_TabPageMgr
                 Return (m_widget.ToolTipText)
             End Get
             Set(ByVal Value As System.String)
-                m_widget.ToolTipText = CStr(Value)
+                m_widget.ToolTipText = Value
             End Set
         End Property
         <AlwaysVisible()> _
@@ -725,7 +725,7 @@ Public Class PD_TabPageMgr
                 Else
                     oldPropValues(0) = "FALSE"
                 End If
-                PD_WidgetMgr.setVisibleControlStr(m_widget, CBool(Value))
+                PD_WidgetMgr.setVisibleControlStr(m_widget, Value)
                 If (PD_WidgetMgr.isVisibleControl(m_widget) = True) Then
                     newPropValues(0) = "TRUE"
                 Else
@@ -847,7 +847,7 @@ Public Class PD_TabPageMgr
             If (tabPageControl.AutoScroll = False) Then
                 Me.removeProperty("AutoScroll")
             Else
-                Me.setProperty("AutoScroll", PD_WinTypeMgr.getBoolName(CBool(tabPageControl.AutoScroll)))
+                Me.setProperty("AutoScroll", PD_WinTypeMgr.getBoolName(tabPageControl.AutoScroll))
             End If
             If (StrComp(PD_WinTypeMgr.getBorderStyleName(tabPageControl.BorderStyle), DEF_BORDER_STYLE) = 0) Then
                 Me.removeProperty("BorderStyle")
@@ -913,15 +913,15 @@ Public Class PD_TabPageMgr
         ' A property missing from the list resets the control to its default, so removing a
         ' property is how a page returns to AutoScroll False, BorderStyle None or no image.
         If (curIndex >= 0) Then
-            assignedControl.AutoScroll = CBool(PD_WinTypeMgr.getBoolFromName(m_propList(curIndex).value))
+            assignedControl.AutoScroll = PD_WinTypeMgr.getBoolFromName(m_propList(curIndex).value)
         Else
             assignedControl.AutoScroll = False
         End If
         curIndex = Me.findPropertyIndex("BorderStyle")
         If (curIndex >= 0) Then
-            assignedControl.BorderStyle = CType(PD_WinTypeMgr.getBorderStyleFromName(m_propList(curIndex).value), BorderStyle)
+            assignedControl.BorderStyle = PD_WinTypeMgr.getBorderStyleFromName(m_propList(curIndex).value)
         Else
-            assignedControl.BorderStyle = CType(PD_WinTypeMgr.getBorderStyleFromName(DEF_BORDER_STYLE), BorderStyle)
+            assignedControl.BorderStyle = PD_WinTypeMgr.getBorderStyleFromName(DEF_BORDER_STYLE)
         End If
         curIndex = Me.findPropertyIndex("ImageIndex")
         If (curIndex >= 0) Then
@@ -931,7 +931,7 @@ Public Class PD_TabPageMgr
             If (intValue < 0) Then
                 intValue = -1
             End If
-            assignedControl.ImageIndex = CInt(intValue)
+            assignedControl.ImageIndex = intValue
         Else
             assignedControl.ImageIndex = -1
         End If
@@ -1022,7 +1022,7 @@ Public Class PD_TabPageMgr
         End If
 
         If (StrComp(name, "AutoScroll") = 0) Then
-            value = PD_WinTypeMgr.getBoolName(CBool(pdProp.AutoScroll))
+            value = PD_WinTypeMgr.getBoolName(pdProp.AutoScroll)
             Return (True)
         ElseIf (StrComp(name, "BorderStyle") = 0) Then
             value = PD_WinTypeMgr.getBorderStyleName(pdProp.BorderStyle)
@@ -1084,7 +1084,7 @@ Public Class PD_TabPageMgr
                 If (intValue < 0) Then
                     intValue = -1
                 End If
-                pdProp.ImageIndex = CInt(intValue)
+                pdProp.ImageIndex = intValue
                 Return (True)
             End If
         Catch ex As Exception
