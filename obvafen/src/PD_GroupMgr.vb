@@ -98,10 +98,10 @@ Public Class PD_GroupMgr
 
         <Browsable(false)> Overloads Property Anchor() As System.Windows.Forms.AnchorStyles
             Get
-                Return CType(m_widget.Anchor, System.Windows.Forms.AnchorStyles)
+                Return m_widget.Anchor
             End Get
             Set(ByVal Value As System.Windows.Forms.AnchorStyles)
-                m_widget.Anchor = CType(Value, System.Windows.Forms.AnchorStyles)
+                m_widget.Anchor = Value
             End Set
         End Property
 

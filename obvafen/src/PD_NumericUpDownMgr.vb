@@ -645,7 +645,7 @@ Public Class PD_NumericUpDownMgr
         End Property
         <System.ComponentModel.Browsable(True), AlwaysVisible()> Public Overloads Property BackgroundImage() As Image
             Get
-                Return CType(m_widget.BackgroundImage, Image)
+                Return m_widget.BackgroundImage
             End Get
             Set(ByVal value As Image)
                 Dim imgHandle As Integer

@@ -610,7 +610,7 @@ REM 		'NOTE: Items that need additional conversion later in this class
             Set(ByVal Value As System.Windows.Forms.TabAlignment)
                 ' An edit command is added only when the value actually changes, so reselecting
                 ' the same value adds nothing to the undo history.
-                If Not CType(m_widget.Alignment, System.Windows.Forms.TabAlignment).Equals(Value) Then
+                If Not m_widget.Alignment.Equals(Value) Then
 
                     'Alignment
                     Dim propNames(1) As String
@@ -654,7 +654,7 @@ REM 		'NOTE: Items that need additional conversion later in this class
                 Return m_widget.Appearance
             End Get
             Set(ByVal Value As System.Windows.Forms.TabAppearance)
-                If Not CType(m_widget.Appearance, System.Windows.Forms.TabAppearance).Equals(Value) Then
+                If Not m_widget.Appearance.Equals(Value) Then
 
                     'Appearance
                     Dim propNames(1) As String
@@ -1040,10 +1040,10 @@ REM 		'NOTE: Items that need additional conversion later in this class
 
         <System.ComponentModel.BrowsableAttribute(False)> Public Property Padding() As System.Drawing.Point
             Get
-                Return CType(m_widget, TabControl).Padding
+                Return m_widget.Padding
             End Get
             Set(ByVal Value As System.Drawing.Point)
-                CType(m_widget, TabControl).Padding = Value
+                m_widget.Padding = Value
             End Set
         End Property
 
@@ -1058,10 +1058,10 @@ REM 		'NOTE: Items that need additional conversion later in this class
 
         <System.ComponentModel.BrowsableAttribute(False)> Public Property ShowToolTips() As Boolean
             Get
-                Return CType(m_widget, TabControl).ShowToolTips
+                Return m_widget.ShowToolTips
             End Get
             Set(ByVal Value As Boolean)
-                CType(m_widget, TabControl).ShowToolTips = Value
+                m_widget.ShowToolTips = Value
             End Set
         End Property
 
@@ -1133,7 +1133,7 @@ REM 		'NOTE: Items that need additional conversion later in this class
 
         <System.ComponentModel.BrowsableAttribute(False)> Public Overloads Property TabPages() As System.Windows.Forms.TabControl.TabPageCollection
             Get
-                Return CType(m_widget, TabControl).TabPages
+                Return m_widget.TabPages
             End Get
             Set(ByVal Value As System.Windows.Forms.TabControl.TabPageCollection)
             End Set
