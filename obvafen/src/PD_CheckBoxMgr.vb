@@ -298,7 +298,7 @@ Public Class PD_CheckBoxMgr
                 c.Checked = PD_WinTypeMgr.getBoolFromName(value)
                 Return (True)
             ElseIf (name = "Image") Then
-                i = CInt(PD_WinTypeMgr.strToInt(value))
+                i = PD_WinTypeMgr.strToInt(value)
 
                 ' A negative handle such as "-1" clears the image. This matches the value
                 ' reported for a CheckBox that has no image.
@@ -323,7 +323,7 @@ Public Class PD_CheckBoxMgr
                 c.ImageAlign = PD_WinTypeMgr.getContentAlignFromName(value)
                 Return (True)
             ElseIf (name = "ImageFromImageDep") Then 'special command for undo tasks
-                i = CInt(PD_WinTypeMgr.strToInt(value))
+                i = PD_WinTypeMgr.strToInt(value)
                 c.Image = m_form.getImageFromImageDepository(i)
             End If
 

@@ -1700,7 +1700,7 @@ Public Class PD_DataGridMgr
         propIndex = findPropertyIndex("CaptionText")
         If (propIndex >= 0) Then
             ' The stored text is used as is.
-            myControl.CaptionText = CType(m_propList(propIndex).value, String)
+            myControl.CaptionText = m_propList(propIndex).value
         Else
             myControl.CaptionText = ""
         End If
@@ -2147,7 +2147,7 @@ Public Class PD_DataGridMgr
             If name = "CaptionBackColor" Then myControl.CaptionBackColor = getColorFromName(value) : generated = True : GoTo BYPASSEXIT
             If name = "CaptionFont" Then myControl.CaptionFont = getFontFromName(value) : generated = True : GoTo BYPASSEXIT
             If name = "CaptionForeColor" Then myControl.CaptionForeColor = getColorFromName(value) : generated = True : GoTo BYPASSEXIT
-            If name = "CaptionText" Then myControl.CaptionText = CType(value, String) : generated = True : GoTo BYPASSEXIT
+            If name = "CaptionText" Then myControl.CaptionText = value : generated = True : GoTo BYPASSEXIT
             If name = "CaptionVisible" Then myControl.CaptionVisible = getBoolFromName(value) : generated = True : GoTo BYPASSEXIT
             If name = "ColumnHeadersVisible" Then myControl.ColumnHeadersVisible = getBoolFromName(value) : generated = True : GoTo BYPASSEXIT
             ' "Disconnect" is an action, not a stored setting. It detaches the data source and

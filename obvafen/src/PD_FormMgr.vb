@@ -64,7 +64,7 @@ Public Class PD_FormMgr
 		' 0.
 		If name = "MaximumSizeX" Then Return CStr(0)
 		If name = "MaximumSizeY" Then Return CStr(0)
-		If name = "MenuItems" Then Return CStr("")
+		If name = "MenuItems" Then Return ""
 		If name = "MinimizeBox" Then Return "TRUE"
 		If name = "MinimumSizeX" Then Return CStr(0)
 		If name = "MinimumSizeY" Then Return CStr(0)

@@ -1074,11 +1074,11 @@ Public Class PD_MonthCalendarMgr
 		End If
 
 		If StrComp(name, "FirstDayOfWeek") = 0 Then
-			Return (CStr(DEF_FIRST_DAY_OF_WEEK))
+			Return (DEF_FIRST_DAY_OF_WEEK)
 		End If
 
 		If StrComp(name, "MaxDate") = 0 Then
-			Return (CStr(DEF_MAX_DATE))
+			Return (DEF_MAX_DATE)
 		End If
 
 		If StrComp(name, "MaxSelectionCount") = 0 Then
@@ -1086,7 +1086,7 @@ Public Class PD_MonthCalendarMgr
 		End If
 
 		If StrComp(name, "MinDate") = 0 Then
-			Return (CStr(DEF_MIN_DATE))
+			Return (DEF_MIN_DATE)
 		End If
 
 		If StrComp(name, "ScrollChange") = 0 Then
@@ -1097,20 +1097,20 @@ Public Class PD_MonthCalendarMgr
 			' The default selection is today, clamped into the default range.
 			' assignPropertiesToControl uses today for an absent value as well.
 			If Date.Today < CDate(DEF_MIN_DATE) Then _
-				Return (CStr(DEF_MIN_DATE))
+				Return (DEF_MIN_DATE)
 
 			If Date.Today > CDate(DEF_MAX_DATE) Then _
-				Return (CStr(DEF_MAX_DATE))
+				Return (DEF_MAX_DATE)
 
 			Return (Date.Today.ToShortDateString().ToString())
 		End If
 
 		If StrComp(name, "SelectionStart") = 0 Then
 			If Date.Today < CDate(DEF_MIN_DATE) Then _
-				Return (CStr(DEF_MIN_DATE))
+				Return (DEF_MIN_DATE)
 
 			If Date.Today > CDate(DEF_MAX_DATE) Then _
-				Return (CStr(DEF_MAX_DATE))
+				Return (DEF_MAX_DATE)
 
 			Return (Date.Today.ToShortDateString().ToString())
 		End If

@@ -175,7 +175,7 @@ Public Class PD_RadioButtonMgr
             ElseIf (name = "Checked") Then
                 c.Checked = PD_WinTypeMgr.getBoolFromName(value)
             ElseIf (name = "Image" Or name = "ImageFromImageDep") Then
-                i = CInt(PD_WinTypeMgr.strToInt(value))
+                i = PD_WinTypeMgr.strToInt(value)
                 If (i < 0) Then
                     c.Image = Nothing
                 Else

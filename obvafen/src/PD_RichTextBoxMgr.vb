@@ -325,14 +325,14 @@ Public Class PD_RichTextBoxMgr
 
         index = findPropertyIndex("BorderStyle")
         If index >= 0 Then
-            wgt.BorderStyle = PD_WinTypeMgr.getBorderStyleFromName(CStr(m_propList(index).value))
+            wgt.BorderStyle = PD_WinTypeMgr.getBorderStyleFromName(m_propList(index).value)
         Else
             wgt.BorderStyle = PD_WinTypeMgr.getBorderStyleFromName(DEF_BORDER_STYLE)
         End If
 
         index = findPropertyIndex("BulletIndent")
         If index >= 0 Then
-            wgt.BulletIndent = PD_WinTypeMgr.strToInt(CStr(m_propList(index).value))
+            wgt.BulletIndent = PD_WinTypeMgr.strToInt(m_propList(index).value)
         Else
             wgt.BulletIndent = 0
         End If
@@ -350,7 +350,7 @@ Public Class PD_RichTextBoxMgr
 
         index = findPropertyIndex("MaxLength")
         If index >= 0 Then
-            wgt.MaxLength = PD_WinTypeMgr.strToInt(CStr(m_propList(index).value))
+            wgt.MaxLength = PD_WinTypeMgr.strToInt(m_propList(index).value)
         Else
             wgt.MaxLength = DEF_MAXLENGTH
         End If
@@ -379,21 +379,21 @@ Public Class PD_RichTextBoxMgr
 
         index = findPropertyIndex("RightMargin")
         If index >= 0 Then
-            wgt.RightMargin = PD_WinTypeMgr.strToInt(CStr(m_propList(index).value))
+            wgt.RightMargin = PD_WinTypeMgr.strToInt(m_propList(index).value)
         Else
             wgt.RightMargin = 0
         End If
 
         index = findPropertyIndex("ScrollBars")
         If index >= 0 Then
-            wgt.ScrollBars = PD_WinTypeMgr.getRichTextBoxScrollBarsFromName(CStr(m_propList(index).value))
+            wgt.ScrollBars = PD_WinTypeMgr.getRichTextBoxScrollBarsFromName(m_propList(index).value)
         Else
             wgt.ScrollBars = PD_WinTypeMgr.getRichTextBoxScrollBarsFromName(DEF_SCROLLBARS)
         End If
 
         index = findPropertyIndex("SelectionFont")
         If index >= 0 Then
-            wgt.SelectionFont = PD_WinTypeMgr.getFontFromName(CStr(m_propList(index).value))
+            wgt.SelectionFont = PD_WinTypeMgr.getFontFromName(m_propList(index).value)
         Else
             wgt.SelectionFont = PD_WinTypeMgr.getFontFromName(DEF_SELFONT)
         End If
@@ -422,7 +422,7 @@ Public Class PD_RichTextBoxMgr
 
         index = findPropertyIndex("ZoomFactor")
         If index >= 0 Then
-            value = PD_WinTypeMgr.strToInt(CStr(m_propList(index).value))
+            value = PD_WinTypeMgr.strToInt(m_propList(index).value)
             ' The zoom is clamped to 1 through 63, so "0" becomes 1, "100" becomes 63, and "2"
             ' stays 2.
             If value < 1 Then
