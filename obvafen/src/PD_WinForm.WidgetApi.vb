@@ -580,18 +580,18 @@ Partial Public Class PD_WinForm
 
         ' Add the new drag drop rule
         ReDim Preserve m_dragDropRules(m_numDragDropRules + 1)
-        m_dragDropRules(CInt(m_numDragDropRules)).destWidget = destWidget
-        m_dragDropRules(CInt(m_numDragDropRules)).dragDataType = dragDataType
+        m_dragDropRules(m_numDragDropRules).destWidget = destWidget
+        m_dragDropRules(m_numDragDropRules).dragDataType = dragDataType
 
         If (dragCommand = "Copy") Then
-            m_dragDropRules(CInt(m_numDragDropRules)).dragCommand = DragDropEffects.Copy
+            m_dragDropRules(m_numDragDropRules).dragCommand = DragDropEffects.Copy
         ElseIf (dragCommand = "Link") Then
-            m_dragDropRules(CInt(m_numDragDropRules)).dragCommand = DragDropEffects.Link
+            m_dragDropRules(m_numDragDropRules).dragCommand = DragDropEffects.Link
         ElseIf (dragCommand = "Move") Then
-            m_dragDropRules(CInt(m_numDragDropRules)).dragCommand = DragDropEffects.Move
+            m_dragDropRules(m_numDragDropRules).dragCommand = DragDropEffects.Move
         Else
             ' Any command other than "Copy", "Link" or "Move" is stored as None.
-            m_dragDropRules(CInt(m_numDragDropRules)).dragCommand = DragDropEffects.None
+            m_dragDropRules(m_numDragDropRules).dragCommand = DragDropEffects.None
         End If
 
         m_numDragDropRules = m_numDragDropRules + 1
@@ -697,7 +697,7 @@ Partial Public Class PD_WinForm
             Exit Sub
         End If
 
-        For i = 0 To CInt(numItems - 1)
+        For i = 0 To numItems - 1
             Dim thisItem As New MenuItem(items(i))
             If IsNothing(thisItem) Then
                 Exit Sub
