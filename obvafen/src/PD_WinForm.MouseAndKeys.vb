@@ -572,7 +572,7 @@ Partial Public Class PD_WinForm
         End If
 
         'delete
-        If (e.KeyCode = 46) Then
+        If (e.KeyCode = Keys.Delete) Then
             If m_numSelWidgets = 0 Then
                 Return
             End If
@@ -598,7 +598,7 @@ Partial Public Class PD_WinForm
             deleteObjects()
             Me.Refresh()
             'c
-        ElseIf e.KeyCode = 67 Then
+        ElseIf e.KeyCode = Keys.C Then
             ' Clearing the cut flag marks the buffer as a copy, so later pastes keep it.
             m_cutCopyObjects = False
             If m_numSelWidgets = 0 Then
@@ -610,7 +610,7 @@ Partial Public Class PD_WinForm
             'Empty out the clipboard
             Clipboard.SetDataObject("")
             'x
-        ElseIf e.KeyCode = 88 Then
+        ElseIf e.KeyCode = Keys.X Then
             If m_numSelWidgets = 0 Then
                 Return
             End If
@@ -622,7 +622,7 @@ Partial Public Class PD_WinForm
             End If
 
             'v
-        ElseIf e.KeyCode = 86 Then
+        ElseIf e.KeyCode = Keys.V Then
             If (e.Control) Then
                 pasteCopySelection()
             End If
@@ -655,7 +655,7 @@ Partial Public Class PD_WinForm
                 Me.Focus()
             End If
             'left
-        ElseIf e.KeyCode = 37 Then
+        ElseIf e.KeyCode = Keys.Left Then
             If m_numSelWidgets = 0 Then
                 Return
             End If
@@ -687,7 +687,7 @@ Partial Public Class PD_WinForm
             Call updateWidgetPpgPosAndSizeProps()
 
             'up
-        ElseIf e.KeyCode = 38 Then
+        ElseIf e.KeyCode = Keys.Up Then
             If m_numSelWidgets = 0 Then
                 Return
             End If
@@ -717,7 +717,7 @@ Partial Public Class PD_WinForm
             Call updateWidgetPpgPosAndSizeProps()
 
             'right
-        ElseIf e.KeyCode = 39 Then
+        ElseIf e.KeyCode = Keys.Right Then
             If m_numSelWidgets = 0 Then
                 Return
             End If
@@ -745,7 +745,7 @@ Partial Public Class PD_WinForm
 
             Call updateWidgetPpgPosAndSizeProps()
             'down
-        ElseIf e.KeyCode = 40 Then
+        ElseIf e.KeyCode = Keys.Down Then
             If m_numSelWidgets = 0 Then
                 Return
             End If
@@ -773,18 +773,18 @@ Partial Public Class PD_WinForm
 
             Call updateWidgetPpgPosAndSizeProps()
             'tab
-        ElseIf e.KeyCode = 9 Then
+        ElseIf e.KeyCode = Keys.Tab Then
             ' Widget tab selection only runs with Ctrl held; a plain Tab does nothing here.
             If (e.Control) Then
                 Call widgetTabSelect()
             End If
             'z
-        ElseIf e.KeyCode = 90 Then
+        ElseIf e.KeyCode = Keys.Z Then
             If (e.Control) Then
                 addWinFormCommand(WFORM_CMD_TYPE.CMD_TYPE_UNDO, Me.Name, m_wFormCmd)
             End If
             'y
-        ElseIf e.KeyCode = 89 Then
+        ElseIf e.KeyCode = Keys.Y Then
             If (e.Control) Then
                 addWinFormCommand(WFORM_CMD_TYPE.CMD_TYPE_REDO, Me.Name, m_wFormCmd)
             End If
