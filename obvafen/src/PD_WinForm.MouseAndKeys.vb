@@ -660,12 +660,11 @@ Partial Public Class PD_WinForm
                 Return
             End If
 
-            ' Ctrl moves by 1 pixel and Alt by 10. With neither held the offset stays 0. -10
-            ' mirrors ALT_OBJ_MOVE used for right and down, so change them together.
+            ' Ctrl moves by 1 pixel and Alt by ALT_OBJ_MOVE (10). With neither held the offset stays 0.
             If (e.Control) Then
                 xOffset = -1
             ElseIf (e.Alt) Then
-                xOffset = -10
+                xOffset = -ALT_OBJ_MOVE
             End If
 
             ' The nudge is recorded as a move command like a mouse drag. newDescs are collected
@@ -696,7 +695,7 @@ Partial Public Class PD_WinForm
             If (e.Control) Then
                 yOffset = -1
             ElseIf (e.Alt) Then
-                yOffset = -10
+                yOffset = -ALT_OBJ_MOVE
             End If
 
             m_startDrag = True
