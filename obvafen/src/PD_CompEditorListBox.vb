@@ -58,8 +58,7 @@ Public Class PD_CompEditorListBox
     Public Function getListBoxSelection() As String
         ' Nothing chosen gives an empty string instead of indexing with -1.
         If m_selIndex < 0 Then
-            Dim str As String = ""
-            Return (str)
+            Return ""
         Else
             Return CType(ListBox.Items.Item(m_selIndex), String)
         End If

@@ -194,8 +194,7 @@ Public Class PD_WidgetMgr
         If Not IsNothing(widget.Tag) Then Return
 
         Dim ot As ObjectTag
-        Dim otnew As New ObjectTag
-        ot = otnew
+        ot = New ObjectTag
         If IsNothing(ot) Then Return
         ot.m_enabled = True
         ot.m_visible = True
