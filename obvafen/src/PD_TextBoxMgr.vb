@@ -498,7 +498,7 @@ Public Class PD_TextBoxMgr
             ElseIf (name = "AddItems") Then
                 ' CR LF is inserted only between items, never before the first one. For example,
                 ' text "a" followed by AddItems "b" becomes "a" CR LF "b".
-                If Not (stringEmpty(txtBox.Text)) Then txtBox.Text &= Chr(13) & Chr(10)
+                If Not (stringEmpty(txtBox.Text)) Then txtBox.Text &= vbCrLf
                 txtBox.Text &= value
             ElseIf (name = "PasswordChar") Then
                 txtBox.PasswordChar = CChar(value)
