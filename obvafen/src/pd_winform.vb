@@ -69,12 +69,12 @@ Partial Public Class PD_WinForm
 	'The grid image
 	Private m_gridImage As Image
 	'widget counters (for naming widgets
-	Private m_counters(24) As Integer
+	Private m_counters(COUNTER.COUNTER_DIM) As Integer
 	''' <summary>
 	''' Snapshot of m_counters, taken by copyWidgetCounters and put back by restoreWidgetCounters.
 	''' Both arrays have 25 slots, but the helpers only touch indexes 0 to 23.
 	''' </summary>
-	Private m_savedCounters(24) As Integer
+	Private m_savedCounters(COUNTER.COUNTER_DIM) As Integer
 	'The drag/drop rule list.
 	Private m_numDragDropRules As Integer
 	Private m_dragDropRules() As DRAGDROP_RULE
@@ -305,21 +305,21 @@ Partial Public Class PD_WinForm
 	''' Every counter from 0 to 23 starts at 1; index 24 is not changed.
 	''' </summary>
 	Private Sub resetWidgetCounters()
-		For i As Integer = 0 To 23
+		For i As Integer = 0 To COUNTER.COUNTER_DIM - 1
 			m_counters(i) = 1
 		Next 
 	End Sub
 	
 	Private Sub copyWidgetCounters()
 		Dim i As Integer
-		For i = 0 To 23
+		For i = 0 To COUNTER.COUNTER_DIM - 1
 			m_savedCounters(i) = m_counters(i)
 		Next 
 	End Sub
 	
 	Private Sub restoreWidgetCounters()
 		Dim i As Integer
-		For i = 0 To 23
+		For i = 0 To COUNTER.COUNTER_DIM - 1
 			m_counters(i) = m_savedCounters(i)
 		Next 
 	End Sub
