@@ -1135,10 +1135,10 @@ Partial Public Class PD_WinForm
         ' registered callback.
         Erase m_eventCallbackList
         ' VB array bounds are inclusive, so this allocates indices 0 to 25, which is 26 entries.
-        ReDim m_eventCallbackList(25)
+        ReDim m_eventCallbackList(WINEVENT.WINEVENT_DIM)
         Dim i As Integer
         ' The loop fills only indices 0 to 24; index 25 is never touched here.
-        For i = 0 To 24
+        For i = 0 To WINEVENT.WINEVENT_DIM - 1
             With m_eventCallbackList(i)
                 ' Entry i is tagged with WINEVENT value i, so each event's list sits at the index
                 ' equal to its enum value.

@@ -14,31 +14,31 @@ Partial Public Class PD_WinForm
     Inherits Form
 
     Private Function findEvtCallbackListIndex(ByVal eventTypeName As String) As Integer
-        If (eventTypeName = "MouseMoveEvent") Then Return 0
-        If (eventTypeName = "LeftMouseButtonDownEvent") Then Return 1
-        If (eventTypeName = "LeftMouseButtonUpEvent") Then Return 2
-        If (eventTypeName = "LeftMouseDblClickEvent") Then Return 3
-        If (eventTypeName = "MiddleMouseButtonDownEvent") Then Return 4
-        If (eventTypeName = "MiddleMouseButtonUpEvent") Then Return 5
-        If (eventTypeName = "RightMouseButtonDownEvent") Then Return 6
-        If (eventTypeName = "RightMouseButtonUpEvent") Then Return 7
-        If (eventTypeName = "MouseWheelEvent") Then Return 8
-        If (eventTypeName = "KeyPressedEvent") Then Return 9
-        If (eventTypeName = "KeyReleasedEvent") Then Return 10
-        If (eventTypeName = "RefreshEvent") Then Return 11
-        If (eventTypeName = "DragDropEvent") Then Return 12
-        If (eventTypeName = "DragDropEventResult") Then Return 13
-        If (eventTypeName = "FormMovedEvent") Then Return 14
-        If (eventTypeName = "FormResizedEvent") Then Return 15
-        If (eventTypeName = "SelectionChangedEvent") Then Return 16
-        If (eventTypeName = "StateChangedEvent") Then Return 17
-        If (eventTypeName = "CheckedChangedEvent") Then Return 18
-        If (eventTypeName = "LinkClickedEvent") Then Return 19
-        If (eventTypeName = "ContextMenuEvent") Then Return 20
-        If (eventTypeName = "FormCloseRequestEvent") Then Return 21
-        If (eventTypeName = "FormClosedEvent") Then Return 22
-        If (eventTypeName = "TimerEvent") Then Return 23
-        If (eventTypeName = "CustomEvent") Then Return 24
+        If (eventTypeName = "MouseMoveEvent") Then Return WINEVENT.WINEVENT_MOUSE_MOVE
+        If (eventTypeName = "LeftMouseButtonDownEvent") Then Return WINEVENT.WINEVENT_MOUSE_LEFT_DOWN
+        If (eventTypeName = "LeftMouseButtonUpEvent") Then Return WINEVENT.WINEVENT_MOUSE_LEFT_UP
+        If (eventTypeName = "LeftMouseDblClickEvent") Then Return WINEVENT.WINEVENT_MOUSE_LEFT_DBL_CLICK
+        If (eventTypeName = "MiddleMouseButtonDownEvent") Then Return WINEVENT.WINEVENT_MOUSE_MIDDLE_DOWN
+        If (eventTypeName = "MiddleMouseButtonUpEvent") Then Return WINEVENT.WINEVENT_MOUSE_MIDDLE_UP
+        If (eventTypeName = "RightMouseButtonDownEvent") Then Return WINEVENT.WINEVENT_MOUSE_RIGHT_DOWN
+        If (eventTypeName = "RightMouseButtonUpEvent") Then Return WINEVENT.WINEVENT_MOUSE_RIGHT_UP
+        If (eventTypeName = "MouseWheelEvent") Then Return WINEVENT.WINEVENT_MOUSE_WHEEL
+        If (eventTypeName = "KeyPressedEvent") Then Return WINEVENT.WINEVENT_KEY_PRESSED
+        If (eventTypeName = "KeyReleasedEvent") Then Return WINEVENT.WINEVENT_KEY_RELEASED
+        If (eventTypeName = "RefreshEvent") Then Return WINEVENT.WINEVENT_REFRESH
+        If (eventTypeName = "DragDropEvent") Then Return WINEVENT.WINEVENT_DRAG_DROP
+        If (eventTypeName = "DragDropEventResult") Then Return WINEVENT.WINEVENT_DRAG_DROP_RESULT
+        If (eventTypeName = "FormMovedEvent") Then Return WINEVENT.WINEVENT_FORM_MOVED
+        If (eventTypeName = "FormResizedEvent") Then Return WINEVENT.WINEVENT_FORM_RESIZED
+        If (eventTypeName = "SelectionChangedEvent") Then Return WINEVENT.WINEVENT_SELECTION_CHANGED
+        If (eventTypeName = "StateChangedEvent") Then Return WINEVENT.WINEVENT_STATE_CHANGED
+        If (eventTypeName = "CheckedChangedEvent") Then Return WINEVENT.WINEVENT_CHECKED_CHANGED
+        If (eventTypeName = "LinkClickedEvent") Then Return WINEVENT.WINEVENT_LINK_CLICKED
+        If (eventTypeName = "ContextMenuEvent") Then Return WINEVENT.WINEVENT_CONTEXT_MENU
+        If (eventTypeName = "FormCloseRequestEvent") Then Return WINEVENT.WINEVENT_FORM_CLOSE_REQUEST
+        If (eventTypeName = "FormClosedEvent") Then Return WINEVENT.WINEVENT_FORM_CLOSED
+        If (eventTypeName = "TimerEvent") Then Return WINEVENT.WINEVENT_TIMER
+        If (eventTypeName = "CustomEvent") Then Return WINEVENT.WINEVENT_CUSTOM
         Return (-1)
     End Function
 
@@ -61,7 +61,7 @@ Partial Public Class PD_WinForm
         ' The upper bound 25 matches the 25 names in findEvtCallbackListIndex (indices 0 to 24). A
         ' new event name needs an index below the bound, or the bound and the list count must grow
         ' with it.
-        If ((idx < 0) Or idx >= 25) Then Return False
+        If ((idx < 0) Or idx >= WINEVENT.WINEVENT_DIM) Then Return False
         If (IsNothing(m_eventCallbackList) = True) Then Return False
 
         Dim len As Integer = m_eventCallbackList(idx).num
@@ -507,7 +507,7 @@ Partial Public Class PD_WinForm
         Dim idx As Integer = findEvtCallbackListIndex(evtTypeName)
         ' Nothing guards a missing m_eventCallbackList here. It must already be allocated before a
         ' callback is added.
-        If ((idx < 0) Or idx >= 25) Then Return
+        If ((idx < 0) Or idx >= WINEVENT.WINEVENT_DIM) Then Return
 
         Dim len As Integer = m_eventCallbackList(idx).num
         ' cbList always holds one slot more than num. After three adds, num is 3 and cbList has 4
