@@ -11,8 +11,7 @@ internal class Module {
         if ((h & 1u) != 0u) {
             delete((void*)b);
         }
-        gl* i = b;
-        return (void*)i;
+        return (void*)b;
     }
     public static unsafe void gdy(gm* b) {
         hez(b, 0u, 0);
@@ -51,29 +50,25 @@ internal class Module {
         // Copies the PD_PyramidClass base first, then the 4-byte field at offset 4.
         fmi((PD_PyramidClass*)b, (PD_PyramidClass*)h);
         *(uint*)((*(uint*)&b) + 4u) = *(uint*)((*(uint*)&h) + 4u);
-        gn* i = b;
-        return i;
+        return b;
     }
     public static unsafe void* gek(gn* b, uint h) {
         gjj(b);
         if ((h & 1u) != 0u) {
             delete((void*)b);
         }
-        gn* i = b;
-        return (void*)i;
+        return (void*)b;
     }
     public static unsafe go* gem(go* b, go* h) {
         gej((gn*)b, (gn*)h);
-        go* i = b;
-        return i;
+        return b;
     }
     public static unsafe void* gen(go* b, uint h) {
         gjc(b);
         if ((h & 1u) != 0u) {
             delete((void*)b);
         }
-        go* i = b;
-        return (void*)i;
+        return (void*)b;
     }
     public static unsafe gr* ger(gr* b, gr* h) {
         gem((go*)b, (go*)h);
@@ -85,16 +80,14 @@ internal class Module {
             i = null;
         }
         geq((gq*)((*(uint*)&b) + 8u), (gq*)i);
-        gr* j = b;
-        return j;
+        return b;
     }
     public static unsafe void* ges(gr* b, uint h) {
         gjb(b);
         if ((h & 1u) != 0u) {
             delete((void*)b);
         }
-        gr* i = b;
-        return (void*)i;
+        return (void*)b;
     }
     public static unsafe void gev(gs* b) {
         hfh(b, 0u, 0);
@@ -102,29 +95,25 @@ internal class Module {
     public static unsafe gt* gew(gt* b, gt* h) {
         fmi((PD_PyramidClass*)b, (PD_PyramidClass*)h);
         *(uint*)((*(uint*)&b) + 4u) = *(uint*)((*(uint*)&h) + 4u);
-        gt* i = b;
-        return i;
+        return b;
     }
     public static unsafe void* gex(gt* b, uint h) {
         gjs(b);
         if ((h & 1u) != 0u) {
             delete((void*)b);
         }
-        gt* i = b;
-        return (void*)i;
+        return (void*)b;
     }
     public static unsafe gu* gez(gu* b, gu* h) {
         gew((gt*)b, (gt*)h);
-        gu* i = b;
-        return i;
+        return b;
     }
     public static unsafe void* gfa(gu* b, uint h) {
         gjl(b);
         if ((h & 1u) != 0u) {
             delete((void*)b);
         }
-        gu* i = b;
-        return (void*)i;
+        return (void*)b;
     }
     public static unsafe gx* gfe(gx* b, gx* h) {
         gez((gu*)b, (gu*)h);
@@ -135,32 +124,28 @@ internal class Module {
             i = null;
         }
         gfd((gw*)((*(uint*)&b) + 8u), (gw*)i);
-        gx* j = b;
-        return j;
+        return b;
     }
     public static unsafe void* gff(gx* b, uint h) {
         gjk(b);
         if ((h & 1u) != 0u) {
             delete((void*)b);
         }
-        gx* i = b;
-        return (void*)i;
+        return (void*)b;
     }
     public static unsafe void gfh(gy* b) {
         hfi(b, 0u, 0);
     }
     public static unsafe PD_WinTimerHandler* gfi(PD_WinTimerHandler* b, PD_WinTimerHandler* h) {
         fmi((PD_PyramidClass*)b, (PD_PyramidClass*)h);
-        PD_WinTimerHandler* i = b;
-        return i;
+        return b;
     }
     public static unsafe void* gfl(PD_CompAudioPlayer* b, uint h) {
         gfn(b);
         if ((h & 1u) != 0u) {
             delete((void*)b);
         }
-        PD_CompAudioPlayer* i = b;
-        return (void*)i;
+        return (void*)b;
     }
     /// <summary>
     /// Teardown order matches gea: the player-specific cleanup, then the ports from the highest
@@ -177,8 +162,7 @@ internal class Module {
         if ((h & 1u) != 0u) {
             delete((void*)b);
         }
-        PD_CompCDPlayer* i = b;
-        return (void*)i;
+        return (void*)b;
     }
     public static unsafe void gfs(PD_CompCDPlayer* b) {
         gon(b);
@@ -191,8 +175,7 @@ internal class Module {
         if ((h & 1u) != 0u) {
             delete((void*)b);
         }
-        PD_CompDVDPlayer* i = b;
-        return (void*)i;
+        return (void*)b;
     }
     public static unsafe void gfx(PD_CompDVDPlayer* b) {
         grz(b);
@@ -205,8 +188,7 @@ internal class Module {
         if ((h & 1u) != 0u) {
             delete((void*)b);
         }
-        PD_CompImageViewer* i = b;
-        return (void*)i;
+        return (void*)b;
     }
     public static unsafe void ggc(PD_CompImageViewer* b) {
         gue(b);
@@ -219,8 +201,7 @@ internal class Module {
         if ((h & 1u) != 0u) {
             delete((void*)b);
         }
-        PD_CompVideoPlayer* i = b;
-        return (void*)i;
+        return (void*)b;
     }
     public static unsafe void ggh(PD_CompVideoPlayer* b) {
         gvn(b);
@@ -233,8 +214,7 @@ internal class Module {
         if ((h & 1u) != 0u) {
             delete((void*)b);
         }
-        PD_CompWavePlayer* i = b;
-        return (void*)i;
+        return (void*)b;
     }
     public static unsafe void ggm(PD_CompWavePlayer* b) {
         gxt(b);
@@ -245,29 +225,25 @@ internal class Module {
     public static unsafe hg* gjt(hg* b, hg* h) {
         fmi((PD_PyramidClass*)b, (PD_PyramidClass*)h);
         *(uint*)((*(uint*)&b) + 4u) = *(uint*)((*(uint*)&h) + 4u);
-        hg* i = b;
-        return i;
+        return b;
     }
     public static unsafe void* gju(hg* b, uint h) {
         gkw(b);
         if ((h & 1u) != 0u) {
             delete((void*)b);
         }
-        hg* i = b;
-        return (void*)i;
+        return (void*)b;
     }
     public static unsafe hh* gjw(hh* b, hh* h) {
         gjt((hg*)b, (hg*)h);
-        hh* i = b;
-        return i;
+        return b;
     }
     public static unsafe void* gjx(hh* b, uint h) {
         gkp(b);
         if ((h & 1u) != 0u) {
             delete((void*)b);
         }
-        hh* i = b;
-        return (void*)i;
+        return (void*)b;
     }
     public static unsafe hk* gkb(hk* b, hk* h) {
         gjw((hh*)b, (hh*)h);
@@ -278,59 +254,47 @@ internal class Module {
             i = null;
         }
         gka((hj*)((*(uint*)&b) + 8u), (hj*)i);
-        hk* j = b;
-        return j;
+        return b;
     }
     public static unsafe void* gkc(hk* b, uint h) {
         gko(b);
         if ((h & 1u) != 0u) {
             delete((void*)b);
         }
-        hk* i = b;
-        return (void*)i;
+        return (void*)b;
     }
     public static unsafe void gke(hf* b) {
         hgh(b, 0u, 0);
     }
     public static unsafe uint gkf(ex* b) {
-        uint h = *(uint*)((*(uint*)&b) + 4u);
-        return h;
+        return *(uint*)((*(uint*)&b) + 4u);
     }
     public static unsafe uint gkg(fd* b) {
-        uint h = *(uint*)((*(uint*)&b) + 4u);
-        return h;
+        return *(uint*)((*(uint*)&b) + 4u);
     }
     public static unsafe uint gkh(fj* b) {
-        uint h = *(uint*)((*(uint*)&b) + 4u);
-        return h;
+        return *(uint*)((*(uint*)&b) + 4u);
     }
     public static unsafe uint gki(fp* b) {
-        uint h = *(uint*)((*(uint*)&b) + 4u);
-        return h;
+        return *(uint*)((*(uint*)&b) + 4u);
     }
     public static unsafe uint gkj(fv* b) {
-        uint h = *(uint*)((*(uint*)&b) + 4u);
-        return h;
+        return *(uint*)((*(uint*)&b) + 4u);
     }
     public static unsafe uint gkk(gb* b) {
-        uint h = *(uint*)((*(uint*)&b) + 4u);
-        return h;
+        return *(uint*)((*(uint*)&b) + 4u);
     }
     public static unsafe uint gkl(gh* b) {
-        uint h = *(uint*)((*(uint*)&b) + 4u);
-        return h;
+        return *(uint*)((*(uint*)&b) + 4u);
     }
     public static unsafe uint gkm(gn* b) {
-        uint h = *(uint*)((*(uint*)&b) + 4u);
-        return h;
+        return *(uint*)((*(uint*)&b) + 4u);
     }
     public static unsafe uint gkn(gt* b) {
-        uint h = *(uint*)((*(uint*)&b) + 4u);
-        return h;
+        return *(uint*)((*(uint*)&b) + 4u);
     }
     public static unsafe uint gkx(hg* b) {
-        uint h = *(uint*)((*(uint*)&b) + 4u);
-        return h;
+        return *(uint*)((*(uint*)&b) + 4u);
     }
     public static unsafe void glj(PD_VectorArr* b) {
         hhe(b, 0u);
@@ -353,29 +317,25 @@ internal class Module {
     public static unsafe jb* gmf(jb* b, jb* h) {
         fmi((PD_PyramidClass*)b, (PD_PyramidClass*)h);
         *(uint*)((*(uint*)&b) + 4u) = *(uint*)((*(uint*)&h) + 4u);
-        jb* i = b;
-        return i;
+        return b;
     }
     public static unsafe void* gmg(jb* b, uint h) {
         gnn(b);
         if ((h & 1u) != 0u) {
             delete((void*)b);
         }
-        jb* i = b;
-        return (void*)i;
+        return (void*)b;
     }
     public static unsafe jc* gmi(jc* b, jc* h) {
         gmf((jb*)b, (jb*)h);
-        jc* i = b;
-        return i;
+        return b;
     }
     public static unsafe void* gmj(jc* b, uint h) {
         gng(b);
         if ((h & 1u) != 0u) {
             delete((void*)b);
         }
-        jc* i = b;
-        return (void*)i;
+        return (void*)b;
     }
     public static unsafe jf* gmn(jf* b, jf* h) {
         gmi((jc*)b, (jc*)h);
@@ -386,23 +346,20 @@ internal class Module {
             i = null;
         }
         gmm((je*)((*(uint*)&b) + 8u), (je*)i);
-        jf* j = b;
-        return j;
+        return b;
     }
     public static unsafe void* gmo(jf* b, uint h) {
         gnf(b);
         if ((h & 1u) != 0u) {
             delete((void*)b);
         }
-        jf* i = b;
-        return (void*)i;
+        return (void*)b;
     }
     public static unsafe void gmq(ja* b) {
         hig(b, 0u, 0);
     }
     public static unsafe uint gno(jb* b) {
-        uint h = *(uint*)((*(uint*)&b) + 4u);
-        return h;
+        return *(uint*)((*(uint*)&b) + 4u);
     }
     /// <summary>
     /// Reset for the CD player: three fields (offsets 148, 156 and 160) start at 1000, the flags at
@@ -431,12 +388,10 @@ internal class Module {
     /// bits wide; the offsets in this file assume that layout.
     /// </summary>
     public static unsafe void* InterlockedExchangePointer(void** pp, void* pNew) {
-        int b = InterlockedExchange((int*)pp, (int)pNew);
-        return (void*)b;
+        return (void*)InterlockedExchange((int*)pp, (int)pNew);
     }
     public static uint gqg() {
-        int b = 3;
-        return (uint)b;
+        return 3;
     }
     public static unsafe void gqi(ATL.CTrace* b, sbyte* pszFileName, int nLine, uint dwCategory, uint nLevel, sbyte* pszFmt, sbyte* args) {
         // The value at offset 4 of the trace object is passed through as the first argument of
@@ -450,8 +405,7 @@ internal class Module {
         return b;
     }
     public static unsafe uint gqk(ATL.CTraceCategory* b) {
-        uint h = *(uint*)b;
-        return h;
+        return *(uint*)b;
     }
     public static unsafe void gql(uint dwExceptionCode, uint dwExceptionFlags) {
         RaiseException(dwExceptionCode, dwExceptionFlags, 0u, null);
@@ -472,12 +426,10 @@ internal class Module {
     /// </summary>
     public static unsafe int gqp(ATL.CComCriticalSection* b) {
         DeleteCriticalSection((_RTL_CRITICAL_SECTION*)b);
-        int h = 0;
-        return h;
+        return 0;
     }
     public static unsafe HINSTANCE__* gqq(ATL.CAtlBaseModule* b) {
-        HINSTANCE__* h = *(HINSTANCE__**)((*(uint*)&b) + 4u);
-        return h;
+        return *(HINSTANCE__**)((*(uint*)&b) + 4u);
     }
     [SpecialName]
     public static unsafe ATL.ke* gqr(ATL.ke* b, ATL.ke* lp) {
@@ -506,8 +458,7 @@ internal class Module {
     }
     [return: MarshalAs(UnmanagedType.U1)]
     public static unsafe bool gqw(ATL.CComBSTR* b) {
-        bool h = (*(uint*)((*(uint*)&b) + 0u)) == 0;
-        return h;
+        return (*(uint*)((*(uint*)&b) + 0u)) == 0;
     }
     [SpecialName]
     public static unsafe ATL.CComVariant* gqx(ATL.CComVariant* b, ATL.CComVariant* varSrc) {
@@ -518,8 +469,7 @@ internal class Module {
         return b;
     }
     public static unsafe int gqy(ATL.CComVariant* b, tagVARIANT* pSrc) {
-        int h = VariantCopy((tagVARIANT*)b, pSrc);
-        return h;
+        return VariantCopy((tagVARIANT*)b, pSrc);
     }
     public static unsafe void gqz(ATL.CComVariant* b, tagVARIANT* pSrc) {
         int h = gqy(b, pSrc);
@@ -543,8 +493,7 @@ internal class Module {
     public static unsafe void* grc(ATL.CHandle* b) {
         void* h = *(void**)((*(uint*)&b) + 0u);
         *(uint*)((*(uint*)&b) + 0u) = 0u;
-        void* i = h;
-        return i;
+        return h;
     }
     [SpecialName]
     public static unsafe ATL._ATL_WIN_MODULE70* grg(ATL._ATL_WIN_MODULE70* b) {
@@ -566,8 +515,7 @@ internal class Module {
     public static unsafe HKEY__* grk(ATL.CRegKey* b) {
         HKEY__* h = *(HKEY__**)((*(uint*)&b) + 0u);
         *(uint*)((*(uint*)&b) + 0u) = 0u;
-        HKEY__* i = h;
-        return i;
+        return h;
     }
     public static unsafe int grm(ATL._ATL_WIN_MODULE70* pWinModule, HINSTANCE__* hInst) {
         int h;
@@ -608,8 +556,7 @@ internal class Module {
         gtj(b);
     }
     public static unsafe int gti(ATL.ld* b) {
-        int h = *(int*)((*(uint*)&b) + 4u);
-        return h;
+        return *(int*)((*(uint*)&b) + 4u);
     }
     /// <summary>
     /// Frees the buffer only when one exists, then zeroes count and capacity, so calling this twice
@@ -639,17 +586,14 @@ internal class Module {
     public static unsafe tWAVEFORMATEX* gzk(Wave* b) {
         // Returns the address of the format block inside the Wave object, not a copy, so it is
         // valid only while that object lives.
-        ulong h = (*(ulong*)&b) + 4u;
-        return (tWAVEFORMATEX*)h;
+        return (tWAVEFORMATEX*)((*(ulong*)&b) + 4u);
     }
     public static unsafe uint gzl(Wave* b) {
-        uint h = *(uint*)((*(ulong*)&b) + 68u);
-        return h;
+        return *(uint*)((*(ulong*)&b) + 68u);
     }
     [return: MarshalAs(UnmanagedType.U1)]
     public static unsafe bool gzm(Wave* b) {
-        bool h = (*(byte*)((*(ulong*)&b) + 72u)) != 0;
-        return h;
+        return (*(byte*)((*(ulong*)&b) + 72u)) != 0;
     }
     [return: MarshalAs(UnmanagedType.U1)]
     public static unsafe bool gzr(Wave* b, sbyte* sFileName) {
@@ -720,8 +664,7 @@ internal class Module {
         *(uint*)((*(ulong*)&b) + 24u) = 0u;
         *(uint*)((*(ulong*)&b) + 68u) = 0u;
         *(byte*)((*(ulong*)&b) + 72u) = 0;
-        bool h = true;
-        return h;
+        return true;
     }
     /// <summary>
     /// Same no-op assignment as the other folders' PD_PyramidClass copy: h is ignored.
