@@ -9,9 +9,9 @@ internal class Module {
     public static unsafe void* gdw(gl* b, uint h) {
         gis(b);
         if ((h & 1u) != 0u) {
-            delete((void*)b);
+            delete(b);
         }
-        return (void*)b;
+        return b;
     }
     public static unsafe void gdy(gm* b) {
         hez(b, 0u, 0);
@@ -55,9 +55,9 @@ internal class Module {
     public static unsafe void* gek(gn* b, uint h) {
         gjj(b);
         if ((h & 1u) != 0u) {
-            delete((void*)b);
+            delete(b);
         }
-        return (void*)b;
+        return b;
     }
     public static unsafe go* gem(go* b, go* h) {
         gej((gn*)b, (gn*)h);
@@ -66,9 +66,9 @@ internal class Module {
     public static unsafe void* gen(go* b, uint h) {
         gjc(b);
         if ((h & 1u) != 0u) {
-            delete((void*)b);
+            delete(b);
         }
-        return (void*)b;
+        return b;
     }
     public static unsafe gr* ger(gr* b, gr* h) {
         gem((go*)b, (go*)h);
@@ -85,9 +85,9 @@ internal class Module {
     public static unsafe void* ges(gr* b, uint h) {
         gjb(b);
         if ((h & 1u) != 0u) {
-            delete((void*)b);
+            delete(b);
         }
-        return (void*)b;
+        return b;
     }
     public static unsafe void gev(gs* b) {
         hfh(b, 0u, 0);
@@ -100,9 +100,9 @@ internal class Module {
     public static unsafe void* gex(gt* b, uint h) {
         gjs(b);
         if ((h & 1u) != 0u) {
-            delete((void*)b);
+            delete(b);
         }
-        return (void*)b;
+        return b;
     }
     public static unsafe gu* gez(gu* b, gu* h) {
         gew((gt*)b, (gt*)h);
@@ -111,9 +111,9 @@ internal class Module {
     public static unsafe void* gfa(gu* b, uint h) {
         gjl(b);
         if ((h & 1u) != 0u) {
-            delete((void*)b);
+            delete(b);
         }
-        return (void*)b;
+        return b;
     }
     public static unsafe gx* gfe(gx* b, gx* h) {
         gez((gu*)b, (gu*)h);
@@ -129,9 +129,9 @@ internal class Module {
     public static unsafe void* gff(gx* b, uint h) {
         gjk(b);
         if ((h & 1u) != 0u) {
-            delete((void*)b);
+            delete(b);
         }
-        return (void*)b;
+        return b;
     }
     public static unsafe void gfh(gy* b) {
         hfi(b, 0u, 0);
@@ -143,9 +143,9 @@ internal class Module {
     public static unsafe void* gfl(PD_CompAudioPlayer* b, uint h) {
         gfn(b);
         if ((h & 1u) != 0u) {
-            delete((void*)b);
+            delete(b);
         }
-        return (void*)b;
+        return b;
     }
     /// <summary>
     /// Teardown order matches gea: the player-specific cleanup, then the ports from the highest
@@ -160,9 +160,9 @@ internal class Module {
     public static unsafe void* gfq(PD_CompCDPlayer* b, uint h) {
         gfs(b);
         if ((h & 1u) != 0u) {
-            delete((void*)b);
+            delete(b);
         }
-        return (void*)b;
+        return b;
     }
     public static unsafe void gfs(PD_CompCDPlayer* b) {
         gon(b);
@@ -173,9 +173,9 @@ internal class Module {
     public static unsafe void* gfv(PD_CompDVDPlayer* b, uint h) {
         gfx(b);
         if ((h & 1u) != 0u) {
-            delete((void*)b);
+            delete(b);
         }
-        return (void*)b;
+        return b;
     }
     public static unsafe void gfx(PD_CompDVDPlayer* b) {
         grz(b);
@@ -186,9 +186,9 @@ internal class Module {
     public static unsafe void* gga(PD_CompImageViewer* b, uint h) {
         ggc(b);
         if ((h & 1u) != 0u) {
-            delete((void*)b);
+            delete(b);
         }
-        return (void*)b;
+        return b;
     }
     public static unsafe void ggc(PD_CompImageViewer* b) {
         gue(b);
@@ -199,9 +199,9 @@ internal class Module {
     public static unsafe void* ggf(PD_CompVideoPlayer* b, uint h) {
         ggh(b);
         if ((h & 1u) != 0u) {
-            delete((void*)b);
+            delete(b);
         }
-        return (void*)b;
+        return b;
     }
     public static unsafe void ggh(PD_CompVideoPlayer* b) {
         gvn(b);
@@ -212,9 +212,9 @@ internal class Module {
     public static unsafe void* ggk(PD_CompWavePlayer* b, uint h) {
         ggm(b);
         if ((h & 1u) != 0u) {
-            delete((void*)b);
+            delete(b);
         }
-        return (void*)b;
+        return b;
     }
     public static unsafe void ggm(PD_CompWavePlayer* b) {
         gxt(b);
@@ -230,9 +230,9 @@ internal class Module {
     public static unsafe void* gju(hg* b, uint h) {
         gkw(b);
         if ((h & 1u) != 0u) {
-            delete((void*)b);
+            delete(b);
         }
-        return (void*)b;
+        return b;
     }
     public static unsafe hh* gjw(hh* b, hh* h) {
         gjt((hg*)b, (hg*)h);
@@ -241,9 +241,9 @@ internal class Module {
     public static unsafe void* gjx(hh* b, uint h) {
         gkp(b);
         if ((h & 1u) != 0u) {
-            delete((void*)b);
+            delete(b);
         }
-        return (void*)b;
+        return b;
     }
     public static unsafe hk* gkb(hk* b, hk* h) {
         gjw((hh*)b, (hh*)h);
@@ -259,9 +259,9 @@ internal class Module {
     public static unsafe void* gkc(hk* b, uint h) {
         gko(b);
         if ((h & 1u) != 0u) {
-            delete((void*)b);
+            delete(b);
         }
-        return (void*)b;
+        return b;
     }
     public static unsafe void gke(hf* b) {
         hgh(b, 0u, 0);
@@ -322,9 +322,9 @@ internal class Module {
     public static unsafe void* gmg(jb* b, uint h) {
         gnn(b);
         if ((h & 1u) != 0u) {
-            delete((void*)b);
+            delete(b);
         }
-        return (void*)b;
+        return b;
     }
     public static unsafe jc* gmi(jc* b, jc* h) {
         gmf((jb*)b, (jb*)h);
@@ -333,9 +333,9 @@ internal class Module {
     public static unsafe void* gmj(jc* b, uint h) {
         gng(b);
         if ((h & 1u) != 0u) {
-            delete((void*)b);
+            delete(b);
         }
-        return (void*)b;
+        return b;
     }
     public static unsafe jf* gmn(jf* b, jf* h) {
         gmi((jc*)b, (jc*)h);
@@ -351,9 +351,9 @@ internal class Module {
     public static unsafe void* gmo(jf* b, uint h) {
         gnf(b);
         if ((h & 1u) != 0u) {
-            delete((void*)b);
+            delete(b);
         }
-        return (void*)b;
+        return b;
     }
     public static unsafe void gmq(ja* b) {
         hig(b, 0u, 0);
@@ -418,7 +418,7 @@ internal class Module {
     [SpecialName]
     public static unsafe ATL.CComCriticalSection* gqo(ATL.CComCriticalSection* b) {
         // Zero-fills the 24-byte section; this does not initialise it for locking.
-        memset((void*)b, 0, 24u);
+        memset(b, 0, 24u);
         return b;
     }
     /// <summary>
