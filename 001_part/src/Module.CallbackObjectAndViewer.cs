@@ -91,8 +91,8 @@ internal partial class Module {
         PD_setUserError(0);
         *(int*)((nuint)i + 8) = 0;
         *(int*)((nuint)i + 8 + 4) = 0;
-        *((sbyte*)((nuint)i + 5)) = (sbyte)0;
-        *((sbyte*)((nuint)i + 4)) = (sbyte)0;
+        *((sbyte*)((nuint)i + 5)) = 0;
+        *((sbyte*)((nuint)i + 4)) = 0;
         // This always returns 1.
         return 1;
     }
@@ -105,7 +105,7 @@ internal partial class Module {
         if (*((sbyte*)((nuint)i + 5)) == 0) {
             return 0;
         }
-        *((sbyte*)((nuint)i + 5)) = (sbyte)0;
+        *((sbyte*)((nuint)i + 5)) = 0;
         return 1;
     }
 
@@ -121,8 +121,8 @@ internal partial class Module {
         PD_setUserError(0);
         *(int*)((nuint)i + 8) = 0;
         *(int*)((nuint)i + 8 + 4) = 0;
-        *((sbyte*)((nuint)i + 5)) = (sbyte)0;
-        *((sbyte*)((nuint)i + 4)) = (sbyte)1;
+        *((sbyte*)((nuint)i + 5)) = 0;
+        *((sbyte*)((nuint)i + 4)) = 1;
         return 1;
     }
 
