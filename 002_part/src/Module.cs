@@ -229,6 +229,6 @@ internal partial class Module {
 	/// Passes zero for both ny arguments. The effect depends entirely on ny.
 	/// </summary>
 	public static unsafe void ClearAll(bb* i) {
-		ny(i, (uint)0, 0);
+		ny(i, 0, 0);
 	}
 }

@@ -70,7 +70,7 @@ internal partial class Module {
 		if (er != null) {
 			// This throws if er holds a value that never came from a GCHandle.
 			GCHandle gCHandle = GCHandle.FromIntPtr(new IntPtr(er));
-			if ((object)(statusBar = (StatusBar)gCHandle.Target) != null && (object)(statusBarPanelCollection = statusBar.Panels) != null && index < (uint)statusBarPanelCollection.Count && (object)(statusBarPanel = statusBarPanelCollection[(int)index]) != null) {
+			if ((statusBar = (StatusBar)gCHandle.Target) != null && (statusBarPanelCollection = statusBar.Panels) != null && index < (uint)statusBarPanelCollection.Count && (statusBarPanel = statusBarPanelCollection[(int)index]) != null) {
 				// str must be a non-null, null-terminated string. It is not checked here, unlike
 				// in the file helpers below.
 				statusBarPanel.Text = new string(str);
