@@ -191,8 +191,7 @@ internal partial class Module {
 		if (i == obj) {
 			return 1;
 		}
-		byte b; if (StringWEquals((PD_StringW*)i, (PD_StringW*)obj) != 0 && i->enabled2 == obj->enabled2) { b = 1; } else { b = 0; }
-		return b;
+		return (StringWEquals((PD_StringW*)i, (PD_StringW*)obj) != 0 && i->enabled2 == obj->enabled2) ? ((byte)1) : ((byte)0);
 	}
 
 	/// <summary>

@@ -97,8 +97,7 @@ internal partial class Module {
 		if (path == null) {
 			return 0;
 		}
-		byte result; if (System.IO.Directory.Exists(new string(path))) { result = 1; } else { result = 0; }
-		return result;
+		return System.IO.Directory.Exists(new string(path)) ? ((byte)1) : ((byte)0);
 	}
 
 	/// <summary>
@@ -109,8 +108,7 @@ internal partial class Module {
 		if (path == null) {
 			return 0;
 		}
-		byte result; if (System.IO.File.Exists(new string(path))) { result = 1; } else { result = 0; }
-		return result;
+		return System.IO.File.Exists(new string(path)) ? ((byte)1) : ((byte)0);
 	}
 
 	/// <summary>
