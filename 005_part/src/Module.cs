@@ -291,7 +291,7 @@ internal partial class Module
 
     public static unsafe void initArrayObject(ArrayObject* i)
     {
-        constructArrayObject((i), 0, ((Byte)0));
+        constructArrayObject((i), 0, 0);
     }
 
     public static unsafe GraphId* assignGraphId(GraphId* i, GraphId* p)
@@ -386,7 +386,7 @@ internal partial class Module
 
     public static unsafe void initVariable(Variable* i)
     {
-        constructVariable((i), 0, ((Byte)0));
+        constructVariable((i), 0, 0);
     }
 
     /// <summary>
@@ -450,7 +450,7 @@ internal partial class Module
 
     public static unsafe void initFactory(Factory* i)
     {
-        constructFactory((i), 0, ((Byte)0));
+        constructFactory((i), 0, 0);
     }
 
     public static unsafe UInt32 workspaceIdValue(WorkspaceId* i)
@@ -1080,7 +1080,7 @@ internal partial class Module
 
     public static unsafe void initChild(Child* i)
     {
-        constructChild((i), 0, ((Byte)0));
+        constructChild((i), 0, 0);
     }
 
     /// <summary>
