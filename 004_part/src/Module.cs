@@ -13,14 +13,10 @@ class Module {
     public static extern unsafe int NativeEntry(void* p0, uint p1, void* p2);
     
     public static unsafe Control IntPtrToControl(void* controlIntPtr) {
-        Control control = null;
-        IntPtr intPtr = default(IntPtr);
         // Casting a zero IntPtr to GCHandle throws, so a null pointer returns first.
         if (controlIntPtr == null) return null;
-        intPtr = new IntPtr(controlIntPtr);
         // Valid only for a GCHandle.ToIntPtr value; a target that is not a Control yields null.
-        control = ((GCHandle)intPtr).Target as Control;
-        return control;
+        return ((GCHandle)new IntPtr(controlIntPtr)).Target as Control;
     }
     
     public static unsafe void setWidgetForeColor(void* intPtr, sbyte* text, sbyte* colorName) {
