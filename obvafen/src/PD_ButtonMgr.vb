@@ -383,10 +383,10 @@ Public Class PD_ButtonMgr
         <Browsable(False)> _
         Public Shadows Property ImageList() As ImageList
             Get
-                Return MyBase.ImageList
+                Return m_widget.ImageList
             End Get
             Set(ByVal Value As ImageList)
-                MyBase.ImageList = Value
+                m_widget.ImageList = Value
             End Set
         End Property
 
@@ -869,7 +869,7 @@ Public Class PD_ButtonMgr
                 If PD_WinFormTools.stringEmpty(value) Then
                     btn.Image = Nothing
                 ElseIf PD_WinFormTools.isValidImageFile(value, True) Then
-                    btn.Image = System.Drawing.Image.FromFile(value)
+                    btn.Image = System.Drawing.Image.FromStream(New System.IO.MemoryStream(System.IO.File.ReadAllBytes(value)))
                 End If
                 Return True
             ElseIf name = "ImageFromImageDep" Then
