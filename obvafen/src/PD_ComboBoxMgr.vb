@@ -616,8 +616,19 @@ Public Class PD_ComboBoxMgr
                propNames(0) = "Items"
                m_widgetMgr.getDynamicPropertyValue(propNames(0), Nothing, propValueOld(0))
 
+               Dim newText As String = Nothing
+               If Not IsNothing(Value) Then
+                  Dim jj As Integer
+                  For jj = 0 To Value.Count - 1
+                     If jj > 0 Then
+                        newText = newText & vbCrLf
+                     End If
+                     newText = newText & Value(jj).ToString()
+                  Next
+               End If
+
                Dim arr() As String
-               obvafen.PD_WinFormTools.getCollection(propValueOld(0), arr)
+               obvafen.PD_WinFormTools.getCollection(newText, arr)
                m_widget.Items.Clear()
                If Not IsNothing(arr) Then
                   Dim ii As Integer
@@ -1323,7 +1334,7 @@ Public Class PD_ComboBoxMgr
 
    ''' <summary>
    ''' The base handles its own names first. AddItems appends value as a single item and Clear
-   ''' empties the list. Neither exits early, so both go on through the checks below.
+   ''' empties the list. Both return as soon as they are done.
    ''' </summary>
    Public Overrides Function setDynamicPropertyValue(ByVal name As String, ByVal args As String, ByVal value As String) As Boolean
       setDynamicPropertyValue = True
@@ -1346,6 +1357,7 @@ Public Class PD_ComboBoxMgr
          ' ----------------------
          If StrComp(name, "AddItems") = 0 Then
             cBox.Items.Add(value)
+            Exit Function
          End If
 
          ' ----------------------
@@ -1353,6 +1365,7 @@ Public Class PD_ComboBoxMgr
          ' ----------------------
          If StrComp(name, "Clear") = 0 Then
             cBox.Items.Clear()
+            Exit Function
          End If
 
          ' ----------------------

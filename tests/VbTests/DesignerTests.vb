@@ -241,6 +241,12 @@ Public Class DesignerTests
             Dim d As PropertyDescriptor = TypeDescriptor.GetProperties(wrapper)(name)
             d.SetValue(wrapper, d.Converter.ConvertFromInvariantString(value))
             Assert.AreEqual(value, PropertyText(w, name), kind & " edited")
+            If kind = "ComboBox" Then
+                Dim other As New ComboBox()
+                other.Items.AddRange(New Object() {"a", "b"})
+                TypeDescriptor.GetProperties(wrapper)("Items").SetValue(wrapper, other.Items)
+                Assert.AreEqual(New Object() {"a", "b"}, New System.Collections.ArrayList(CType(w, ComboBox).Items), kind & " items")
+            End If
             page.Close()
             Dim formList(), list(), formList2(), list2() As PD_WidgetMgr.WidgetProperty
             Dim n As Integer
