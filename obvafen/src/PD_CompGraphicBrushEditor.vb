@@ -56,6 +56,7 @@ Public Class PD_CompGraphicBrushEditor
     Private m_blockPanelUpdate As Boolean
     Private m_textureBrush As TextureBrush
     Private m_gradientBrush As LinearGradientBrush
+    Private m_fileImage As Image
 
     Public Enum BRUSH_TYPE
         GRADIENT = 0
@@ -153,6 +154,7 @@ Public Class PD_CompGraphicBrushEditor
                 ' Each refresh replaces the stored brush with one built from the current fields,
                 ' so after a preview the field always reflects the form and not what setBrush
                 ' passed in.
+                If IsNothing(m_gradientBrush) = False Then m_gradientBrush.Dispose()
                 m_gradientBrush = New LinearGradientBrush(rectGradient, PD_WinTypeMgr.getColorFromName(TextBox_GradientColorMin.Text), PD_WinTypeMgr.getColorFromName(TextBox_GradientColorMax.Text), PD_WinTypeMgr.getLinearGradientModeFromName(ComboBox_GradientMode.Text))
 
                 ' The gradient repeats across the whole preview when its rectangle is smaller. For
@@ -160,11 +162,13 @@ Public Class PD_CompGraphicBrushEditor
                 ctx.FillRectangle(m_gradientBrush, rectEnclosing)
             ElseIf m_brushType = BRUSH_TYPE.HATCH Then
 
+                If IsNothing(m_hatchBrush) = False Then m_hatchBrush.Dispose()
                 m_hatchBrush = New HatchBrush(PD_WinTypeMgr.getHatchBrushStyleFromName(ComboBox_HatchStyle.Text), PD_WinTypeMgr.getColorFromName(TextBox_HatchColor.Text))
 
                 ctx.FillRectangle(m_hatchBrush, rectEnclosing)
             ElseIf m_brushType = BRUSH_TYPE.SOLID Then
 
+                If IsNothing(m_solidBrush) = False Then m_solidBrush.Dispose()
                 m_solidBrush = New SolidBrush(PD_WinTypeMgr.getColorFromName(TextBox_SolidColor.Text))
 
                 ctx.FillRectangle(m_solidBrush, rectEnclosing)
@@ -184,6 +188,7 @@ Public Class PD_CompGraphicBrushEditor
 
         End Try
 
+        ctx.Dispose()
         m_blockPanelUpdate = False
     End Sub
 
@@ -316,8 +321,13 @@ Public Class PD_CompGraphicBrushEditor
                 If IsNothing(img) = True Then Exit Sub
                 ' The brush and the label share this Image object. Image.FromFile keeps the file
                 ' open until the image is disposed.
+                ' Only an image opened here is disposed; one given to setTextureParameters is the caller's.
+                Dim oldImg As Image = Me.m_fileImage
+                If IsNothing(Me.m_textureBrush) = False Then Me.m_textureBrush.Dispose()
                 Me.m_textureBrush = New TextureBrush(img)
                 Me.Label_TextureImage.BackgroundImage = img
+                Me.m_fileImage = img
+                If IsNothing(oldImg) = False Then oldImg.Dispose()
                 updatePreviewPanel()
             End If
         End If
@@ -443,6 +453,8 @@ Public Class PD_CompGraphicBrushEditor
     ''' first.
     ''' </summary>
     Public Sub setBrush(ByVal br As Brush, ByVal type As BRUSH_TYPE)
+        ' The editor disposes the brushes it replaces, so it keeps a copy and the caller's brush stays usable.
+        If IsNothing(br) = False Then br = br.Clone()
         m_brushType = type
 
         If m_brushType = BRUSH_TYPE.GRADIENT Then

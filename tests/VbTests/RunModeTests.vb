@@ -171,7 +171,8 @@ Public Class RunModeTests
             ed.addServiceNameToList("Paint")
             ed.setServiceName("Paint")
             ed.setGradientParameters(0, 0, 10, 10, "Black", "White", "Vertical")
-            ed.setBrush(New Drawing2D.LinearGradientBrush(New Rectangle(0, 0, 10, 10), Color.Black, Color.White, 90), PD_CompGraphicBrushEditor.BRUSH_TYPE.GRADIENT)
+            Dim given As New Drawing2D.LinearGradientBrush(New Rectangle(0, 0, 10, 10), Color.Black, Color.White, 90)
+            ed.setBrush(given, PD_CompGraphicBrushEditor.BRUSH_TYPE.GRADIENT)
             Later(Sub()
                       Dim width As TextBox = Find(Of TextBox)(ed, "TextBox_GradientWidth")
                       width.Text = "-5"
@@ -192,6 +193,10 @@ Public Class RunModeTests
             Assert.IsTrue(ed.okClicked())
             Assert.AreEqual(PD_CompGraphicBrushEditor.BRUSH_TYPE.HATCH, ed.getBrushType())
             Assert.AreEqual("Fill2 background Paint Cross Red 1 Vertical", String.Join(" ", name, desc, service, style, hatchColor, w, mode))
+            ' The brush handed in stays the caller's: the editor's previews leave it usable.
+            Using g As Graphics = Graphics.FromImage(New Bitmap(1, 1))
+                g.FillRectangle(given, 0, 0, 1, 1)
+            End Using
         End Using
     End Sub
 
