@@ -495,8 +495,10 @@ Public Class PD_CompImageListEditor
         Next
 
         ' The tree must be rebuilt because its nodes index into the old list.
+        Dim oldImageList As ImageList = m_imageList
         m_imageList = tempImageList
         setImageListData()
+        oldImageList.Dispose()
 
     End Sub
     Private Sub TextBox_ImageSizeX_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox_ImageSizeX.Leave
@@ -569,7 +571,7 @@ Public Class PD_CompImageListEditor
 
         '* rebuild the image list
 
-        m_imageArr = imgList
+        m_imageArr = CType(imgList.Clone(), Image())
         ' numImages must not exceed the length of imgList.
         m_numImages = numImages
 

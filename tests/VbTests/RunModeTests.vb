@@ -203,8 +203,10 @@ Public Class RunModeTests
     <Test>
     Public Sub ImageListEditorReordersImagesAndClampsTheirSize()
         Dim red As New Bitmap(8, 8), blue As New Bitmap(8, 8)
+        ' The caller's array keeps its order: the edit comes back through getImageList alone.
+        Dim given() As Image = {red, blue}
         Using ed As New PD_CompImageListEditor()
-            ed.setImageList(New Image() {red, blue}, 2, "Icons", "toolbar", 16, 16)
+            ed.setImageList(given, 2, "Icons", "toolbar", 16, 16)
             Later(Sub()
                       Dim size As TextBox = Find(Of TextBox)(ed, "TextBox_ImageSizeX")
                       size.Text = "300"
@@ -220,7 +222,7 @@ Public Class RunModeTests
             Dim name, desc As String
             ed.getImageList(images, count, name, desc, sizeX, sizeY)
             Assert.IsTrue(ed.okClicked())
-            Assert.AreEqual(New Object() {2, blue, red, "Icons", "toolbar", 256, 16}, New Object() {count, images(0), images(1), name, desc, sizeX, sizeY})
+            Assert.AreEqual(New Object() {2, blue, red, "Icons", "toolbar", 256, 16, red}, New Object() {count, images(0), images(1), name, desc, sizeX, sizeY, given(0)})
         End Using
     End Sub
 
