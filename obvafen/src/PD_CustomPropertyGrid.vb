@@ -7,6 +7,7 @@ Public Class PD_CustomPropertyGrid
        Inherits System.Windows.Forms.PropertyGrid
 
        Private Const VIRT_KEY_CTRL As Integer = 17
+       Private Const WM_KEYDOWN As Integer = &H100
 
        Private m_form As PD_WinForm = Nothing
        Private m_curPropLabel As String
@@ -92,6 +93,7 @@ Public Class PD_CustomPropertyGrid
        Private Sub SelectedGridItemChangedEventHandler(ByVal sender As Object, ByVal e As SelectedGridItemChangedEventArgs)
            ' Item list edits are recorded when the selection leaves the Items or Nodes row. Both
            ' are stored under the "Items" property name.
+           If Not IsNothing(e.OldSelection) Then
            Select Case e.OldSelection.Label
                Case "Items", "Nodes"
                    createEditPropCommand("Items")
@@ -99,6 +101,7 @@ Public Class PD_CustomPropertyGrid
 
 
            End Select
+           End If
 
            ' This is remembered so the Delete key knows which row it applies to.
            m_curPropLabel = e.NewSelection.Label
@@ -113,12 +116,12 @@ Public Class PD_CustomPropertyGrid
           
            ' Returning True consumes the key, so the grid does not handle Ctrl+Z or Ctrl+Y
            ' itself.
-           If key = Asc("Z") AndAlso NetLayer.virtualKeyIsDown(VIRT_KEY_CTRL) Then
+           If mesg.Msg = WM_KEYDOWN AndAlso key = Asc("Z") AndAlso NetLayer.virtualKeyIsDown(VIRT_KEY_CTRL) Then
                m_form.undo()
                Return True
            End If
 
-           If key = Asc("Y") AndAlso NetLayer.virtualKeyIsDown(VIRT_KEY_CTRL) Then
+           If mesg.Msg = WM_KEYDOWN AndAlso key = Asc("Y") AndAlso NetLayer.virtualKeyIsDown(VIRT_KEY_CTRL) Then
                m_form.redo()
                Return True
            End If

@@ -247,6 +247,13 @@ Public Class DesignerTests
                 TypeDescriptor.GetProperties(wrapper)("Items").SetValue(wrapper, other.Items)
                 Assert.AreEqual(New Object() {"a", "b"}, New System.Collections.ArrayList(CType(w, ComboBox).Items), kind & " items")
             End If
+            If kind = "Button" Then
+                ' Ctrl+Z in the grid undoes one edit: Z's key-up, with Ctrl still down, passes the grid too.
+                d.SetValue(wrapper, d.Converter.ConvertFromInvariantString("Blue"))
+                Click(Grid(page), New Point(Grid(page).Width \ 2, 60))
+                Xdotool("keydown ctrl key z keyup ctrl")
+                Assert.AreEqual(value, PropertyText(w, name), kind & " undone once")
+            End If
             page.Close()
             Dim formList(), list(), formList2(), list2() As PD_WidgetMgr.WidgetProperty
             Dim n As Integer
