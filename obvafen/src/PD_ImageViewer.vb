@@ -11,6 +11,7 @@ Public Class PD_ImageViewer
 
     Private m_imageArr As System.Drawing.Image()
     Private m_imageList As System.Windows.Forms.ImageList
+    Private m_contextMenu As System.Windows.Forms.ContextMenu
     ''' <summary>
     ''' Number of valid entries in m_imageArr. The array can be longer than this.
     ''' </summary>
@@ -51,9 +52,9 @@ Public Class PD_ImageViewer
         Dim cm As ContextMenu
         Dim m1 As MenuItem
         Dim node As TreeNode
-        ' A right click does not select a node by itself, so the node under the pointer is
-        ' selected first and the menu acts on it.
-        If (e.Button = System.Windows.Forms.MouseButtons.Right) Then
+        ' The tree has not yet selected the node under the pointer during this event, so it is
+        ' selected first and the click acts on it.
+        If (e.Button = System.Windows.Forms.MouseButtons.Right Or e.Button = System.Windows.Forms.MouseButtons.Left) Then
             node = Me.TreeView1.GetNodeAt(New Point(e.X, e.Y))
             If (Not IsNothing(node)) Then
                 Me.TreeView1.SelectedNode = node
@@ -74,8 +75,10 @@ Public Class PD_ImageViewer
                 Me.Close()
             End If
         ElseIf (e.Button = System.Windows.Forms.MouseButtons.Right) Then
+            If (Not IsNothing(Me.m_contextMenu)) Then Me.m_contextMenu.Dispose()
             cm = New ContextMenu
             If IsNothing(cm) Then Return
+            Me.m_contextMenu = cm
             m1 = New MenuItem("View image")
             If IsNothing(m1) Then Return
             AddHandler m1.Click, New System.EventHandler(AddressOf contextMenuCallback)
@@ -91,6 +94,7 @@ Public Class PD_ImageViewer
     Public Sub init()
         Me.m_numItems = 0
         Me.m_imageArr = Nothing
+        If (Not IsNothing(Me.m_imageList)) Then Me.m_imageList.Dispose()
         Me.m_imageList = New ImageList()
         ' Row height matches the thumbnail size, so each image fills one row.
         Me.m_imageList.ImageSize = New Size(64, 64)
@@ -135,5 +139,10 @@ Public Class PD_ImageViewer
     Public Function getSelectedIndex() As Integer
         Return Me.m_selectedIndex
     End Function
+
+    Private Sub viewerDisposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Disposed
+        If (Not IsNothing(Me.m_contextMenu)) Then Me.m_contextMenu.Dispose()
+        If (Not IsNothing(Me.m_imageList)) Then Me.m_imageList.Dispose()
+    End Sub
 
 End Class
