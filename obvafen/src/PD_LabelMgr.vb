@@ -432,10 +432,10 @@ Partial Public Class PD_LabelMgr
 
     <System.ComponentModel.Browsable(False)> Shadows Property ImageList() As System.Windows.Forms.ImageList
       Get
-        Return MyBase.ImageList
+        Return m_widget.ImageList
       End Get
       Set(ByVal Value As System.Windows.Forms.ImageList)
-        MyBase.ImageList = value
+        m_widget.ImageList = value
       End Set
     End Property
 
@@ -964,13 +964,14 @@ Public Overrides Sub assignPropertiesToControl()
           ' A file that fails the check leaves the current image in place, and True is still
           ' returned.
           If PD_WinFormTools.isValidImageFile(value, True) Then
-            tmpWidget.Image = System.Drawing.Image.FromFile(value)
+            tmpWidget.Image = System.Drawing.Image.FromStream(New System.IO.MemoryStream(System.IO.File.ReadAllBytes(value)))
           End If
         End If
         Return True
       ElseIf name = "ImageFromImageDep" Then
 				imgIndex = PD_WinTypeMgr.strToInt(value)
 				tmpWidget.Image = m_form.getImageFromImageDepository(imgIndex)
+				Return True
       ElseIf name = "TextAlign" Then
         tmpWidget.TextAlign = PD_WinTypeMgr.getContentAlignFromName(value)
         Return True
