@@ -948,7 +948,7 @@ Public Class PD_ListBoxMgr
     ' return below, so the caller only sees failure.
     Try
       If StrComp(name, "AddItems") = 0 Then
-        cmp.Items.Add(value)
+        cmp.Items.Add(value) : Return True
       End If
       If StrComp(name, "HorizontalExtent") = 0 Then
         cmp.HorizontalExtent = PD_WinTypeMgr.strToInt(value) : Return True : End If
