@@ -12,7 +12,7 @@ Public Class PD_MonthCalendarMgr
 	Private Const DEF_CALENDAR_DIM_Y As Integer = 1
 	Private Const DEF_FIRST_DAY_OF_WEEK As String = "Default"
 	Private Const DEF_FORE_COLOR As String = "WindowText"
-	Private Const DEF_MAX_DATE As String = "12/31/9998"
+	Private Const DEF_MAX_DATE As Date = #12/31/9998#
 	Private Const DEF_MAX_SELECTION_COUNT As Integer = 7
 	Private Const DEF_MIN_DATE As String = "01/01/1753"
 	Private Const DEF_SCROLL_CHANGE As Integer = 0
@@ -1765,6 +1765,8 @@ Public Class PD_MonthCalendarMgr
 		If IsNothing(ctrl) Then Return (False)
 
 		Dim val As Boolean
+		Dim dtOldMin As DateTime = ctrl.MinDate
+		Dim dtOldMax As DateTime = ctrl.MaxDate
 
 		Try
 			If StrComp(name, "CalendarDimX") = 0 Then
@@ -1925,6 +1927,13 @@ Public Class PD_MonthCalendarMgr
 			ctrl.SelectionStart = dtSelStart
 			ctrl.SelectionEnd = dtSelEnd
 		Catch exp As Exception
+			val = False
+			Try
+				ctrl.MaxDate = CDate(DEF_MAX_DATE)
+				ctrl.MinDate = dtOldMin
+				ctrl.MaxDate = dtOldMax
+			Catch
+			End Try
 		End Try
 
 		Return (val)

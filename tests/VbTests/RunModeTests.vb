@@ -55,6 +55,15 @@ Public Class RunModeTests
         Dim text As String = Nothing
         f.getWidgetDynamicPropertyValue(windex, "Text", Nothing, text)
         Assert.AreEqual("Go|Go", b.Text & "|" & text)
+        ' A calendar takes a new range in a day-first culture, and keeps it when a MinDate it refuses comes.
+        f.addWidget("", "MonthCalendar", "Cal1")
+        f.widgetNameToWindex("Cal1", windex)
+        Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-GB")
+        f.setWidgetDynamicPropertyValue(windex, "MaxDate", Nothing, "2030-12-31", False)
+        f.setWidgetDynamicPropertyValue(windex, "MinDate", Nothing, "1700-01-01", False)
+        Threading.Thread.CurrentThread.CurrentCulture = culture
+        Assert.AreEqual(New Date(2030, 12, 31), CType(f.Controls("Cal1"), MonthCalendar).MaxDate)
 
         ' A drop is allowed only where a rule says so.
         f.addDragDropRule("Button1", "Text", "Copy")
