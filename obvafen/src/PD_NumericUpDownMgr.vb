@@ -1077,16 +1077,29 @@ Public Class PD_NumericUpDownMgr
         End Property
         <System.ComponentModel.Browsable(True), AlwaysVisible()> Public Overloads Property TextAlign() As ContentAlignment
             Get
-                Return m_widget.TextAlign
+                Select Case m_widget.TextAlign
+                    Case HorizontalAlignment.Right
+                        Return ContentAlignment.MiddleRight
+                    Case HorizontalAlignment.Center
+                        Return ContentAlignment.MiddleCenter
+                End Select
+                Return ContentAlignment.MiddleLeft
             End Get
             Set(ByVal value As ContentAlignment)
-                If m_widget.TextAlign.Equals(value) = False Then
+                Dim align As HorizontalAlignment = HorizontalAlignment.Left
+                Select Case value
+                    Case ContentAlignment.TopRight, ContentAlignment.MiddleRight, ContentAlignment.BottomRight
+                        align = HorizontalAlignment.Right
+                    Case ContentAlignment.TopCenter, ContentAlignment.MiddleCenter, ContentAlignment.BottomCenter
+                        align = HorizontalAlignment.Center
+                End Select
+                If m_widget.TextAlign.Equals(align) = False Then
                     Dim propList(1) As String
                     Dim valBefore(1) As String
                     Dim valAfter(1) As String
                     propList(0) = "TextAlign"
                     m_widgetMgr.getDynamicPropertyValue(propList(0), Nothing, valBefore(0))
-                    m_widget.TextAlign = value
+                    m_widget.TextAlign = align
                     m_widgetMgr.getDynamicPropertyValue(propList(0), Nothing, valAfter(0))
                     m_form.addEditPropCommand(m_widget.Name, m_widget.Name, propList, valBefore, valAfter, 1)
                     m_form.Refresh()
