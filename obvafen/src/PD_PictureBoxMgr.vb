@@ -1069,16 +1069,16 @@ Public Class PD_PictureBoxMgr
             ElseIf (name = "ImageFromFile") Then
                 ' ImageFromFile: an empty path clears the image. A path that fails
                 ' isValidImageFile leaves the image unchanged and still returns True.
-                ' Image.FromFile keeps the file open for the life of the Image.
                 If (PD_WinFormTools.stringEmpty(value) = True) Then
                     ctlRef.Image = Nothing
                 Else
-                    If (PD_WinFormTools.isValidImageFile(value, True) = True) Then ctlRef.Image = System.Drawing.Image.FromFile(value)
+                    If (PD_WinFormTools.isValidImageFile(value, True) = True) Then ctlRef.Image = System.Drawing.Image.FromStream(New System.IO.MemoryStream(System.IO.File.ReadAllBytes(value)))
                 End If
                 bValue = True
             ElseIf (name = "ImageFromImageDep") Then
                 value2 = PD_WinTypeMgr.strToInt(value)
                 ctlRef.Image = m_form.getImageFromImageDepository(value2)
+                bValue = True
             End If
         Catch ex As System.Exception
             Return False
