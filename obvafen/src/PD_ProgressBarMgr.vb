@@ -784,7 +784,7 @@ Public Class PD_ProgressBarMgr
         ' becomes 10.
         If Value > maxVal Then Value = maxVal
 
-        progBarCtrl.Value = 0
+        progBarCtrl.Value = progBarCtrl.Minimum
         progBarCtrl.Minimum = minVal
         progBarCtrl.Maximum = maxVal
         ' A stored negative step has become 0 above, and a step of 0 is written as is.
@@ -906,7 +906,7 @@ Public Class PD_ProgressBarMgr
                 ' make sure value is consistent with new bounds
                 If (progValue < minVal) Then progValue = minVal
                 If (progValue > maxVal) Then progValue = maxVal
-                progBarCtrl.Value = 0
+                progBarCtrl.Value = progBarCtrl.Minimum
                 progBarCtrl.Minimum = minVal
                 progBarCtrl.Maximum = maxVal
                 ' The value is written last, after both bounds are in place.
@@ -930,7 +930,7 @@ Public Class PD_ProgressBarMgr
                 ' make sure value is consistent with new bounds
                 If (progValue < minVal) Then progValue = minVal
                 If (progValue > maxVal) Then progValue = maxVal
-                progBarCtrl.Value = 0
+                progBarCtrl.Value = progBarCtrl.Minimum
                 progBarCtrl.Minimum = minVal
                 progBarCtrl.Maximum = maxVal
                 progBarCtrl.Value = progValue
@@ -945,6 +945,7 @@ Public Class PD_ProgressBarMgr
                 For i As Integer = 0 To progValue - 1
                     progBarCtrl.PerformStep()
                 Next
+                Return True
             End If
             If name = "Step" Then
                 progValue = PD_WinTypeMgr.strToInt(value)

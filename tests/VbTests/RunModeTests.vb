@@ -55,6 +55,12 @@ Public Class RunModeTests
         Dim text As String = Nothing
         f.getWidgetDynamicPropertyValue(windex, "Text", Nothing, text)
         Assert.AreEqual("Go|Go", b.Text & "|" & text)
+        ' A progress bar takes a new Maximum above a raised Minimum.
+        f.addWidget("", "ProgressBar", "Bar1")
+        f.widgetNameToWindex("Bar1", windex)
+        f.setWidgetDynamicPropertyValue(windex, "Minimum", Nothing, "10", False)
+        f.setWidgetDynamicPropertyValue(windex, "Maximum", Nothing, "50", False)
+        Assert.AreEqual(50, CType(f.Controls("Bar1"), ProgressBar).Maximum)
         ' A calendar takes a new range in a day-first culture, and keeps it when a MinDate it refuses comes.
         f.addWidget("", "MonthCalendar", "Cal1")
         f.widgetNameToWindex("Cal1", windex)
