@@ -123,7 +123,7 @@ Public Class PD_RichTextBoxMgr
         ElseIf StrComp(name, "ShowSelectionMargin") = 0 Then
             getDefPropValue = "FALSE"
         ElseIf StrComp(name, "WordWrap") = 0 Then
-            getDefPropValue = "FALSE"
+            getDefPropValue = "TRUE"
         ElseIf StrComp(name, "ZoomFactor") = 0 Then
             getDefPropValue = "1"
         Else
@@ -713,6 +713,7 @@ Public Class PD_RichTextBoxMgr
                     wgt.Text = wgt.Text & Chr(10)
                 End If
                 wgt.Text = wgt.Text & value
+                setDynamicPropertyValue = True
             ElseIf StrComp(name, "ReadOnly") = 0 Then
                 wgt.ReadOnly = PD_WinTypeMgr.getBoolFromName(value)
                 setDynamicPropertyValue = True

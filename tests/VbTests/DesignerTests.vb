@@ -254,6 +254,7 @@ Public Class DesignerTests
                 Xdotool("keydown ctrl key z keyup ctrl")
                 Assert.AreEqual(value, PropertyText(w, name), kind & " undone once")
             End If
+            If kind = "RichTextBox" Then CType(w, RichTextBox).WordWrap = False
             page.Close()
             Dim formList(), list(), formList2(), list2() As PD_WidgetMgr.WidgetProperty
             Dim n As Integer
@@ -273,6 +274,7 @@ Public Class DesignerTests
             Forms.Add(f2)
             Pump(300)
             Assert.AreEqual(value, PropertyText(w2, name), kind & " rebuilt")
+            If kind = "RichTextBox" Then Assert.IsFalse(CType(w2, RichTextBox).WordWrap, kind & " word wrap")
             Assert.AreEqual({f.Size, bounds}, {f2.Size, w2.Bounds}, kind & " sizes")
             f2.getPropertyList(formList2, n)
             f2.getWidgetPropertyList(w2, list2, n)
