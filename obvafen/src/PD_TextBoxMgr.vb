@@ -76,7 +76,7 @@ Public Class PD_TextBoxMgr
         If (name = "Casing") Then Return DEF_CASING
         ' The integer constant is returned as its string form, "32767".
         If (name = "MaxLength") Then Return DEF_MAXLENGTH
-        If (name = "Multiline") Then Return "TRUE"
+        If (name = "Multiline") Then Return "FALSE"
 
         ' An empty string stands for "no password character", matching the removeProperty branch
         ' for vbNullChar in setControl.
@@ -348,7 +348,7 @@ Public Class PD_TextBoxMgr
             setProperty("Multiline", "TRUE")
         End If
 
-        If (stringEmpty(CStr(txtBox.PasswordChar))) Then
+        If (txtBox.PasswordChar = vbNullChar) Then
             removeProperty("PasswordChar")
         Else
             setProperty("PasswordChar", CStr(txtBox.PasswordChar))
@@ -500,6 +500,7 @@ Public Class PD_TextBoxMgr
                 ' text "a" followed by AddItems "b" becomes "a" CR LF "b".
                 If Not (stringEmpty(txtBox.Text)) Then txtBox.Text &= vbCrLf
                 txtBox.Text &= value
+                Return True
             ElseIf (name = "PasswordChar") Then
                 txtBox.PasswordChar = CChar(value)
                 Return True
@@ -1097,19 +1098,35 @@ Public Class PD_TextBoxMgr
             End Set
         End Property
 
+        Private Shared Function toContentAlignment(ByVal align As HorizontalAlignment) As System.Drawing.ContentAlignment
+            If (align = HorizontalAlignment.Center) Then Return System.Drawing.ContentAlignment.MiddleCenter
+            If (align = HorizontalAlignment.Right) Then Return System.Drawing.ContentAlignment.MiddleRight
+            Return System.Drawing.ContentAlignment.MiddleLeft
+        End Function
+
+        Private Shared Function toHorizontalAlignment(ByVal align As System.Drawing.ContentAlignment) As HorizontalAlignment
+            Select Case align
+                Case System.Drawing.ContentAlignment.TopCenter, System.Drawing.ContentAlignment.MiddleCenter, System.Drawing.ContentAlignment.BottomCenter
+                    Return HorizontalAlignment.Center
+                Case System.Drawing.ContentAlignment.TopRight, System.Drawing.ContentAlignment.MiddleRight, System.Drawing.ContentAlignment.BottomRight
+                    Return HorizontalAlignment.Right
+            End Select
+            Return HorizontalAlignment.Left
+        End Function
+
         <AlwaysVisible()> <Browsable(True)> Public Overloads Property TextAlign() As System.Drawing.ContentAlignment
             Get
-                Return m_widget.TextAlign
+                Return toContentAlignment(m_widget.TextAlign)
             End Get
             Set(ByVal Value As System.Drawing.ContentAlignment)
-                If m_widget.TextAlign.Equals(Value) Then
+                If m_widget.TextAlign.Equals(toHorizontalAlignment(Value)) Then
                 Else
                     Dim pNames(1) As String
                     Dim pOldVals(1) As String
                     Dim pNewVals(1) As String
                     pNames(0) = "TextAlign"
                     m_widgetMgr.getDynamicPropertyValue(pNames(0), Nothing, pOldVals(0))
-                    m_widget.TextAlign = Value
+                    m_widget.TextAlign = toHorizontalAlignment(Value)
                     m_widgetMgr.getDynamicPropertyValue(pNames(0), Nothing, pNewVals(0))
                     m_form.addEditPropCommand(m_widget.Name, m_widget.Name, pNames, pOldVals, pNewVals, 1)
                     m_form.Refresh()

@@ -254,6 +254,12 @@ Public Class DesignerTests
                 Xdotool("keydown ctrl key z keyup ctrl")
                 Assert.AreEqual(value, PropertyText(w, name), kind & " undone once")
             End If
+            ' The grid's right alignment is the text box's and up-down's own Right.
+            If kind = "TextBox" Or kind = "NumericUpDown" Then
+                TypeDescriptor.GetProperties(wrapper)("TextAlign").SetValue(wrapper, ContentAlignment.MiddleRight)
+                Assert.AreEqual({"MiddleRight", "Right"}, {PropertyText(wrapper, "TextAlign"), PropertyText(w, "TextAlign")}, kind & " aligned")
+            End If
+            If kind = "TextBox" Then CType(w, TextBox).Multiline = True
             If kind = "RichTextBox" Then CType(w, RichTextBox).WordWrap = False
             page.Close()
             Dim formList(), list(), formList2(), list2() As PD_WidgetMgr.WidgetProperty
@@ -274,6 +280,7 @@ Public Class DesignerTests
             Forms.Add(f2)
             Pump(300)
             Assert.AreEqual(value, PropertyText(w2, name), kind & " rebuilt")
+            If kind = "TextBox" Then Assert.IsTrue(CType(w2, TextBox).Multiline, kind & " multiline")
             If kind = "RichTextBox" Then Assert.IsFalse(CType(w2, RichTextBox).WordWrap, kind & " word wrap")
             Assert.AreEqual({f.Size, bounds}, {f2.Size, w2.Bounds}, kind & " sizes")
             f2.getPropertyList(formList2, n)
