@@ -2459,6 +2459,7 @@ Public Class PD_TreeViewMgr
             If name = "AddItems" Then
                 ' Adds one top-level node whose text is value.
                 control.Nodes.Add(value)
+                sucFlag = True
 
             ElseIf name = "BorderStyle" Then
                 ' Set the border style
