@@ -165,6 +165,8 @@ Public Class PD_WidgetListBox
         ListView.Columns.Add(col2Title, CInt((ListView.Width / 2) - 25), HorizontalAlignment.Left)
 
         ' Add the "descending" character to the column header upon which a sort is being performed
+        m_sortColumn = 0
+        m_sortDescending = True
         Me.ListView.Columns(0).Text = Me.ListView.Columns(m_sortColumn).Text & "   " & ChrW(ARROW_DOWN)
         Return
     End Sub
@@ -178,6 +180,8 @@ Public Class PD_WidgetListBox
         ListView.Columns.Add(col3Title, CInt((ListView.Width / 3) - 25), HorizontalAlignment.Left)
 
         ' Add the "descending" character to the column header upon which a sort is being performed
+        m_sortColumn = 0
+        m_sortDescending = True
         Me.ListView.Columns(0).Text = Me.ListView.Columns(m_sortColumn).Text & "   " & ChrW(ARROW_DOWN)
         Return
     End Sub
@@ -192,6 +196,8 @@ Public Class PD_WidgetListBox
         ListView.Columns.Add(col4Title, CInt((ListView.Width / 2) - 25), HorizontalAlignment.Left)
 
         ' Add the "descending" character to the column header upon which a sort is being performed
+        m_sortColumn = 0
+        m_sortDescending = True
         Me.ListView.Columns(0).Text = Me.ListView.Columns(m_sortColumn).Text & "   " & ChrW(ARROW_DOWN)
         Return
     End Sub
@@ -209,6 +215,8 @@ Public Class PD_WidgetListBox
         ListView.Columns.Add(col5Title, CInt(((5 * ListView.Width) / 16) - 25), HorizontalAlignment.Left)
 
         ' Add the "descending" character to the column header upon which a sort is being performed
+        m_sortColumn = 0
+        m_sortDescending = True
         Me.ListView.Columns(0).Text = Me.ListView.Columns(m_sortColumn).Text & "   " & ChrW(ARROW_DOWN)
         Return
     End Sub
