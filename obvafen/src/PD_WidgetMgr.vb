@@ -179,6 +179,7 @@ Public Class PD_WidgetMgr
         Dim i As Integer
         ' Names are compared case-sensitively and the first match wins. The loop runs up to
         ' m_numProps, so it also visits the spare slot.
+        If IsNothing(m_propList) Then Return -1
         For i = 0 To m_numProps
             If String.Compare(propName, m_propList(i).name) = 0 Then Return i
         Next
@@ -671,15 +672,16 @@ Public Class PD_WidgetMgr
         ' controls are disabled. Selecting a control restores the saved title and enables them
         ' again.
         If IsNothing(m_control) Then
-            m_formText = Me.Text            'save form's text
+            If IsNothing(m_formText) Then m_formText = Me.Text 'save form's text
             Me.Text = "Widget Property Page" 'set form's text
             For i = 0 To Me.Controls.Count - 1
                 Me.Controls(i).Enabled = False
             Next
         Else
             If Not IsNothing(m_formText) Then Me.Text = m_formText 'restore form's text
+            m_formText = Nothing
             For i = 0 To Me.Controls.Count - 1
-                Me.Controls(i).Enabled = True
+                Me.Controls(i).Enabled = Not m_readOnlyState
             Next
         End If
     End Sub
@@ -900,7 +902,7 @@ Public Class PD_WidgetMgr
             setProperty("PosX", CStr(strToInt(CStr(m_control.Location.X))))
             setProperty("PosY", CStr(strToInt(CStr(m_control.Location.Y))))
             setProperty("SizeX", CStr(strToInt(CStr(m_control.Size.Width))))
-            setProperty("SizeY", CStr(strToInt(CStr(m_control.Size.Height))))
+            setProperty("SizeY", CStr(strToInt(CStr(getControlHeight()))))
             If m_control.TabIndex = 0 Then
                 removeProperty("TabIndex")
             Else
@@ -1025,9 +1027,8 @@ Public Class PD_WidgetMgr
                     m_control.BackgroundImage = Nothing
                 Else
                     ' A file that fails isValidImageFile leaves the current image in place.
-                    ' Image.FromFile keeps the file open while the image is in use.
                     If isValidImageFile(value, True) Then
-                        m_control.BackgroundImage = System.Drawing.Image.FromFile(value)
+                        m_control.BackgroundImage = System.Drawing.Image.FromStream(New System.IO.MemoryStream(System.IO.File.ReadAllBytes(value)))
                     End If
                 End If
                 Return True

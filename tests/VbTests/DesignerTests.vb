@@ -288,6 +288,15 @@ Public Class DesignerTests
             Assert.AreEqual({formList, list}, {formList2, list2}, kind & " saved again")
             f2.Hide()
         Next
+        ' The menu editor saves a form with a menu at the height its property list gives.
+        Dim mf As pd_wformx = NewForm()
+        mf.Menu = New MainMenu({New MenuItem("File")})
+        Using menus As New PD_MenuItemMgr()
+            menus.setControl(mf, True)
+            Dim sizeY As String = menus.getProperty("SizeY").value
+            menus.saveControlUI()
+            Assert.AreEqual(sizeY, menus.getProperty("SizeY").value, "menu form height")
+        End Using
     End Sub
 
     <Test>
