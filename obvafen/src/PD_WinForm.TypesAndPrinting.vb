@@ -250,13 +250,19 @@ Partial Public Class PD_WinForm
                 PrintDocument1.PrinterSettings = dialog.PrinterSettings
                 ' Attached only around Print, so each job runs through exactly one page handler.
                 AddHandler PrintDocument1.PrintPage, AddressOf printHandler
-                PrintDocument1.Print()
-                RemoveHandler PrintDocument1.PrintPage, AddressOf printHandler
+                Try
+                    PrintDocument1.Print()
+                Finally
+                    RemoveHandler PrintDocument1.PrintPage, AddressOf printHandler
+                End Try
             End If
         Else
             AddHandler PrintDocument1.PrintPage, AddressOf printHandler
-            PrintDocument1.Print()
-            RemoveHandler PrintDocument1.PrintPage, AddressOf printHandler
+            Try
+                PrintDocument1.Print()
+            Finally
+                RemoveHandler PrintDocument1.PrintPage, AddressOf printHandler
+            End Try
         End If
 
     End Sub 'printForm
@@ -330,10 +336,15 @@ Partial Public Class PD_WinForm
             Return
         End If
 
+        Dim oldImage As Bitmap = m_memoryImage
         m_memoryImage = New Bitmap(width, height, gfxScreen)
+        If (IsNothing(oldImage)) = False Then
+            oldImage.Dispose()
+        End If
         ' The x and y values are screen coordinates, and CaptureScreen converts them to the form's
         ' client area.
         CaptureScreen(x, y, width, height, m_memoryImage, gfxScreen)
+        gfxScreen.Dispose()
 
     End Sub
 
@@ -400,13 +411,19 @@ Partial Public Class PD_WinForm
 
                 PrintDocument1.PrinterSettings = dialog.PrinterSettings
                 AddHandler PrintDocument1.PrintPage, AddressOf printImageHandler
-                PrintDocument1.Print()
-                RemoveHandler PrintDocument1.PrintPage, AddressOf printImageHandler
+                Try
+                    PrintDocument1.Print()
+                Finally
+                    RemoveHandler PrintDocument1.PrintPage, AddressOf printImageHandler
+                End Try
             End If
         Else
             AddHandler PrintDocument1.PrintPage, AddressOf printImageHandler
-            PrintDocument1.Print()
-            RemoveHandler PrintDocument1.PrintPage, AddressOf printImageHandler
+            Try
+                PrintDocument1.Print()
+            Finally
+                RemoveHandler PrintDocument1.PrintPage, AddressOf printImageHandler
+            End Try
         End If
 
     End Sub
@@ -465,6 +482,7 @@ Partial Public Class PD_WinForm
         ' are released once the copy is done.
         g.ReleaseHdc(dc1)
         memoryGraphics.ReleaseHdc(dc2)
+        memoryGraphics.Dispose()
     End Sub
 
 #End Region
