@@ -44,9 +44,11 @@ Partial Public Class PD_WinForm
         arr(0) = -1
         getWidgetList(arr, widgetListBox, False, Nothing)
         dialogResult = widgetListBox.ShowDialog
+        If dialogResult <> DialogResult.OK Then widgetListBox.Dispose()
         If dialogResult = DialogResult.OK Then
             Dim s As String
             s = widgetListBox.getListViewSelection(vbCrLf)
+            widgetListBox.Dispose()
             widget = nameToWidget(s, Me, Me)
             If IsNothing(widget) Then Exit Sub
             If StrComp(widget.GetType.Name.ToString, "AxWebBrowser") = 0 Then
@@ -121,6 +123,7 @@ Partial Public Class PD_WinForm
             ' The grid image is put back as the form background after menu edits.
             Me.BackgroundImage = m_gridImage
         End If
+        menuItemMgr.Dispose()
     End Sub
 
 #End Region
