@@ -520,7 +520,7 @@ Partial Public Class PD_WinForm
         'we do this to suppress the beep on return key or
         'tab key hogging
         e.Handled = False
-        ' The character is kept for keyButtonDown, which reports it as the key code.
+        ' The character is kept for keyButtonUp, which reports it as the key code.
         m_pressedChar = e.KeyChar
     End Sub
 
@@ -531,16 +531,10 @@ Partial Public Class PD_WinForm
 
         If Not m_editMode Then
 
-            'this looks weird, but so is VB.net
-            'for the simple Char, the press event returns a Char
-            'while the key event returns an Int.  No conv prob here.
-            If m_pressedChar = Nothing Then
-                key = e.KeyCode
-
-            Else
-                ' AscW gives the UTF-16 code of the character.
-                key = AscW(m_pressedChar)
-            End If
+            ' KeyPress follows KeyDown, so a stored character belongs to an earlier key: it is
+            ' dropped, and keyButtonUp reports this key's own character.
+            m_pressedChar = Nothing
+            key = e.KeyCode
 
             handleEvent("KeyPressedEvent", m_name, sender.name, "", MousePosition.X, _
                         MousePosition.Y, 0, key, False, False, False, Nothing, Nothing)

@@ -47,6 +47,11 @@ Public Class RunModeTests
         Raise(b, "OnKeyPress", New KeyPressEventArgs("A"c))
         Raise(b, "OnKeyUp", New KeyEventArgs(Keys.Shift Or Keys.A))
         Raise(b, "OnKeyUp", New KeyEventArgs(Keys.ShiftKey))
+        ' Shift pressed before a key is let go reports its own code, not the earlier character.
+        Raise(b, "OnKeyDown", New KeyEventArgs(Keys.A))
+        Raise(b, "OnKeyPress", New KeyPressEventArgs("a"c))
+        Raise(b, "OnKeyDown", New KeyEventArgs(Keys.Shift Or Keys.ShiftKey))
+        Raise(b, "OnKeyUp", New KeyEventArgs(Keys.ShiftKey))
         CType(f.Controls("CheckBox1"), CheckBox).Checked = True
 
         Dim windex() As Integer = Nothing
@@ -93,7 +98,8 @@ Public Class RunModeTests
         f.showContextMenu(New String() {"Open", "Save"}, 10, 10)
         f.Close()
         Assert.AreEqual(New String() {"Comp LeftMouseButtonDownEvent Button1  0 ", "Comp KeyPressedEvent Button1  65 ",
-                                      "Comp KeyReleasedEvent Button1  65 ", "Comp KeyReleasedEvent Button1  16 ", "Comp CheckedChangedEvent CheckBox1  0 ",
+                                      "Comp KeyReleasedEvent Button1  65 ", "Comp KeyReleasedEvent Button1  16 ", "Comp KeyPressedEvent Button1  65 ",
+                                      "Comp KeyPressedEvent Button1  16 ", "Comp KeyReleasedEvent Button1  16 ", "Comp CheckedChangedEvent CheckBox1  0 ",
                                       "Comp DragDropEvent Button1 Go 0 hello", "Comp ContextMenuEvent Win Open 0 ", "Comp FormClosedEvent   0 "}, f.Events)
     End Sub
 
