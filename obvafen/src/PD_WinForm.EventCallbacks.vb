@@ -347,9 +347,10 @@ Partial Public Class PD_WinForm
     ''' </summary>
     Public Shared Function imageIsDefBackgroundImage(ByVal img As Image) As Boolean
         If (IsNothing(img) = True) Then Return False
-        Dim f As New PD_WinForm
-        If (IsNothing(f) = True) Then Return False
-        If (PD_WinTools.imagesEqual(img, f.getGridImage())) Then Return True
+        Using f As New PD_WinForm
+            If (IsNothing(f) = True) Then Return False
+            If (PD_WinTools.imagesEqual(img, f.getGridImage())) Then Return True
+        End Using
         Return False
     End Function
 
@@ -362,6 +363,7 @@ Partial Public Class PD_WinForm
         g = Me.CreateGraphics()
         If (IsNothing(g)) Then Return
         g.Clear(Me.BackColor)
+        g.Dispose()
     End Sub
 
     Public Function getCursor() As Cursor
