@@ -94,6 +94,7 @@ Partial Public Class PD_WinForm
                 For i = 0 To numWidgets - 1
                     curWidget = nameToWidget(cmd.curDescs(i).widgetName, Me, Me)
                     If IsNothing(curWidget) Then
+                        m_disableEvents = ctlEvents0
                         Return
                     End If
 
@@ -114,6 +115,7 @@ Partial Public Class PD_WinForm
                 For i = 0 To numWidgets - 1
                     curWidget = nameToWidget(cmd.curDescs(i).widgetName, Me, Me)
                     If IsNothing(curWidget) Then
+                        m_disableEvents = ctlEvents0
                         Return
                     End If
 
@@ -289,6 +291,7 @@ Partial Public Class PD_WinForm
                 For i = 0 To numWidgets - 1
                     curWidget = nameToWidget(cmd.newDescs(i).widgetName, Me, Me)
                     If IsNothing(curWidget) Then
+                        m_disableEvents = ctlEvents0
                         Return
                     End If
 
@@ -307,6 +310,7 @@ Partial Public Class PD_WinForm
                 For i = 0 To numWidgets - 1
                     curWidget = nameToWidget(cmd.newDescs(i).widgetName, Me, Me)
                     If IsNothing(curWidget) Then
+                        m_disableEvents = ctlEvents0
                         Return
                     End If
 

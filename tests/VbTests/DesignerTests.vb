@@ -218,6 +218,11 @@ Public Class DesignerTests
         Assert.AreEqual(0, f.Controls.Count)
         Xdotool("key ctrl+z")
         Assert.AreEqual(2, f.Controls.Count)
+        ' Undoing a move of a widget that is gone leaves the form's events on.
+        Dim gone As New PD_WinForm.WFORM_CMD_STRUCT With {.mCmd = PD_WinForm.WFORM_CMD.CMD_TRANS_WIDGETS, .numWidgets = 1,
+                                                          .curDescs = {New PD_WinForm.WIDGET_DESC With {.widgetName = "Gone"}}}
+        f.undo(gone)
+        Assert.IsTrue(f.getEnableEvents(), "events after the undo")
     End Sub
 
     ' Each kind's page opens on a double-click (the StatusBar's follows the selection from the form's
