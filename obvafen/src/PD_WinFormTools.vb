@@ -155,6 +155,7 @@ Public Class PD_WinFormTools
         Dim img As System.Drawing.Image
         Try
             img = System.Drawing.Image.FromFile(imagePath)
+            img.Dispose()
         Catch e As System.Exception
             If (reportError) Then System.Windows.Forms.MessageBox.Show("<" & imagePath & "> is not a valid image file", "Error message")
             isValidImageFile = False : Return False
@@ -172,6 +173,7 @@ Public Class PD_WinFormTools
         Dim ic As System.Drawing.Icon
         Try
             ic = New System.Drawing.Icon(iconPath)
+            ic.Dispose()
         Catch e As System.Exception
             If (reportError) Then System.Windows.Forms.MessageBox.Show("<" & iconPath & "> is not a valid icon file", "Error message")
             isValidIconFile = False : Return False
@@ -201,5 +203,6 @@ Public Class PD_WinFormTools
         frm.Controls.Add(label)
         ' Blocks until the user closes the window.
         frm.ShowDialog()
+        frm.Dispose()
     End Sub
 End Class
