@@ -998,6 +998,7 @@ Public Class PD_ListViewMgr
         Try
             If StrComp(name, "AddItems") = 0 Then
                 lv.Items.Add(value)
+                res = True
             End If
 
             If StrComp(name, "Alignment") = 0 Then
