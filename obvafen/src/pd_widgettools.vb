@@ -40,10 +40,10 @@ Public Class PD_WidgetTools
       classType = getWidgetTypeName(widget)
       If classType = "ComboBox" Then
          cbWid = sender
-         ' A ComboBox ignores the mouse point and reports only its current selection. SelectedItem
-         ' is converted to String implicitly under Option Strict Off.
+         ' A ComboBox ignores the mouse point and reports only its current selection, as the
+         ' ComboBox shows it.
          If cbWid.SelectedIndex < 0 Then Return Nothing
-         selText = cbWid.SelectedItem
+         selText = cbWid.GetItemText(cbWid.SelectedItem)
 
       ElseIf classType = "ListBox" Then
          lbWid = sender
@@ -56,7 +56,7 @@ Public Class PD_WidgetTools
          If item < 0 Then
             selText = Nothing
          Else
-            selText = lbWid.Items(item)
+            selText = lbWid.GetItemText(lbWid.Items(item))
          End If
 
       ElseIf classType = "ListView" Then
@@ -219,7 +219,8 @@ Public Class PD_WidgetTools
          ptCli = sender.PointToClient(ptCli)
          lvItem = lvWid.GetItemAt(ptCli.X, ptCli.Y)
          If IsNothing(lvItem) Then Return
-         lvWid.Text = lvItem.Text
+         lvWid.SelectedItems.Clear()
+         lvItem.Selected = True
 
       ElseIf classType = "TreeView" Then
          tvWid = sender
@@ -331,14 +332,14 @@ Public Class PD_WidgetTools
          If cbWid.SelectedIndex < 0 Then Return Nothing
          ' Only a chosen list item is returned. Text typed into an editable ComboBox without a
          ' matching selection gives Nothing.
-         widgetText = cbWid.SelectedItem
+         widgetText = cbWid.GetItemText(cbWid.SelectedItem)
 
       ElseIf classType = "ListBox" Then
          lbWid = sender
          If lbWid.SelectedIndex < 0 Then Return Nothing
          ' In a multi-select ListBox, SelectedIndex is the lowest selected index, so only that
          ' item's text is returned.
-         widgetText = lbWid.Items(lbWid.SelectedIndex)
+         widgetText = lbWid.GetItemText(lbWid.Items(lbWid.SelectedIndex))
 
       ElseIf classType = "ListView" Then
          lvWid = sender

@@ -76,6 +76,15 @@ Public Class RunModeTests
         Threading.Thread.CurrentThread.CurrentCulture = culture
         Assert.AreEqual(New Date(2030, 12, 31), CType(f.Controls("Cal1"), MonthCalendar).MaxDate)
 
+        ' TextSelection selects the list view item at a point of the form.
+        f.addWidget("", "ListView", "ListView1")
+        Dim lv As ListView = f.Controls("ListView1")
+        lv.Items.Add("first")
+        lv.Items.Add("second")
+        f.widgetNameToWindex("ListView1", windex)
+        f.setWidgetDynamicPropertyValue(windex, "TextSelection", (lv.Left + lv.Items(1).Bounds.X + 2) & ", " & (lv.Top + lv.Items(1).Bounds.Y + 2), Nothing, True)
+        Assert.AreEqual("second", PD_WidgetTools.getWidgetText(lv))
+
         ' A drop is allowed only where a rule says so.
         f.addDragDropRule("Button1", "Text", "Copy")
         Dim onButton As New DragEventArgs(New DataObject(DataFormats.Text, "hello"), 8, 5, 5, DragDropEffects.Copy Or DragDropEffects.Move, DragDropEffects.None)
