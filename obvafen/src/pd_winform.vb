@@ -240,13 +240,17 @@ Partial Public Class PD_WinForm
             m_widgetMgr = Nothing
         End If
 		If disposing Then
+			m_blackColor.Dispose()
+			m_blackPointColor.Dispose()
+			m_whiteColor.Dispose()
 			If Not components Is Nothing Then
 				components.Dispose()
 			End If
 		End If
+		Dim parentCtl As System.Windows.Forms.Control = Me.Parent
 		MyBase.Dispose(disposing)
-        If Not IsNothing(Me.Parent) Then
-            Me.Parent.Show()
+        If Not IsNothing(parentCtl) Then
+            parentCtl.Show()
         End If
 	End Sub
     Friend WithEvents PrintDialog1 As System.Windows.Forms.PrintDialog
