@@ -484,7 +484,7 @@ Public Class PD_WinPrint
             boxX = inner.Left + (inner.Width / 2) - 6.5
             boxY = inner.Top + 2
         ElseIf (c.CheckAlign = System.Drawing.ContentAlignment.TopLeft) Then
-            inRect = New Rectangle(inner.Left, inner.Top, inner.Width - 17, inner.Height)
+            inRect = New Rectangle(inner.Left + 17, inner.Top, inner.Width - 17, inner.Height)
             boxX = inner.Left
             boxY = inner.Top + 2
         ElseIf (c.CheckAlign = System.Drawing.ContentAlignment.TopRight) Then
@@ -585,9 +585,15 @@ Public Class PD_WinPrint
         Dim mid As Rectangle
         mid = intersectParentRect(c, form, widgetRect)
 
-        ' With Option Strict Off this is an implicit conversion. DataSource must be Nothing or a
-        ' DataView; any other type fails the conversion at run time.
-        dataView = c.DataSource
+        ' A DataTable source is read through its DefaultView. A source that is neither a DataTable
+        ' nor a DataView is treated as having no data.
+        If (TypeOf c.DataSource Is DataTable) Then
+            dataView = CType(c.DataSource, DataTable).DefaultView
+        ElseIf (TypeOf c.DataSource Is DataView) Then
+            dataView = c.DataSource
+        Else
+            dataView = Nothing
+        End If
         If Not (IsNothing(dataView)) Then
             dataTable = dataView.Table
         Else
@@ -606,8 +612,10 @@ Public Class PD_WinPrint
                 cpHeight = c.CaptionFont.Height + 8
                 g.FillRectangle(New SolidBrush(c.CaptionBackColor), New Rectangle(r.Left, r.Top, r.Width, cpHeight))
                 g.DrawString(c.CaptionText, c.CaptionFont, New SolidBrush(c.CaptionForeColor), r.Left + 4, r.Top + ((cpHeight - c.CaptionFont.Height) / 2))
+                g.ResetClip()
                 Exit Sub
             End If
+            g.ResetClip()
         Else
             rowCount = dataTable.Rows.Count
             colCount = dataTable.Columns.Count
@@ -698,7 +706,10 @@ Public Class PD_WinPrint
 
             ' Headers may be drawn for an empty table, but cells and grid lines need at least one
             ' row and one column.
-            If (rowCount = 0 Or colCount = 0) Then Exit Sub
+            If (rowCount = 0 Or colCount = 0) Then
+                g.ResetClip()
+                Exit Sub
+            End If
 
             'Now, begin printing the actual cell contents.
             For i = 0 To rowCount - 1
@@ -906,7 +917,7 @@ Public Class PD_WinPrint
         ' Drawing always starts from item 0. It stops when the next line would start at or below
         ' the bottom edge, or when the items run out.
         While (tempY < r.Bottom And curItem < maxItem)
-            g.DrawString(CStr(c.Items(curItem)), c.Font, textBrush, r.Left + 2, tempY, New System.Drawing.StringFormat())
+            g.DrawString(c.GetItemText(c.Items(curItem)), c.Font, textBrush, r.Left + 2, tempY, New System.Drawing.StringFormat())
             curItem = curItem + 1
             ' tempY is an Integer, so each step rounds: with strH 13.8, every line advances 14
             ' pixels.
@@ -1333,10 +1344,10 @@ Public Class PD_WinPrint
 
                 Dim currCol As Integer 'The column at which the first day of the month starts
                 ' currCol is the grid column of the 1st of the month. Both terms are in 0..6, so
-                ' one subtraction of 7 wraps the sum.
-                currCol = CInt(firstDay.DayOfWeek) + getDayIndex(c.FirstDayOfWeek)
-                If (currCol > 6) Then
-                    currCol = currCol - 7
+                ' one addition of 7 wraps the difference.
+                currCol = CInt(firstDay.DayOfWeek) - getDayIndex(c.FirstDayOfWeek)
+                If (currCol < 0) Then
+                    currCol = currCol + 7
                 End If
                 ' Leading days of the previous month are drawn only in the first month of the
                 ' grid, and only when the 1st does not fall in column 0.
@@ -1382,11 +1393,11 @@ Public Class PD_WinPrint
                             col = c.TrailingForeColor
                         End If
 
-                        If (c.ShowTodayCircle) And (lastYear = todayY) And (lastMonth = todayM) And (index = todayD) Then
+                        If (c.ShowTodayCircle) And (lastYear = todayY) And (lastMonth + 1 = todayM) And (index = todayD) Then
                             ' maxWidth records a weekday-name width for the circle in the today
                             ' line at the bottom. It stays 30 if today is not in view.
                             maxWidth = dayWidth
-                            g.DrawEllipse(New Pen(Color.Red, 2), New Rectangle(x + columns(currCol), y + ((currRow + 1) * (maxHeight + 2)) + midTitleHeight + 2, dayWidth, maxHeight))
+                            g.DrawEllipse(New Pen(Color.Red, 2), New Rectangle(x + columns(lastCount), y + ((currRow + 1) * (maxHeight + 2)) + midTitleHeight + 2, dayWidth, maxHeight))
                         End If
 
                         ' currRow is still 0 here, so this is the first day row.
@@ -1469,7 +1480,7 @@ Public Class PD_WinPrint
                                     col = c.TrailingForeColor
                                 End If
 
-                                If (c.ShowTodayCircle) And (displayYear = todayY) And (displayMonth = todayM) And (index = todayD) Then
+                                If (c.ShowTodayCircle) And (displayYear = todayY) And (displayMonth + 1 = todayM) And (index = todayD) Then
                                     maxWidth = dayWidth
                                     g.DrawEllipse(New Pen(Color.Red, 2), New Rectangle(x + columns(currCol), y + ((currRow + 1) * (maxHeight + 2)) + midTitleHeight + 2, dayWidth, maxHeight))
                                 End If
@@ -1560,7 +1571,7 @@ Public Class PD_WinPrint
         If (c.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D) Then
             ControlPaint.DrawButton(g, r.Left, r.Top, r.Width, r.Height, ButtonState.Pushed)
 
-            inner = New Rectangle(r.Left + 2, r.Top + 2, r.Width + 5, r.Height + 1)
+            inner = New Rectangle(r.Left + 2, r.Top + 2, r.Width - 4, r.Height - 4)
             outer = intersectParentRect(c, form, inner)
             g.SetClip(outer)
 
@@ -1611,7 +1622,7 @@ Public Class PD_WinPrint
         If (c.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D) Then
             ControlPaint.DrawButton(g, r.Left, r.Top, r.Width, r.Height, ButtonState.Pushed)
 
-            inner = New Rectangle(r.Left + 2, r.Top + 2, r.Width + 5, r.Height + 1)
+            inner = New Rectangle(r.Left + 2, r.Top + 2, r.Width - 4, r.Height - 4)
             outer = intersectParentRect(c, form, inner)
             g.SetClip(outer)
 
@@ -1667,11 +1678,11 @@ Public Class PD_WinPrint
         ControlPaint.DrawButton(g, outerRect.Left, outerRect.Top, outerRect.Width, outerRect.Height, ButtonState.Pushed)
 
         Dim blockWidth As Single = (outerRect.Height / 1.7)
-        ' The bar length is Value / (Maximum - Minimum) of the inner width. With Value 50 in 0 to
+        ' The bar length is (Value - Minimum) / (Maximum - Minimum) of the inner width. With Value 50 in 0 to
         ' 100 and a width of 104, that is 0.5 * 100 = 50 pixels, and a height of 17 gives 10-pixel
         ' blocks, so 5 blocks. Maximum equal to Minimum makes the divisor 0, and the conversion to
         ' Integer below then throws OverflowException.
-        Dim valWidth As Single = (c.Value / (c.Maximum - c.Minimum)) * (outerRect.Width - 4)
+        Dim valWidth As Single = ((c.Value - c.Minimum) / (c.Maximum - c.Minimum)) * (outerRect.Width - 4)
         Dim blockCount As Single = valWidth / blockWidth
         ' The conversion to Integer already rounds, with halves going to the even neighbour. The
         ' check below adds one when it rounded down by half or more. Together they round halves
@@ -1804,7 +1815,7 @@ Public Class PD_WinPrint
 
         Dim curAdjust As Single
         Dim curY As Integer
-        Dim bTextLineDone As Boolean = False
+        Dim bTextLineDone As Boolean = (len = 0)
 
         mid = intersectParentRect(c, form, r)
         g.SetClip(mid)
@@ -1925,8 +1936,8 @@ Public Class PD_WinPrint
 
     ''' <summary>
     ''' Draws a TabControl's tab strip. Inactive tabs are drawn from last to first and the selected
-    ''' tab last, so it overlaps its neighbours. A tab must be selected, since SelectedIndex -1 is
-    ''' not a valid index into TabPages.
+    ''' tab last, so it overlaps its neighbours. With no tab selected, only the other tabs are
+    ''' drawn.
     ''' </summary>
     Private Shared Sub printTabControl(ByVal widget As System.Windows.Forms.Control, ByVal form As System.Windows.Forms.Form, ByVal g As System.Drawing.Graphics)
         If (IsNothing(widget)) Then Return
@@ -1987,6 +1998,10 @@ Public Class PD_WinPrint
         Next
 
         'Now, render the active tab so it overlaps the inactive tabs
+        If (c.SelectedIndex < 0) Then
+            g.ResetClip()
+            Return
+        End If
         tp = c.TabPages(c.SelectedIndex)
         innerRect = c.GetTabRect(c.SelectedIndex)
 
@@ -2578,6 +2593,13 @@ Public Class PD_WinPrint
         Dim fullH As Integer
 
         widgetPointToFormPoint(c.Parent, form, c.Left, c.Top, formX, formY)
+        ' Drawing below uses the control's Left, Top and Bottom; this translation maps them to
+        ' form coordinates.
+        Dim offX As Integer = formX - c.Left
+        Dim offY As Integer = formY - c.Top
+        g.TranslateTransform(offX, offY)
+        formX = c.Left
+        formY = c.Top
 
         If (c.Orientation = System.Windows.Forms.Orientation.Horizontal) Then
             ' fullH is the track length, leaving 10 pixels at each end.
@@ -2944,6 +2966,7 @@ Public Class PD_WinPrint
 
         End If
 
+        g.TranslateTransform(-offX, -offY)
     End Sub
 
     ''' <summary>
@@ -2988,7 +3011,7 @@ Public Class PD_WinPrint
         Else
             nodeWidth = c.ImageList.ImageSize.Width
             nodeHeight = c.ImageList.ImageSize.Height
-            If (2 < c.ItemHeight) Then nodeWidth = c.ItemHeight
+            If (nodeWidth < c.ItemHeight) Then nodeWidth = c.ItemHeight
             If (nodeHeight < c.ItemHeight) Then nodeHeight = c.ItemHeight
             expSize = PD_WinFormTools.min(c.ItemHeight, nodeHeight) / 2
         End If

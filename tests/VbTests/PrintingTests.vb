@@ -119,13 +119,40 @@ Public Class PrintingTests
         Return count
     End Function
 
-    ' The preview shows the form's page, and the form then prints with its widgets.
+    ' The preview shows the form's page, and the form then prints with its widgets: among them a grid
+    ' and a list bound to a table, a calendar of May 2024 (the 1st a Wednesday) with weeks from Monday,
+    ' a bar from 50 to 150 at 100, half full, an empty text and a tab control without pages.
     <Test>
     Public Sub PreviewAndPrintShowTheForm()
         Dim shown As Bitmap = Preview(Sub() form.printPreviewForm(False))
         Assert.That(CountPixels(shown, Function(c) c.ToArgb() = SystemColors.Control.ToArgb()), Iz.GreaterThan(1000))
-        Dim text As String = Run("pdftotext", """" & PrintToPdf(Sub() form.printForm(False)) & """ -")
+        form.ClientSize = New Size(600, 300)
+        Dim table As New System.Data.DataTable()
+        table.Columns.Add("Name")
+        table.Rows.Add("alpha")
+        CType(form.Controls(form.addWidget("DataGrid", 120, 10, False)), DataGrid).DataSource = table
+        Dim list As ListBox = form.Controls(form.addWidget("ListBox", 120, 150, False))
+        list.DataSource = table
+        list.DisplayMember = "Name"
+        Dim calendar As MonthCalendar = form.Controls(form.addWidget("MonthCalendar", 300, 10, False))
+        calendar.FirstDayOfWeek = Day.Monday
+        calendar.SetDate(New Date(2024, 5, 15))
+        Dim bar As ProgressBar = form.Controls(form.addWidget("ProgressBar", 300, 250, False))
+        bar.Minimum = 50
+        bar.Maximum = 150
+        bar.Value = 100
+        CType(form.Controls(form.addWidget("RichTextBox", 450, 200, False)), RichTextBox).Text = ""
+        form.addWidget("", "TabControl", "Tabs")
+        form.Controls("Tabs").Top = 250
+        Dim pdf As String = PrintToPdf(Sub() form.printForm(False))
+        Dim text As String = Run("pdftotext", """" & pdf & """ -")
         Assert.That(text, Does.Contain("Button1").And.Contain("Label1").And.Contain("CheckBox1"))
+        Assert.That(System.Text.RegularExpressions.Regex.Matches(text, "alpha").Count, Iz.EqualTo(2))
+        Assert.That(Run("pdftotext", "-layout """ & pdf & """ -"), Does.Match("29 30 1 +2 3 4 5"))
+        Dim png As String = Path.Combine(Path.GetTempPath(), "printedForm")
+        Run("pdftoppm", "-r 100 -png -singlefile """ & pdf & """ " & png)
+        Dim inner As Integer = (bar.Width - 4) * (bar.Height - 5)
+        Assert.That(CountPixels(New Bitmap(png & ".png"), Function(c) c.B > 200 And c.R < 60 And c.G < 60), Iz.InRange(inner * 0.3, inner * 0.7))
     End Sub
 
     ' Page setup as a user does it: Landscape, then OK; the form's next print, through the print dialog, is a
