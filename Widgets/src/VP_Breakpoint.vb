@@ -206,7 +206,8 @@ Public Class VP_Breakpoint
 
     ''' <summary>
     ''' An empty port box means the last query reported no ports for this component and direction.
-    ''' The dialog then stays open with a warning instead of returning a condition with no port.
+    ''' The dialog then stays open with a warning instead of returning a condition with no port; so
+    ''' it does for a hit count to break at that getHitValues cannot read.
     ''' </summary>
     Private Sub Button_OK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_OK.Click
         If Me.RadioButton_Condition.Checked Then
@@ -222,6 +223,14 @@ Public Class VP_Breakpoint
                 MessageBox.Show(message, "Cannot set breakpoint", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 Me.m_cancelCloseForm = True
             End If
+        End If
+        If Me.RadioButton_HitCount.Checked Then
+            Try
+                Me.getHitValues(0, 0, 0)
+            Catch ex As Exception
+                MessageBox.Show("The hit count to break at must be a whole number. The breakpoint cannot be set.", "Cannot set breakpoint", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                Me.m_cancelCloseForm = True
+            End Try
         End If
         ' Set here, after the check: Mono closes the dialog as soon as its DialogResult is set.
         Me.DialogResult = DialogResult.OK

@@ -101,8 +101,13 @@ Public Class WidgetsTests
 
             dlg.setBreakType(3)
             dlg.setHitValues(5, 4, -1)
+            Dim refused As Boolean
             Later(Sub()
                       Find(Of Button)(dlg, "Button_HitReset").PerformClick()
+                      Find(Of TextBox)(dlg, "TextBox_HitTrigger").Text = "x"
+                      Press("OK")
+                      Find(Of Button)(dlg, "Button_OK").PerformClick()
+                      refused = dlg.DialogResult = DialogResult.None
                       Find(Of TextBox)(dlg, "TextBox_HitTrigger").Text = "9"
                       Find(Of Button)(dlg, "Button_OK").PerformClick()
                   End Sub)
@@ -110,6 +115,7 @@ Public Class WidgetsTests
             Dim hits, hitCompare, trigger As Integer
             dlg.getHitValues(hits, hitCompare, trigger)
             Assert.AreEqual(New Integer() {3, 0, 4, 9}, New Integer() {dlg.getBreakType(), hits, hitCompare, trigger})
+            Assert.IsTrue(refused, "a trigger that is no number is refused")
         End Using
     End Sub
 
