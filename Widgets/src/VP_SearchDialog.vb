@@ -60,6 +60,7 @@ Public Class VP_SearchDialog
 	Private Sub ListViewClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles ListView.Click
 		' Re-clicking the selected row keeps the double-click state, so the next double-click
 		' still opens the port.
+		If Me.ListView.SelectedIndices.Count = 0 Then Exit Sub
 		If Me.ListView.SelectedIndices(0) = m_selIndex Then Exit Sub
 		m_selIndex = Me.ListView.SelectedIndices(0)
 		m_selectionDoubleClicked = False 'reset
@@ -74,6 +75,7 @@ Public Class VP_SearchDialog
 			If m_selIndex < 0 Then Exit Sub
 			If Not IsNothing(m_eventHandler) Then Me.m_eventHandler("OpenDataPort")
 		Else 'first click
+			If Me.ListView.SelectedIndices.Count = 0 Then Exit Sub
 			m_selIndex = Me.ListView.SelectedIndices(0)
 			If m_selIndex < 0 Then Exit Sub
 			m_selectionDoubleClicked = True

@@ -406,6 +406,11 @@ Public Class WidgetsTests
                       Find(Of Button)(d, "Cancel").PerformClick()
                   End Sub)
             d.ShowDialog()
+            ' A click and a double-click with no row selected raise nothing.
+            Dim lv As ListView = Find(Of ListView)(d, "ListView")
+            lv.SelectedItems.Clear()
+            GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(lv, New Object() {EventArgs.Empty})
+            DoubleClick(lv)
             Assert.AreEqual("Sum 2 of 2", picked)
             Assert.IsFalse(replaceOnOutPorts)
             Assert.IsFalse(d.searchOnDataInPorts())
