@@ -315,7 +315,7 @@ Public Class PD_CheckBoxMgr
                     c.Image = Nothing
                 Else
                     If (PD_WinFormTools.isValidImageFile(value, True)) Then
-                        c.Image = Image.FromFile(value)
+                        c.Image = Image.FromStream(New System.IO.MemoryStream(System.IO.File.ReadAllBytes(value)))
                     End If
                 End If
                 Return (True)
@@ -325,6 +325,7 @@ Public Class PD_CheckBoxMgr
             ElseIf (name = "ImageFromImageDep") Then 'special command for undo tasks
                 i = PD_WinTypeMgr.strToInt(value)
                 c.Image = m_form.getImageFromImageDepository(i)
+                Return (True)
             End If
 
 
@@ -817,10 +818,10 @@ Public Class PD_CheckBoxMgr
         <System.ComponentModel.BrowsableAttribute(False)> _
         Public Overloads Property ImageList() As System.Windows.Forms.ImageList
             Get
-                Return (MyBase.ImageList)
+                Return (m_widget.ImageList)
             End Get
             Set(ByVal Value As System.Windows.Forms.ImageList)
-                MyBase.ImageList = Value
+                m_widget.ImageList = Value
             End Set
         End Property
 

@@ -84,6 +84,15 @@ Public Class RunModeTests
         f.widgetNameToWindex("ListView1", windex)
         f.setWidgetDynamicPropertyValue(windex, "TextSelection", (lv.Left + lv.Items(1).Bounds.X + 2) & ", " & (lv.Top + lv.Items(1).Bounds.Y + 2), Nothing, True)
         Assert.AreEqual("second", PD_WidgetTools.getWidgetText(lv))
+        ' A manager reports the names it handled.
+        Dim mgrs() As PD_WidgetMgr = {New PD_ListBoxMgr(), New PD_ListViewMgr(), New PD_ComboBoxMgr(), New PD_ComboBoxMgr(), New PD_LabelMgr(), New PD_PictureBoxMgr(), New PD_CheckBoxMgr()}
+        Dim ctls() As Control = {New ListBox(), New ListView(), New ComboBox(), New ComboBox(), New Label(), New PictureBox(), New CheckBox()}
+        Dim names() As String = {"AddItems", "AddItems", "AddItems", "Clear", "ImageFromImageDep", "ImageFromImageDep", "ImageFromImageDep"}
+        For i As Integer = 0 To mgrs.Length - 1
+            mgrs(i).setForm(f)
+            mgrs(i).setControlPtr(ctls(i))
+            Assert.IsTrue(mgrs(i).setDynamicPropertyValue(names(i), Nothing, "0"), ctls(i).GetType().Name & " " & names(i))
+        Next
 
         ' A drop is allowed only where a rule says so.
         f.addDragDropRule("Button1", "Text", "Copy")
