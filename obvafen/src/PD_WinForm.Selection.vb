@@ -330,6 +330,7 @@ Partial Public Class PD_WinForm
                 adjRect = New Rectangle(cR - cD, cB - cD, 6, 6)
                 g.DrawRectangle(m_blackPointColor, adjRect)
                 g.FillRectangle(blackbrush, adjRect)
+                blackbrush.Dispose()
             End If
         Next
     End Sub
