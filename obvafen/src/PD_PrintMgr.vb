@@ -596,6 +596,7 @@ Public Class PD_PrintMgr
         printPreviewDialog.WindowState = FormWindowState.Normal
 
         printPreviewDialog.ShowDialog()
+        printPreviewDialog.Dispose()
         ' Mono's preview leaves its own controller on the document: a later Print would only preview.
         m_printDoc.PrintController = New StandardPrintController()
 
@@ -676,6 +677,7 @@ Public Class PD_PrintMgr
         printPreviewDialog.WindowState = FormWindowState.Normal
 
         printPreviewDialog.ShowDialog()
+        printPreviewDialog.Dispose()
         m_printDoc.PrintController = New StandardPrintController()
 
     End Sub
