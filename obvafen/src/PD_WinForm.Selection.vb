@@ -289,9 +289,9 @@ Partial Public Class PD_WinForm
 
                 ' The outline sits 4 pixels outside the widget on every side. For example, a
                 ' widget at (20,30) sized 100x40 gets an outline at (16,26) sized 108x48.
-                Dim x As Int32 = pt.X - 4
-                Dim y As Int32 = pt.Y - 4
-                Dim win As Rectangle = New Rectangle(x, y, w.Size.Width + 8, w.Size.Height + 8)
+                Dim x As Int32 = pt.X - RECT_MARGIN
+                Dim y As Int32 = pt.Y - RECT_MARGIN
+                Dim win As Rectangle = New Rectangle(x, y, w.Size.Width + 2 * RECT_MARGIN, w.Size.Height + 2 * RECT_MARGIN)
                 Dim wr As Rectangle = win
                 Dim cL As Int32 = wr.Location.X
                 Dim cT As Int32 = wr.Location.Y
@@ -301,33 +301,33 @@ Partial Public Class PD_WinForm
                 Dim cC As Int32 = ((cT + cB) \ 2)
                 ' The handles are 6x6 squares centred on the outline's corners and edge midpoints.
                 ' At cL=16 and cT=26 the top-left handle is at (13,23).
-                Dim cD As Int32 = 3
+                Dim cD As Int32 = RECT_POINT_SIZE \ 2
                 Dim blackbrush As SolidBrush = New SolidBrush(System.Drawing.Color.Black)
 
                 g.DrawRectangle(m_blackColor, win) ''Outline widget
                 Dim adjRect As New Rectangle
-                adjRect = New Rectangle(cL - cD, cT - cD, 6, 6)
+                adjRect = New Rectangle(cL - cD, cT - cD, RECT_POINT_SIZE, RECT_POINT_SIZE)
                 g.DrawRectangle(m_blackPointColor, adjRect)
                 g.FillRectangle(blackbrush, adjRect)
-                adjRect = New Rectangle(cM - cD, cT - cD, 6, 6)
+                adjRect = New Rectangle(cM - cD, cT - cD, RECT_POINT_SIZE, RECT_POINT_SIZE)
                 g.DrawRectangle(m_blackPointColor, adjRect)
                 g.FillRectangle(blackbrush, adjRect)
-                adjRect = New Rectangle(cR - cD, cT - cD, 6, 6)
+                adjRect = New Rectangle(cR - cD, cT - cD, RECT_POINT_SIZE, RECT_POINT_SIZE)
                 g.DrawRectangle(m_blackPointColor, adjRect)
                 g.FillRectangle(blackbrush, adjRect)
-                adjRect = New Rectangle(cL - cD, cC - cD, 6, 6)
+                adjRect = New Rectangle(cL - cD, cC - cD, RECT_POINT_SIZE, RECT_POINT_SIZE)
                 g.DrawRectangle(m_blackPointColor, adjRect)
                 g.FillRectangle(blackbrush, adjRect)
-                adjRect = New Rectangle(cR - cD, cC - cD, 6, 6)
+                adjRect = New Rectangle(cR - cD, cC - cD, RECT_POINT_SIZE, RECT_POINT_SIZE)
                 g.DrawRectangle(m_blackPointColor, adjRect)
                 g.FillRectangle(blackbrush, adjRect)
-                adjRect = New Rectangle(cL - cD, cB - cD, 6, 6)
+                adjRect = New Rectangle(cL - cD, cB - cD, RECT_POINT_SIZE, RECT_POINT_SIZE)
                 g.DrawRectangle(m_blackPointColor, adjRect)
                 g.FillRectangle(blackbrush, adjRect)
-                adjRect = New Rectangle(cM - cD, cB - cD, 6, 6)
+                adjRect = New Rectangle(cM - cD, cB - cD, RECT_POINT_SIZE, RECT_POINT_SIZE)
                 g.DrawRectangle(m_blackPointColor, adjRect)
                 g.FillRectangle(blackbrush, adjRect)
-                adjRect = New Rectangle(cR - cD, cB - cD, 6, 6)
+                adjRect = New Rectangle(cR - cD, cB - cD, RECT_POINT_SIZE, RECT_POINT_SIZE)
                 g.DrawRectangle(m_blackPointColor, adjRect)
                 g.FillRectangle(blackbrush, adjRect)
                 blackbrush.Dispose()
