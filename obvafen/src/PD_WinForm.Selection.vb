@@ -674,7 +674,7 @@ Partial Public Class PD_WinForm
 
             m_widgetMgr.setPpgCloseEventHandler(Nothing)
             m_widgetMgr.Close()
-            CType(m_widgetMgr, System.ComponentModel.Component).Dispose()
+            m_widgetMgr.Dispose()
             m_widgetMgr = Nothing
         End If
 
@@ -710,7 +710,7 @@ Partial Public Class PD_WinForm
             ' The new panel opens where the old one was, so switching widgets does not move it.
             Dim pt As Point = CType(m_widgetMgr, Control).Location
             If Not IsNothing(m_widgetMgr) Then
-                CType(m_widgetMgr, System.ComponentModel.Component).Dispose()
+                m_widgetMgr.Dispose()
             End If
             m_widgetMgr = Nothing
             m_widgetMgr = getWidgetMgr(m_ppgWidget)
@@ -725,10 +725,10 @@ Partial Public Class PD_WinForm
         widgetMgrSetControl(m_widgetMgr, m_ppgWidget, True) ''Update property grid to show new widget's properties
 
         If (newPpg) Then ''Display property grid
-            CType(m_widgetMgr, Control).Show()
+            m_widgetMgr.Show()
         Else ''Refresh property grid for new properties
-            CType(m_widgetMgr, Control).Refresh()
-            CType(m_widgetMgr, Control).Show()
+            m_widgetMgr.Refresh()
+            m_widgetMgr.Show()
         End If
     End Sub
 
