@@ -578,28 +578,28 @@ REM 		'NOTE: Items that need additional conversion later in this class
         'All other property and method requests are passed directly to the original widget
         <System.ComponentModel.BrowsableAttribute(False)> Public Property AccessibleDescription() As String
             Get
-                Return CType(m_widget, Control).AccessibleDescription
+                Return m_widget.AccessibleDescription
             End Get
             Set(ByVal Value As String)
-                CType(m_widget, Control).AccessibleDescription = Value
+                m_widget.AccessibleDescription = Value
             End Set
         End Property
 
         <System.ComponentModel.BrowsableAttribute(False)> Public Property AccessibleName() As String
             Get
-                Return CType(m_widget, Control).AccessibleName
+                Return m_widget.AccessibleName
             End Get
             Set(ByVal Value As String)
-                CType(m_widget, Control).AccessibleName = Value
+                m_widget.AccessibleName = Value
             End Set
         End Property
 
         <System.ComponentModel.BrowsableAttribute(False)> Public Property AccessibleRole() As String
             Get
-                Return CType(CType(m_widget, Control).AccessibleRole, String)
+                Return CType(m_widget.AccessibleRole, String)
             End Get
             Set(ByVal Value As String)
-                CType(m_widget, Control).AccessibleRole = CType(Value, System.Windows.Forms.AccessibleRole)
+                m_widget.AccessibleRole = CType(Value, System.Windows.Forms.AccessibleRole)
             End Set
         End Property
 
@@ -625,27 +625,27 @@ REM 		'NOTE: Items that need additional conversion later in this class
                     Call m_widgetMgr.getDynamicPropertyValue(propNames(0), Nothing, currVals(0))
                     ' The widget's name is passed as both the old and new name because only the
                     ' Name setter changes it.
-                    Call m_form.addEditPropCommand(CType(m_widget, Control).Name, CType(m_widget, Control).Name, propNames, lastVals, currVals, 1)
-                    CType(m_form, Control).Refresh()
+                    Call m_form.addEditPropCommand(m_widget.Name, m_widget.Name, propNames, lastVals, currVals, 1)
+                    m_form.Refresh()
                 End If
             End Set
         End Property
 
         <System.ComponentModel.BrowsableAttribute(False)> Public Property AllowDrop() As Boolean
             Get
-                Return CType(m_widget, Control).AllowDrop
+                Return m_widget.AllowDrop
             End Get
             Set(ByVal Value As Boolean)
-                CType(m_widget, Control).AllowDrop = Value
+                m_widget.AllowDrop = Value
             End Set
         End Property
 
         <System.ComponentModel.BrowsableAttribute(False)> Public Property Anchor() As System.Windows.Forms.AnchorStyles
             Get
-                Return CType(m_widget, Control).Anchor
+                Return m_widget.Anchor
             End Get
             Set(ByVal Value As System.Windows.Forms.AnchorStyles)
-                CType(m_widget, Control).Anchor = Value
+                m_widget.Anchor = Value
             End Set
         End Property
 
@@ -664,8 +664,8 @@ REM 		'NOTE: Items that need additional conversion later in this class
                     Call m_widgetMgr.getDynamicPropertyValue(propNames(0), Nothing, lastVals(0))
                     m_widget.Appearance = Value
                     Call m_widgetMgr.getDynamicPropertyValue(propNames(0), Nothing, currVals(0))
-                    Call m_form.addEditPropCommand(CType(m_widget, Control).Name, CType(m_widget, Control).Name, propNames, lastVals, currVals, 1)
-                    CType(m_form, Control).Refresh()
+                    Call m_form.addEditPropCommand(m_widget.Name, m_widget.Name, propNames, lastVals, currVals, 1)
+                    m_form.Refresh()
                 End If
             End Set
         End Property
@@ -685,8 +685,8 @@ REM 		'NOTE: Items that need additional conversion later in this class
                     Call m_widgetMgr.getDynamicPropertyValue(propNames(0), Nothing, lastVals(0))
                     m_widget.BackColor = Value
                     Call m_widgetMgr.getDynamicPropertyValue(propNames(0), Nothing, currVals(0))
-                    Call m_form.addEditPropCommand(CType(m_widget, Control).Name, CType(m_widget, Control).Name, propNames, lastVals, currVals, 1)
-                    CType(m_form, Control).Refresh()
+                    Call m_form.addEditPropCommand(m_widget.Name, m_widget.Name, propNames, lastVals, currVals, 1)
+                    m_form.Refresh()
                 End If
             End Set
         End Property
@@ -715,36 +715,36 @@ REM 		'NOTE: Items that need additional conversion later in this class
                     If (idx < 0) Then idx = m_form.addImageToImageDepository(Value)
                     currVals(0) = _
                         CStr(PD_WinTypeMgr.strToInt(CStr(idx)))
-                    m_form.addEditPropCommand(CType(m_widget, Control).Name, CType(m_widget, Control).Name, propNames, lastVals, currVals, 1)
-                    CType(m_form, Control).Refresh()
+                    m_form.addEditPropCommand(m_widget.Name, m_widget.Name, propNames, lastVals, currVals, 1)
+                    m_form.Refresh()
                 End If
             End Set
         End Property
 
         <System.ComponentModel.BrowsableAttribute(False)> Public Property CausesValidation() As Boolean
             Get
-                Return CType(m_widget, Control).CausesValidation
+                Return m_widget.CausesValidation
             End Get
             Set(ByVal Value As Boolean)
-                CType(m_widget, Control).CausesValidation = Value
+                m_widget.CausesValidation = Value
             End Set
         End Property
 
         <System.ComponentModel.BrowsableAttribute(False)> Public Property ContextMenu() As System.Windows.Forms.ContextMenu
             Get
-                Return CType(m_widget, Control).ContextMenu
+                Return m_widget.ContextMenu
             End Get
             Set(ByVal Value As System.Windows.Forms.ContextMenu)
-                CType(m_widget, Control).ContextMenu = Value
+                m_widget.ContextMenu = Value
             End Set
         End Property
 
         <System.ComponentModel.BrowsableAttribute(True)> <AlwaysVisible()> Public Property Cursor() As System.Windows.Forms.Cursor
             Get
-                Return CType(m_widget, Control).Cursor
+                Return m_widget.Cursor
             End Get
             Set(ByVal Value As System.Windows.Forms.Cursor)
-                If Not CType(m_widget, Control).Cursor.Equals(Value) Then
+                If Not m_widget.Cursor.Equals(Value) Then
 
                     'Cursor
                     Dim propNames(1) As String
@@ -752,17 +752,17 @@ REM 		'NOTE: Items that need additional conversion later in this class
                     Dim currVals(1) As String
                     propNames(0) = "Cursor"
                     Call m_widgetMgr.getDynamicPropertyValue(propNames(0), Nothing, lastVals(0))
-                    CType(m_widget, Control).Cursor = Value
+                    m_widget.Cursor = Value
                     Call m_widgetMgr.getDynamicPropertyValue(propNames(0), Nothing, currVals(0))
-                    Call m_form.addEditPropCommand(CType(m_widget, Control).Name, CType(m_widget, Control).Name, propNames, lastVals, currVals, 1)
-                    CType(m_form, Control).Refresh()
+                    Call m_form.addEditPropCommand(m_widget.Name, m_widget.Name, propNames, lastVals, currVals, 1)
+                    m_form.Refresh()
                 End If
             End Set
         End Property
 
         <System.ComponentModel.BrowsableAttribute(False)> Public Overloads Property DataBindings() As System.Windows.Forms.ControlBindingsCollection
             Get
-                Return CType(m_widget, Control).DataBindings
+                Return m_widget.DataBindings
             End Get
             Set(ByVal Value As System.Windows.Forms.ControlBindingsCollection)
             End Set
@@ -770,10 +770,10 @@ REM 		'NOTE: Items that need additional conversion later in this class
 
         <AlwaysVisible()> <System.ComponentModel.BrowsableAttribute(True)> Public Property Dock() As System.Windows.Forms.DockStyle
             Get
-                Return CType(m_widget, Control).Dock
+                Return m_widget.Dock
             End Get
             Set(ByVal Value As System.Windows.Forms.DockStyle)
-                If Not CType(m_widget, Control).Dock.Equals(Value) Then
+                If Not m_widget.Dock.Equals(Value) Then
 
                     'Dock
                     Dim propNames(5) As String
@@ -789,14 +789,14 @@ REM 		'NOTE: Items that need additional conversion later in this class
                     Call m_widgetMgr.getDynamicPropertyValue(propNames(2), Nothing, lastVals(2))
                     Call m_widgetMgr.getDynamicPropertyValue(propNames(3), Nothing, lastVals(3))
                     Call m_widgetMgr.getDynamicPropertyValue(propNames(4), Nothing, lastVals(4))
-                    CType(m_widget, Control).Dock = Value
+                    m_widget.Dock = Value
                     Call m_widgetMgr.getDynamicPropertyValue(propNames(0), Nothing, currVals(0))
                     Call m_widgetMgr.getDynamicPropertyValue(propNames(1), Nothing, currVals(1))
                     Call m_widgetMgr.getDynamicPropertyValue(propNames(2), Nothing, currVals(2))
                     Call m_widgetMgr.getDynamicPropertyValue(propNames(3), Nothing, currVals(3))
                     Call m_widgetMgr.getDynamicPropertyValue(propNames(4), Nothing, currVals(4))
-                    Call m_form.addEditPropCommand(CType(m_widget, Control).Name, CType(m_widget, Control).Name, propNames, lastVals, currVals, 5)
-                    CType(m_form, Control).Refresh()
+                    Call m_form.addEditPropCommand(m_widget.Name, m_widget.Name, propNames, lastVals, currVals, 5)
+                    m_form.Refresh()
                 End If
             End Set
         End Property
@@ -815,7 +815,7 @@ REM 		'NOTE: Items that need additional conversion later in this class
                 Return isEnabledControl(m_widget)
             End Get
             Set(ByVal Value As Boolean)
-                If Not isEnabledControl(CType(m_widget, Control)).Equals(Value) Then
+                If Not isEnabledControl(m_widget).Equals(Value) Then
 
                     'Enabled status
                     Dim propNames(1) As String
@@ -824,29 +824,29 @@ REM 		'NOTE: Items that need additional conversion later in this class
                     propNames(0) = "Enabled"
                     ' These values come from isEnabledControl rather than Control.Enabled, because
                     ' setControl and saveControlUI force the designer copy's Enabled flag to True.
-                    If isEnabledControl(CType(m_widget, Control)) = True Then
+                    If isEnabledControl(m_widget) = True Then
                         lastVals(0) = "TRUE"
                     Else
                         lastVals(0) = "FALSE"
                     End If
-                    Call setEnabledControlStr(CType(m_widget, Control), Value)
-                    If isEnabledControl(CType(m_widget, Control)) = True Then
+                    Call setEnabledControlStr(m_widget, Value)
+                    If isEnabledControl(m_widget) = True Then
                         currVals(0) = "TRUE"
                     Else
                         currVals(0) = "FALSE"
                     End If
-                    Call m_form.addEditPropCommand(CType(m_widget, Control).Name, CType(m_widget, Control).Name, propNames, lastVals, currVals, 1)
-                    CType(m_form, Control).Refresh()
+                    Call m_form.addEditPropCommand(m_widget.Name, m_widget.Name, propNames, lastVals, currVals, 1)
+                    m_form.Refresh()
                 End If
             End Set
         End Property
 
         <AlwaysVisible()> <System.ComponentModel.BrowsableAttribute(True)> Public Property Font() As System.Drawing.Font
             Get
-                Return CType(m_widget, Control).Font
+                Return m_widget.Font
             End Get
             Set(ByVal Value As System.Drawing.Font)
-                If Not CType(m_widget, Control).Font.Equals(Value) Then
+                If Not m_widget.Font.Equals(Value) Then
 
                     'Font
                     Dim propNames(1) As String
@@ -854,10 +854,10 @@ REM 		'NOTE: Items that need additional conversion later in this class
                     Dim currVals(1) As String
                     propNames(0) = "Font"
                     Call m_widgetMgr.getDynamicPropertyValue(propNames(0), Nothing, lastVals(0))
-                    CType(m_widget, Control).Font = Value
+                    m_widget.Font = Value
                     Call m_widgetMgr.getDynamicPropertyValue(propNames(0), Nothing, currVals(0))
-                    Call m_form.addEditPropCommand(CType(m_widget, Control).Name, CType(m_widget, Control).Name, propNames, lastVals, currVals, 1)
-                    CType(m_form, Control).Refresh()
+                    Call m_form.addEditPropCommand(m_widget.Name, m_widget.Name, propNames, lastVals, currVals, 1)
+                    m_form.Refresh()
                 End If
             End Set
         End Property
@@ -877,8 +877,8 @@ REM 		'NOTE: Items that need additional conversion later in this class
                     Call m_widgetMgr.getDynamicPropertyValue(propNames(0), Nothing, lastVals(0))
                     m_widget.ForeColor = Value
                     Call m_widgetMgr.getDynamicPropertyValue(propNames(0), Nothing, currVals(0))
-                    Call m_form.addEditPropCommand(CType(m_widget, Control).Name, CType(m_widget, Control).Name, propNames, lastVals, currVals, 1)
-                    CType(m_form, Control).Refresh()
+                    Call m_form.addEditPropCommand(m_widget.Name, m_widget.Name, propNames, lastVals, currVals, 1)
+                    m_form.Refresh()
                 End If
             End Set
         End Property
@@ -898,8 +898,8 @@ REM 		'NOTE: Items that need additional conversion later in this class
                     Call m_widgetMgr.getDynamicPropertyValue(propNames(0), Nothing, lastVals(0))
                     m_widget.HotTrack = Value
                     Call m_widgetMgr.getDynamicPropertyValue(propNames(0), Nothing, currVals(0))
-                    Call m_form.addEditPropCommand(CType(m_widget, Control).Name, CType(m_widget, Control).Name, propNames, lastVals, currVals, 1)
-                    CType(m_form, Control).Refresh()
+                    Call m_form.addEditPropCommand(m_widget.Name, m_widget.Name, propNames, lastVals, currVals, 1)
+                    m_form.Refresh()
                 End If
             End Set
         End Property
@@ -953,27 +953,27 @@ REM 		'NOTE: Items that need additional conversion later in this class
                     m_widget.ImageList = PD_WidgetMgr.getImageListFromName(m_form, Value)
                     Me.ImageList = m_widget.ImageList
                     Call m_widgetMgr.getDynamicPropertyValue(propNames(0), Nothing, currVals(0))
-                    Call m_form.addEditPropCommand(CType(m_widget, Control).Name, CType(m_widget, Control).Name, propNames, lastVals, currVals, 1)
-                    CType(m_form, Control).Refresh()
+                    Call m_form.addEditPropCommand(m_widget.Name, m_widget.Name, propNames, lastVals, currVals, 1)
+                    m_form.Refresh()
                 End If
             End Set
         End Property
 
         <System.ComponentModel.BrowsableAttribute(False)> Public Property ImeMode() As System.Windows.Forms.ImeMode
             Get
-                Return CType(m_widget, Control).ImeMode
+                Return m_widget.ImeMode
             End Get
             Set(ByVal Value As System.Windows.Forms.ImeMode)
-                CType(m_widget, Control).ImeMode = Value
+                m_widget.ImeMode = Value
             End Set
         End Property
 
         <System.ComponentModel.BrowsableAttribute(True)> <AlwaysVisible()> Public Property Location() As System.Drawing.Point
             Get
-                Return CType(m_widget, Control).Location
+                Return m_widget.Location
             End Get
             Set(ByVal Value As System.Drawing.Point)
-                If Not CType(m_widget, Control).Location.Equals(Value) Then
+                If Not m_widget.Location.Equals(Value) Then
 
                     'Control location
                     Dim propNames(2) As String
@@ -983,11 +983,11 @@ REM 		'NOTE: Items that need additional conversion later in this class
                     propNames(1) = "PosY"
                     Call m_widgetMgr.getDynamicPropertyValue(propNames(0), Nothing, lastVals(0))
                     Call m_widgetMgr.getDynamicPropertyValue(propNames(1), Nothing, lastVals(1))
-                    CType(m_widget, Control).Location = Value
+                    m_widget.Location = Value
                     Call m_widgetMgr.getDynamicPropertyValue(propNames(0), Nothing, currVals(0))
                     Call m_widgetMgr.getDynamicPropertyValue(propNames(1), Nothing, currVals(1))
-                    Call m_form.addEditPropCommand(CType(m_widget, Control).Name, CType(m_widget, Control).Name, propNames, lastVals, currVals, 2)
-                    CType(m_form, Control).Refresh()
+                    Call m_form.addEditPropCommand(m_widget.Name, m_widget.Name, propNames, lastVals, currVals, 2)
+                    m_form.Refresh()
                 End If
             End Set
         End Property
@@ -1007,33 +1007,33 @@ REM 		'NOTE: Items that need additional conversion later in this class
                     Call m_widgetMgr.getDynamicPropertyValue(propNames(0), Nothing, lastVals(0))
                     m_widget.Multiline = Value
                     Call m_widgetMgr.getDynamicPropertyValue(propNames(0), Nothing, currVals(0))
-                    Call m_form.addEditPropCommand(CType(m_widget, Control).Name, CType(m_widget, Control).Name, propNames, lastVals, currVals, 1)
-                    CType(m_form, Control).Refresh()
+                    Call m_form.addEditPropCommand(m_widget.Name, m_widget.Name, propNames, lastVals, currVals, 1)
+                    m_form.Refresh()
                 End If
             End Set
         End Property
 
         <System.ComponentModel.DescriptionAttribute("The unique name of the UI component")> <AlwaysVisible()> <System.ComponentModel.BrowsableAttribute(True)> <System.ComponentModel.CategoryAttribute("Design")> Public Property Name() As String
             Get
-                Return CType(m_widget, Control).Name
+                Return m_widget.Name
             End Get
             Set(ByVal Value As String)
-                If Not CType(m_widget, Control).Name.Equals(Value) Then
+                If Not m_widget.Name.Equals(Value) Then
                     ' An invalid name leaves the widget unchanged and records nothing.
-                    If Not PD_WidgetMgr.checkValidNewControlName(Value, CType(m_widget, Control), m_form, True) Then Exit Property
+                    If Not PD_WidgetMgr.checkValidNewControlName(Value, m_widget, m_form, True) Then Exit Property
 
                     Dim propNames(1) As String
                     Dim lastVals(1) As String
                     Dim currVals(1) As String
                     propNames(0) = "Name"
                     ' The old name is captured directly, before the rename.
-                    lastVals(0) = CType(m_widget, Control).Name
-                    CType(m_widget, Control).Name = Value
+                    lastVals(0) = m_widget.Name
+                    m_widget.Name = Value
                     currVals(0) = Value
                     ' The old and new names are passed as the first two arguments, unlike every
                     ' other setter, which passes the current name twice.
                     m_form.addEditPropCommand(lastVals(0), currVals(0), propNames, lastVals, currVals, 1)
-                    CType(m_form, Control).Refresh()
+                    m_form.Refresh()
                 End If
             End Set
         End Property
@@ -1049,10 +1049,10 @@ REM 		'NOTE: Items that need additional conversion later in this class
 
         <System.ComponentModel.BrowsableAttribute(False)> Public Property RightToLeft() As System.Windows.Forms.RightToLeft
             Get
-                Return CType(m_widget, Control).RightToLeft
+                Return m_widget.RightToLeft
             End Get
             Set(ByVal Value As System.Windows.Forms.RightToLeft)
-                CType(m_widget, Control).RightToLeft = Value
+                m_widget.RightToLeft = Value
             End Set
         End Property
 
@@ -1067,10 +1067,10 @@ REM 		'NOTE: Items that need additional conversion later in this class
 
         <AlwaysVisible()> <System.ComponentModel.BrowsableAttribute(True)> Public Property Size() As System.Drawing.Size
             Get
-                Return CType(m_widget, Control).Size
+                Return m_widget.Size
             End Get
             Set(ByVal Value As System.Drawing.Size)
-                If Not CType(m_widget, Control).Size.Equals(Value) Then
+                If Not m_widget.Size.Equals(Value) Then
 
                     'Control size
                     Dim propNames(2) As String
@@ -1080,11 +1080,11 @@ REM 		'NOTE: Items that need additional conversion later in this class
                     propNames(1) = "SizeY"
                     Call m_widgetMgr.getDynamicPropertyValue(propNames(0), Nothing, lastVals(0))
                     Call m_widgetMgr.getDynamicPropertyValue(propNames(1), Nothing, lastVals(1))
-                    CType(m_widget, Control).Size = Value
+                    m_widget.Size = Value
                     Call m_widgetMgr.getDynamicPropertyValue(propNames(0), Nothing, currVals(0))
                     Call m_widgetMgr.getDynamicPropertyValue(propNames(1), Nothing, currVals(1))
-                    Call m_form.addEditPropCommand(CType(m_widget, Control).Name, CType(m_widget, Control).Name, propNames, lastVals, currVals, 2)
-                    CType(m_form, Control).Refresh()
+                    Call m_form.addEditPropCommand(m_widget.Name, m_widget.Name, propNames, lastVals, currVals, 2)
+                    m_form.Refresh()
                 End If
             End Set
         End Property
@@ -1104,18 +1104,18 @@ REM 		'NOTE: Items that need additional conversion later in this class
                     Call m_widgetMgr.getDynamicPropertyValue(propNames(0), Nothing, lastVals(0))
                     m_widget.SizeMode = Value
                     Call m_widgetMgr.getDynamicPropertyValue(propNames(0), Nothing, currVals(0))
-                    Call m_form.addEditPropCommand(CType(m_widget, Control).Name, CType(m_widget, Control).Name, propNames, lastVals, currVals, 1)
-                    CType(m_form, Control).Refresh()
+                    Call m_form.addEditPropCommand(m_widget.Name, m_widget.Name, propNames, lastVals, currVals, 1)
+                    m_form.Refresh()
                 End If
             End Set
         End Property
 
         <System.ComponentModel.BrowsableAttribute(True)> <AlwaysVisible()> Public Property TabIndex() As Integer
             Get
-                Return CType(m_widget, Control).TabIndex
+                Return m_widget.TabIndex
             End Get
             Set(ByVal Value As Integer)
-                If Not CType(m_widget, Control).TabIndex.Equals(Value) Then
+                If Not m_widget.TabIndex.Equals(Value) Then
 
                     'Tab index
                     Dim propNames(1) As String
@@ -1123,10 +1123,10 @@ REM 		'NOTE: Items that need additional conversion later in this class
                     Dim currVals(1) As String
                     propNames(0) = "TabIndex"
                     Call m_widgetMgr.getDynamicPropertyValue(propNames(0), Nothing, lastVals(0))
-                    CType(m_widget, Control).TabIndex = Value
+                    m_widget.TabIndex = Value
                     Call m_widgetMgr.getDynamicPropertyValue(propNames(0), Nothing, currVals(0))
-                    Call m_form.addEditPropCommand(CType(m_widget, Control).Name, CType(m_widget, Control).Name, propNames, lastVals, currVals, 1)
-                    CType(m_form, Control).Refresh()
+                    Call m_form.addEditPropCommand(m_widget.Name, m_widget.Name, propNames, lastVals, currVals, 1)
+                    m_form.Refresh()
                 End If
             End Set
         End Property
@@ -1141,19 +1141,19 @@ REM 		'NOTE: Items that need additional conversion later in this class
 
         <System.ComponentModel.BrowsableAttribute(False)> Public Overloads Property TabStop() As Boolean
             Get
-                Return CType(m_widget, Control).TabStop
+                Return m_widget.TabStop
             End Get
             Set(ByVal Value As Boolean)
-                CType(m_widget, Control).TabStop = Value
+                m_widget.TabStop = Value
             End Set
         End Property
 
         <System.ComponentModel.BrowsableAttribute(False)> Public Overloads Property Tag() As Object
             Get
-                Return CType(m_widget, Control).Tag
+                Return m_widget.Tag
             End Get
             Set(ByVal Value As Object)
-                CType(m_widget, Control).Tag = Value
+                m_widget.Tag = Value
             End Set
         End Property
 
@@ -1172,8 +1172,8 @@ REM 		'NOTE: Items that need additional conversion later in this class
                     Call m_widgetMgr.getDynamicPropertyValue(propNames(0), Nothing, lastVals(0))
                     m_widget.Text = Value
                     Call m_widgetMgr.getDynamicPropertyValue(propNames(0), Nothing, currVals(0))
-                    Call m_form.addEditPropCommand(CType(m_widget, Control).Name, CType(m_widget, Control).Name, propNames, lastVals, currVals, 1)
-                    CType(m_form, Control).Refresh()
+                    Call m_form.addEditPropCommand(m_widget.Name, m_widget.Name, propNames, lastVals, currVals, 1)
+                    m_form.Refresh()
                 End If
             End Set
         End Property
@@ -1200,8 +1200,8 @@ REM 		'NOTE: Items that need additional conversion later in this class
                     ' The recorded new value is the requested one, not read back after the set, so
                     ' it matches Value even if the manager's set call returns False.
                     currVals(0) = Value
-                    m_form.addEditPropCommand(CType(m_widget, Control).Name, CType(m_widget, Control).Name, propNames, lastVals, currVals, 1)
-                    CType(m_form, Control).Refresh()
+                    m_form.addEditPropCommand(m_widget.Name, m_widget.Name, propNames, lastVals, currVals, 1)
+                    m_form.Refresh()
                 End If
             End Set
         End Property
@@ -1211,7 +1211,7 @@ REM 		'NOTE: Items that need additional conversion later in this class
                 Return isVisibleControl(m_widget)
             End Get
             Set(ByVal Value As Boolean)
-                If Not isVisibleControl(CType(m_widget, Control)).Equals(Value) Then
+                If Not isVisibleControl(m_widget).Equals(Value) Then
 
                     'Visible status
                     Dim propNames(1) As String
@@ -1220,19 +1220,19 @@ REM 		'NOTE: Items that need additional conversion later in this class
                     propNames(0) = "Visible"
                     ' These values come from isVisibleControl rather than Control.Visible, because
                     ' setControl and saveControlUI force the designer copy's Visible flag to True.
-                    If isVisibleControl(CType(m_widget, Control)) = True Then
+                    If isVisibleControl(m_widget) = True Then
                         lastVals(0) = "TRUE"
                     Else
                         lastVals(0) = "FALSE"
                     End If
-                    Call setVisibleControlStr(CType(m_widget, Control), Value)
-                    If isVisibleControl(CType(m_widget, Control)) = True Then
+                    Call setVisibleControlStr(m_widget, Value)
+                    If isVisibleControl(m_widget) = True Then
                         currVals(0) = "TRUE"
                     Else
                         currVals(0) = "FALSE"
                     End If
-                    Call m_form.addEditPropCommand(CType(m_widget, Control).Name, CType(m_widget, Control).Name, propNames, lastVals, currVals, 1)
-                    CType(m_form, Control).Refresh()
+                    Call m_form.addEditPropCommand(m_widget.Name, m_widget.Name, propNames, lastVals, currVals, 1)
+                    m_form.Refresh()
                 End If
             End Set
         End Property
