@@ -723,7 +723,7 @@ Public Class PD_MenuItemMgr
         If IsNothing(parentMenuStack) Then
             Return
         End If
-        iMenuItems = CType(widget.Menu, System.Windows.Forms.Menu).MenuItems
+        iMenuItems = widget.Menu.MenuItems
 
         For lineStart = 0 To numLines - 1
             If StrComp(lines(lineStart), "PUSH", CompareMethod.Binary) = 0 Then
@@ -831,7 +831,7 @@ Public Class PD_MenuItemMgr
             Else
                 ' The property is refreshed from the form's actual menu before the tree is loaded,
                 ' so both start from the same state.
-                menuStr = generateMenuPropertyFromMenu(CType(wform.Menu, Menu).MenuItems)
+                menuStr = generateMenuPropertyFromMenu(wform.Menu.MenuItems)
             End If
             If PD_WinFormTools.stringEmpty(menuStr) Then
                 removeProperty("MenuItems")
@@ -851,7 +851,7 @@ Public Class PD_MenuItemMgr
             ' Load menu tree display
             TreeView_MenuItems.Nodes.Clear()
             If Not IsNothing(wform.Menu) Then
-                buildMenuItemTreeFromMenu(CType(wform.Menu, Menu).MenuItems, TreeView_MenuItems.Nodes)
+                buildMenuItemTreeFromMenu(wform.Menu.MenuItems, TreeView_MenuItems.Nodes)
             End If
         End If
 
@@ -924,14 +924,14 @@ Public Class PD_MenuItemMgr
             If IsNothing(wform.Menu) Then
                 value = "FALSE"
             Else
-                value = PD_WinTypeMgr.getBoolName(getMenuItemChecked(args, CType(wform.Menu, Menu).MenuItems))
+                value = PD_WinTypeMgr.getBoolName(getMenuItemChecked(args, wform.Menu.MenuItems))
             End If
             Return True
         ElseIf StrComp(name, "MenuItemEnabled", CompareMethod.Binary) = 0 Then
             If IsNothing(wform.Menu) Then
                 value = "FALSE"
             Else
-                value = PD_WinTypeMgr.getBoolName(getMenuItemEnabled(args, CType(wform.Menu, Menu).MenuItems))
+                value = PD_WinTypeMgr.getBoolName(getMenuItemEnabled(args, wform.Menu.MenuItems))
             End If
             Return True
         ElseIf StrComp(name, "MenuItems", CompareMethod.Binary) = 0 Then
@@ -939,14 +939,14 @@ Public Class PD_MenuItemMgr
                 value = ""
             Else
                 ' Can be Nothing when the menu has no items.
-                value = generateMenuPropertyFromMenu(CType(wform.Menu, Menu).MenuItems)
+                value = generateMenuPropertyFromMenu(wform.Menu.MenuItems)
             End If
             Return True
         ElseIf StrComp(name, "MenuItemVisible", CompareMethod.Binary) = 0 Then
             If IsNothing(wform.Menu) Then
                 value = "FALSE"
             Else
-                value = PD_WinTypeMgr.getBoolName(getMenuItemVisible(args, CType(wform.Menu, Menu).MenuItems))
+                value = PD_WinTypeMgr.getBoolName(getMenuItemVisible(args, wform.Menu.MenuItems))
             End If
             Return True
         End If

@@ -43,7 +43,7 @@ Public Class PD_TrackBarMgr
 
         'Add any initialization after the InitializeComponent() call
         m_propertyGrid.Text = "TrackBar Property Page"
-        Me.Controls.Add(CType(m_propertyGrid, Control))
+        Me.Controls.Add(m_propertyGrid)
     End Sub
 
     ''' <summary>
