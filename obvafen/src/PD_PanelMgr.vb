@@ -67,7 +67,6 @@ Public Class PD_PanelMgr
 
     Public Overrides Sub setControl(ByVal ctrl As Control, ByVal assignToUI As Boolean)
         Dim panel As Panel
-        Dim propIndex As Integer
 
         If Not (IsNothing(ctrl)) Then
             ' The exact runtime type name must be "Panel", so subclasses of Panel are rejected as
@@ -336,7 +335,6 @@ Public Class PD_PanelMgr
                 Return m_widget.AutoScroll
             End Get
             Set(ByVal Value As Boolean)
-                Dim i As Integer
                 ' A VB bound of 1 gives two elements; only index 0 is filled and the second stays
                 ' Nothing when passed to addEditPropCommand.
                 Dim propertyName(1) As String
@@ -385,7 +383,6 @@ Public Class PD_PanelMgr
                 Return m_widget.BackColor
             End Get
             Set(ByVal Value As Color)
-                Dim i As Integer
                 Dim propertyName(1) As String
                 Dim oldPropertyValue(1) As String
                 Dim newPropertyValue(1) As String
@@ -408,7 +405,6 @@ Public Class PD_PanelMgr
                 Return m_widget.BackgroundImage
             End Get
             Set(ByVal Value As Image)
-                Dim i As Integer
                 Dim bitmapHandle As Integer
                 Dim propertyName(1) As String
                 Dim oldPropertyValue(1) As String
@@ -482,7 +478,6 @@ Public Class PD_PanelMgr
                 Return m_widget.Cursor
             End Get
             Set(ByVal Value As Cursor)
-                Dim i As Integer
                 Dim propertyName(1) As String
                 Dim oldPropertyValue(1) As String
                 Dim newPropertyValue(1) As String
@@ -562,7 +557,6 @@ Public Class PD_PanelMgr
                 Return PD_WidgetMgr.isEnabledControl(m_widget)
             End Get
             Set(ByVal Value As Boolean)
-                Dim i As Integer
                 Dim propertyName(1) As String
                 Dim oldPropertyValue(1) As String
                 Dim newPropertyValue(1) As String
@@ -595,7 +589,6 @@ Public Class PD_PanelMgr
                 Return m_widget.Font
             End Get
             Set(ByVal Value As Font)
-                Dim i As Integer
                 Dim propertyName(1) As String
                 Dim oldPropertyValue(1) As String
                 Dim newPropertyValue(1) As String
@@ -618,7 +611,6 @@ Public Class PD_PanelMgr
                 Return m_widget.ForeColor
             End Get
             Set(ByVal Value As Color)
-                Dim i As Integer
                 Dim propertyName(1) As String
                 Dim oldPropertyValue(1) As String
                 Dim newPropertyValue(1) As String
@@ -650,7 +642,6 @@ Public Class PD_PanelMgr
                 Return m_widget.Location
             End Get
             Set(ByVal Value As Point)
-                Dim i As Integer
                 Dim propertyName(2) As String
                 Dim oldPropertyValue(2) As String
                 Dim newPropertyValue(1) As String
@@ -677,7 +668,6 @@ Public Class PD_PanelMgr
                 Return m_widget.Name
             End Get
             Set(ByVal Value As String)
-                Dim i As Integer
                 Dim propertyName(1) As String
                 Dim oldPropertyValue(1) As String
                 Dim newPropertyValue(1) As String
@@ -714,7 +704,6 @@ Public Class PD_PanelMgr
                 Return m_widget.Size
             End Get
             Set(ByVal Value As Size)
-                Dim i As Integer
                 Dim propertyName(2) As String
                 Dim oldPropertyValue(2) As String
                 Dim newPropertyValue(1) As String
@@ -741,7 +730,6 @@ Public Class PD_PanelMgr
                 Return m_widget.TabIndex
             End Get
             Set(ByVal Value As Integer)
-                Dim i As Integer
                 Dim propertyName(1) As String
                 Dim oldPropertyValue(1) As String
                 Dim newPropertyValue(1) As String
@@ -813,7 +801,6 @@ Public Class PD_PanelMgr
                 Return PD_WidgetMgr.isVisibleControl(m_widget)
             End Get
             Set(ByVal Value As Boolean)
-                Dim i As Integer
                 Dim propertyName(1) As String
                 Dim oldPropertyValue(1) As String
                 Dim newPropertyValue(1) As String

@@ -225,7 +225,6 @@ REM 		'NOTE: Items that need additional conversion later in this class
         ' m_propList is sparse: a property is present only when its value differs from the
         ' default. A missing entry therefore means the default is applied below, never that the
         ' control keeps its old value.
-        Dim val As String
         Dim idx As Integer, lstIdx As Integer
 
         'Alignment property
