@@ -95,17 +95,17 @@ Public Class PD_VBFinancial
     Public Function computeIPmt(ByVal rate As Double, ByVal numPeriods As Double, ByVal pv As Double, ByVal fv As Double) As Single
         If rate <= 0 Or numPeriods < 1 Then Return 0
         Dim result As Double = 0
-        Dim cumResult As Integer, p As Double
+        Dim period As Integer, p As Double
         ' The loop count is CInt(numPeriods), which rounds halves to even, while IPmt still
         ' receives the unrounded numPeriods; one failing period makes the whole sum 0.
-        For cumResult = 1 To CInt(numPeriods)
+        For period = 1 To CInt(numPeriods)
             Try
-                p = IPmt(rate, cumResult, numPeriods, pv, fv, DueDate.EndOfPeriod)
+                p = IPmt(rate, period, numPeriods, pv, fv, DueDate.EndOfPeriod)
                 result = result + p
             Catch ex As Exception
                 Return 0
             End Try
-        Next cumResult
+        Next period
         Return CSng(result)
     End Function
 End Class

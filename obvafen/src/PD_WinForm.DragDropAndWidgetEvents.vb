@@ -108,14 +108,14 @@ Partial Public Class PD_WinForm
    ''' </summary>
    Private Sub invokeStartDragDrop()
       Dim dragComm As DragDropEffects
-      Dim dummy As Control
+      Dim srcWidget As Control
       ' The source is either the form itself or a child found by name. An unknown name ends the
       ' call without starting a drag.
       If m_dragSrcWidget = Name Then
-         dummy = Me
+         srcWidget = Me
       Else
-         dummy = nameToWidget(m_dragSrcWidget, Me, Me)
-         If IsNothing(dummy) Then Return
+         srcWidget = nameToWidget(m_dragSrcWidget, Me, Me)
+         If IsNothing(srcWidget) Then Return
       End If
 
       ' The drag is started from the form. The looked-up control is used only to confirm that the
