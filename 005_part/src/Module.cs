@@ -1164,9 +1164,7 @@ internal partial class Module
     public static Int32 PD_initPublicModule()
     {
         PD_setUserError(0);
-        Int32 _result = default(Int32);
-
-        _result = registerComponent();
+        Int32 _result = registerComponent();
         // Only results greater than 2 are passed back as failures; 0, 1 and 2 from
         // registerComponent all end as a return of 1.
         if (_result > 2)
@@ -1185,14 +1183,12 @@ internal partial class Module
     /// </summary>
     public static unsafe Int32 PD_closePublicModule()
     {
-        Int32 _result = default(Int32);
-
         PD_setUserError(0);
         PD_setUserError(0);
         // The component name is read as a char pointer stored at offset 4 of the descriptor
         // returned by getCompDescriptor, so the descriptor must still be alive here; results up to
         // 2 are treated as success and collapsed to 1.
-        _result = PD_removeCompDictionaryEntry(*(SByte**)((byte*)getCompDescriptor() + 4));
+        Int32 _result = PD_removeCompDictionaryEntry(*(SByte**)((byte*)getCompDescriptor() + 4));
         if (_result > 2)
         {
 
