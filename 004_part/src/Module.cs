@@ -20,9 +20,8 @@ class Module {
     }
     
     public static unsafe void setWidgetForeColor(void* intPtr, sbyte* text, sbyte* colorName) {
-        Control ctrl = null;
         if (intPtr == null || colorName == null) return;
-        ctrl = IntPtrToControl(intPtr);
+        Control ctrl = IntPtrToControl(intPtr);
         if (ctrl == null) return;
         ctrl.Text = new string(text);
         // An unknown colour name gives a colour with ARGB value zero, not an exception.
