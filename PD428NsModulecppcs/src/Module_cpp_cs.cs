@@ -1057,20 +1057,20 @@ namespace PD428Ns.Module_cpp_cs
 			// from earlier work cannot be mistaken for one raised during start-up.
 			Module.PD_setUserError(0);
 			Module.PD_setUserError(0);
-			int num = Module.aum();
+			int status = Module.aum();
 			int result;
-			if (num > 2)
+			if (status > 2)
 			{
-				result = num;
+				result = status;
 			}
 			else
 			{
 				// The list returned by PD_scpDllCallRetrieveGuidList goes straight to ajm. No null
 				// check is made here, so ajm receives the pointer just as it comes back.
-				num = Module.ajm(Module.PD_scpDllCallRetrieveGuidList());
-				if (num > 2)
+				status = Module.ajm(Module.PD_scpDllCallRetrieveGuidList());
+				if (status > 2)
 				{
-					result = num;
+					result = status;
 				}
 				else
 				{
@@ -1088,18 +1088,18 @@ namespace PD428Ns.Module_cpp_cs
 		{
 			Module.PD_setUserError(0);
 			Module.PD_setUserError(0);
-			int num = Module.aum();
+			int status = Module.aum();
 			int result;
-			if (num > 2)
+			if (status > 2)
 			{
-				result = num;
+				result = status;
 			}
 			else
 			{
-				num = Module.ajn();
-				if (num > 2)
+				status = Module.ajn();
+				if (status > 2)
 				{
-					result = num;
+					result = status;
 				}
 				else
 				{
@@ -1119,11 +1119,11 @@ namespace PD428Ns.Module_cpp_cs
 			Module.PD_setUserError(0);
 			// aui must return the same name that was used when the entry was added, or the removal
 			// will not find the entry.
-			int num = Module.PD_removeCompDictionaryEntry(Module.aui());
+			int status = Module.PD_removeCompDictionaryEntry(Module.aui());
 			int result;
-			if (num > 2)
+			if (status > 2)
 			{
-				result = num;
+				result = status;
 			}
 			else
 			{
