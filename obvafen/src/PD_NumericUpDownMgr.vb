@@ -1077,22 +1077,10 @@ Public Class PD_NumericUpDownMgr
         End Property
         <System.ComponentModel.Browsable(True), AlwaysVisible()> Public Overloads Property TextAlign() As ContentAlignment
             Get
-                Select Case m_widget.TextAlign
-                    Case HorizontalAlignment.Right
-                        Return ContentAlignment.MiddleRight
-                    Case HorizontalAlignment.Center
-                        Return ContentAlignment.MiddleCenter
-                End Select
-                Return ContentAlignment.MiddleLeft
+                Return PD_WinTypeMgr.getContentAlignFromTextAlign(m_widget.TextAlign)
             End Get
             Set(ByVal value As ContentAlignment)
-                Dim align As HorizontalAlignment = HorizontalAlignment.Left
-                Select Case value
-                    Case ContentAlignment.TopRight, ContentAlignment.MiddleRight, ContentAlignment.BottomRight
-                        align = HorizontalAlignment.Right
-                    Case ContentAlignment.TopCenter, ContentAlignment.MiddleCenter, ContentAlignment.BottomCenter
-                        align = HorizontalAlignment.Center
-                End Select
+                Dim align As HorizontalAlignment = PD_WinTypeMgr.getTextAlignFromContentAlign(value)
                 If m_widget.TextAlign.Equals(align) = False Then
                     Dim propList(1) As String
                     Dim valBefore(1) As String

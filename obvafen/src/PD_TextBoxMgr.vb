@@ -1098,35 +1098,19 @@ Public Class PD_TextBoxMgr
             End Set
         End Property
 
-        Private Shared Function toContentAlignment(ByVal align As HorizontalAlignment) As System.Drawing.ContentAlignment
-            If (align = HorizontalAlignment.Center) Then Return System.Drawing.ContentAlignment.MiddleCenter
-            If (align = HorizontalAlignment.Right) Then Return System.Drawing.ContentAlignment.MiddleRight
-            Return System.Drawing.ContentAlignment.MiddleLeft
-        End Function
-
-        Private Shared Function toHorizontalAlignment(ByVal align As System.Drawing.ContentAlignment) As HorizontalAlignment
-            Select Case align
-                Case System.Drawing.ContentAlignment.TopCenter, System.Drawing.ContentAlignment.MiddleCenter, System.Drawing.ContentAlignment.BottomCenter
-                    Return HorizontalAlignment.Center
-                Case System.Drawing.ContentAlignment.TopRight, System.Drawing.ContentAlignment.MiddleRight, System.Drawing.ContentAlignment.BottomRight
-                    Return HorizontalAlignment.Right
-            End Select
-            Return HorizontalAlignment.Left
-        End Function
-
         <AlwaysVisible()> <Browsable(True)> Public Overloads Property TextAlign() As System.Drawing.ContentAlignment
             Get
-                Return toContentAlignment(m_widget.TextAlign)
+                Return PD_WinTypeMgr.getContentAlignFromTextAlign(m_widget.TextAlign)
             End Get
             Set(ByVal Value As System.Drawing.ContentAlignment)
-                If m_widget.TextAlign.Equals(toHorizontalAlignment(Value)) Then
+                If m_widget.TextAlign.Equals(PD_WinTypeMgr.getTextAlignFromContentAlign(Value)) Then
                 Else
                     Dim pNames(1) As String
                     Dim pOldVals(1) As String
                     Dim pNewVals(1) As String
                     pNames(0) = "TextAlign"
                     m_widgetMgr.getDynamicPropertyValue(pNames(0), Nothing, pOldVals(0))
-                    m_widget.TextAlign = toHorizontalAlignment(Value)
+                    m_widget.TextAlign = PD_WinTypeMgr.getTextAlignFromContentAlign(Value)
                     m_widgetMgr.getDynamicPropertyValue(pNames(0), Nothing, pNewVals(0))
                     m_form.addEditPropCommand(m_widget.Name, m_widget.Name, pNames, pOldVals, pNewVals, 1)
                     m_form.Refresh()

@@ -376,6 +376,25 @@ Public Class PD_WinTypeMgr
         Return enumFromName(Of HorizontalAlignment)(name)
     End Function
 
+    ''' <summary>
+    ''' A text box's or up-down's HorizontalAlignment as the ContentAlignment that the property grid shows.
+    ''' </summary>
+    Public Shared Function getContentAlignFromTextAlign(ByVal align As HorizontalAlignment) As ContentAlignment
+        If (align = HorizontalAlignment.Center) Then Return ContentAlignment.MiddleCenter
+        If (align = HorizontalAlignment.Right) Then Return ContentAlignment.MiddleRight
+        Return ContentAlignment.MiddleLeft
+    End Function
+
+    Public Shared Function getTextAlignFromContentAlign(ByVal align As ContentAlignment) As HorizontalAlignment
+        Select Case align
+            Case ContentAlignment.TopCenter, ContentAlignment.MiddleCenter, ContentAlignment.BottomCenter
+                Return HorizontalAlignment.Center
+            Case ContentAlignment.TopRight, ContentAlignment.MiddleRight, ContentAlignment.BottomRight
+                Return HorizontalAlignment.Right
+        End Select
+        Return HorizontalAlignment.Left
+    End Function
+
     Public Shared Function getTickStyleName(ByVal style As TickStyle) As String
         Return style.ToString()
     End Function
