@@ -869,7 +869,7 @@ Public Class PD_ButtonMgr
                 If PD_WinFormTools.stringEmpty(value) Then
                     btn.Image = Nothing
                 ElseIf PD_WinFormTools.isValidImageFile(value, True) Then
-                    btn.Image = System.Drawing.Image.FromStream(New System.IO.MemoryStream(System.IO.File.ReadAllBytes(value)))
+                    btn.Image = PD_WinFormTools.imageFromFile(value)
                 End If
                 Return True
             ElseIf name = "ImageFromImageDep" Then

@@ -315,7 +315,7 @@ Public Class PD_CheckBoxMgr
                     c.Image = Nothing
                 Else
                     If (PD_WinFormTools.isValidImageFile(value, True)) Then
-                        c.Image = Image.FromStream(New System.IO.MemoryStream(System.IO.File.ReadAllBytes(value)))
+                        c.Image = PD_WinFormTools.imageFromFile(value)
                     End If
                 End If
                 Return (True)

@@ -964,7 +964,7 @@ Public Overrides Sub assignPropertiesToControl()
           ' A file that fails the check leaves the current image in place, and True is still
           ' returned.
           If PD_WinFormTools.isValidImageFile(value, True) Then
-            tmpWidget.Image = System.Drawing.Image.FromStream(New System.IO.MemoryStream(System.IO.File.ReadAllBytes(value)))
+            tmpWidget.Image = PD_WinFormTools.imageFromFile(value)
           End If
         End If
         Return True

@@ -1072,7 +1072,7 @@ Public Class PD_PictureBoxMgr
                 If (PD_WinFormTools.stringEmpty(value) = True) Then
                     ctlRef.Image = Nothing
                 Else
-                    If (PD_WinFormTools.isValidImageFile(value, True) = True) Then ctlRef.Image = System.Drawing.Image.FromStream(New System.IO.MemoryStream(System.IO.File.ReadAllBytes(value)))
+                    If (PD_WinFormTools.isValidImageFile(value, True) = True) Then ctlRef.Image = PD_WinFormTools.imageFromFile(value)
                 End If
                 bValue = True
             ElseIf (name = "ImageFromImageDep") Then

@@ -185,7 +185,7 @@ Public Class PD_RadioButtonMgr
                 If (PD_WinFormTools.stringEmpty(value)) Then
                     c.Image = Nothing
                 ElseIf (PD_WinFormTools.isValidImageFile(value, True)) Then
-                    c.Image = Image.FromStream(New System.IO.MemoryStream(System.IO.File.ReadAllBytes(value)))
+                    c.Image = PD_WinFormTools.imageFromFile(value)
                 End If
             ElseIf (name = "ImageAlign") Then
                 c.ImageAlign = PD_WinTypeMgr.getContentAlignFromName(value)

@@ -1028,7 +1028,7 @@ Public Class PD_WidgetMgr
                 Else
                     ' A file that fails isValidImageFile leaves the current image in place.
                     If isValidImageFile(value, True) Then
-                        m_control.BackgroundImage = System.Drawing.Image.FromStream(New System.IO.MemoryStream(System.IO.File.ReadAllBytes(value)))
+                        m_control.BackgroundImage = imageFromFile(value)
                     End If
                 End If
                 Return True

@@ -162,6 +162,13 @@ Public Class PD_WinFormTools
         End Try
     End Function
 
+    ''' <summary>
+    ''' Loads the image from the file's bytes in memory, so the file is not held open while the image is in use.
+    ''' </summary>
+    Public Shared Function imageFromFile(ByVal imagePath As String) As System.Drawing.Image
+        Return System.Drawing.Image.FromStream(New System.IO.MemoryStream(System.IO.File.ReadAllBytes(imagePath)))
+    End Function
+
     Public Shared Function isValidIconFile(ByVal iconPath As String, ByVal reportError As Boolean) As Boolean
         If (stringEmpty(iconPath)) Then Return False
 
