@@ -81,6 +81,21 @@ Public Class PD_InputReader
 
     End Sub
 
+    ''' <summary>
+    ''' Starts the input again at its first line, for another pass over the same job.
+    ''' </summary>
+    Public Sub rewind()
+
+        If m_inputFile Then
+            If IsNothing(m_reader) Then Exit Sub
+            m_reader.BaseStream.Position = 0
+            m_reader.DiscardBufferedData()
+        Else
+            m_strPos = 0
+        End If
+
+    End Sub
+
     Public Function getLine() As String
 
         Dim nPos As Integer
@@ -114,7 +129,8 @@ End Class
 
 ''' <summary>
 ''' Prints plain text through one PrintDocument. Each job needs a fresh PD_InputReader, which
-''' the handler closes and releases when the job ends.
+''' the handler closes and releases when the job ends; a preview's reader is closed when its
+''' window closes.
 ''' </summary>
 Public Class PD_PrintMgr
 
@@ -444,8 +460,14 @@ Public Class PD_PrintMgr
             End If
         Else
             ppeArgs.HasMorePages = False
-            m_inputReader.closeInput()
-            m_inputReader = Nothing
+            If m_previewing Then
+                ' The preview window's Print runs the job again, so its input starts over.
+                m_inputReader.rewind()
+                m_pageCount = 0
+            Else
+                m_inputReader.closeInput()
+                m_inputReader = Nothing
+            End If
         End If
 
     End Sub
@@ -597,6 +619,8 @@ Public Class PD_PrintMgr
 
         printPreviewDialog.ShowDialog()
         printPreviewDialog.Dispose()
+        m_inputReader.closeInput()
+        m_inputReader = Nothing
         ' Mono's preview leaves its own controller on the document: a later Print would only preview.
         m_printDoc.PrintController = New StandardPrintController()
 
@@ -678,6 +702,8 @@ Public Class PD_PrintMgr
 
         printPreviewDialog.ShowDialog()
         printPreviewDialog.Dispose()
+        m_inputReader.closeInput()
+        m_inputReader = Nothing
         m_printDoc.PrintController = New StandardPrintController()
 
     End Sub

@@ -70,6 +70,17 @@ Public Class PrintingTests
         Dim png As String = Path.Combine(Path.GetTempPath(), "printed")
         Run("pdftoppm", "-r 20 -png -singlefile """ & pdf & """ " & png)
         Assert.That(CountPixels(New Bitmap(png & ".png"), Function(c) c.R > 200 And c.G < 100), Iz.GreaterThan(10))
+        ' Print in the preview window, once the preview shows, prints the previewed page. Mono's button
+        ' does not print, so the test prints the window's document as the button does.
+        Dim reprinted As String = PrintToPdf(
+            Sub() WithDialog(Of PrintPreviewDialog)(Sub() mgr.printPreviewFile(file),
+                                                     Sub(dialog)
+                                                         dialog.PrintPreviewControl.DrawToBitmap(New Bitmap(10, 10), New Rectangle(0, 0, 10, 10))
+                                                         dialog.Document.PrintController = New Printing.StandardPrintController()
+                                                         dialog.Document.Print()
+                                                         dialog.Close()
+                                                     End Sub))
+        Assert.That(Run("pdftotext", """" & reprinted & """ -"), Does.Contain("Hello").And.Contain("7"))
     End Sub
 
     <Test>
