@@ -1077,9 +1077,9 @@ Public Class PD_WidgetMgr
                 m_control.Size = New System.Drawing.Size(strToInt(value), m_control.Size.Height)
                 Return True
             ElseIf name = "SizeY" Then
-                ' The value goes to setControlHeight as the full height, with no menu allowance
-                ' added.
-                setControlHeight(strToInt(value))
+                ' The value leaves out the menu bar, as getDynamicPropertyValue gives it, so the
+                ' bar's allowance is added back for the full height setControlHeight takes.
+                setControlHeight(strToInt(value) + m_control.Size.Height - getControlHeight())
                 Return True
             ElseIf name = "TabIndex" Then
                 ' Control.TabIndex rejects negative values, so they become 0.
