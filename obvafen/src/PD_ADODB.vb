@@ -57,6 +57,7 @@ Public Class PD_ADODB
         Try
             MySchema = Cnx.OpenSchema(ADODB.SchemaEnum.adSchemaProviderTypes)
         Catch ex As Exception
+            Cnx.Close()
             Return False
         End Try
 
@@ -73,6 +74,7 @@ Public Class PD_ADODB
             MySchema.MoveNext()
         Loop
         MySchema.Close()
+        Cnx.Close()
 
         Return True
 
@@ -157,6 +159,7 @@ Public Class PD_ADODB
         Catch ex As Exception
             ' A failed key query still returns True with an empty list, so getTableColumns goes on
             ' and marks no column as a key.
+            Cnx.Close()
             Return True     ' this permits the next function to check for no primary keys
         End Try
 
@@ -167,6 +170,7 @@ Public Class PD_ADODB
             MySchema.MoveNext()
         Loop
         MySchema.Close()
+        Cnx.Close()
 
         Return True
 
@@ -256,6 +260,7 @@ Public Class PD_ADODB
         Try
             MySchema = Cnx.OpenSchema(ADODB.SchemaEnum.adSchemaTables, Restrictions)
         Catch ex As Exception
+            Cnx.Close()
             Return False
         End Try
 
@@ -266,6 +271,7 @@ Public Class PD_ADODB
             MySchema.MoveNext()
         Loop
         MySchema.Close()
+        Cnx.Close()
 
         Return True
 
@@ -314,6 +320,7 @@ Public Class PD_ADODB
         Try
             MySchema = Cnx.OpenSchema(ADODB.SchemaEnum.adSchemaColumns, Restrictions)
         Catch ex As Exception
+            Cnx.Close()
             Return False
         End Try
 
@@ -348,6 +355,7 @@ Public Class PD_ADODB
         Loop
 
         MySchema.Close()
+        Cnx.Close()
 
         Return True
 

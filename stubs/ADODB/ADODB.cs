@@ -1,5 +1,5 @@
 // Stand-in for the ADODB COM library, which does not exist on Mono. It holds only the members the
-// project calls (Connection.Open/OpenSchema, Recordset EOF/BOF/Fields/MoveNext/Close) and hands on
+// project calls (Connection.Open/OpenSchema/Close, Recordset EOF/BOF/Fields/MoveNext/Close) and hands on
 // to a real database through ODBC (System.Data.Odbc). The schema rowsets are read from the SQL
 // standard's information_schema (PostgreSQL, MariaDB) and given the OLE DB column names and type codes.
 // Mono's OdbcConnection.GetSchema does not work (its metadata file is missing), so it is not used.
@@ -35,6 +35,12 @@ namespace ADODB
             b.Remove("Provider");
             m_cnx = new OdbcConnection(b.ConnectionString);
             m_cnx.Open();
+        }
+
+        /// <summary>Closes the ODBC connection that Open made.</summary>
+        public void Close()
+        {
+            if (m_cnx != null) m_cnx.Close();
         }
 
         /// <summary>

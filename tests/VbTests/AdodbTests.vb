@@ -55,6 +55,21 @@ Public Class AdodbTests
         Next
         Assert.That(seen, Iz.EqualTo({"id integer False 0 True", "name character varying False 40 False",
                                       "note text True 0 False", "price numeric True 0 False"}))
+
+        ' Each call closes the connections it opens: the server counts no more of them afterwards.
+        Dim named As String = Cnx & "pqopt={application_name=vp_adodb};"
+        Dim counted As Func(Of Object) = Function()
+                                             Using c As New OdbcConnection(Cnx), cmd As New OdbcCommand("SELECT count(*) FROM pg_stat_activity WHERE application_name = 'vp_adodb'", c)
+                                                 c.Open()
+                                                 Return cmd.ExecuteScalar()
+                                             End Using
+                                         End Function
+        Dim before As Object = counted(), names() As String = Nothing
+        For i As Integer = 1 To 3
+            Assert.That(PD_ADODB.getTables(named, PD_ADODB.TableTypes.User, names, num), Iz.True)
+            Assert.That(PD_ADODB.getTableColumns(named, "vp_item", cols, num), Iz.True)
+        Next
+        Assert.That(counted(), Iz.EqualTo(before))
     End Sub
 
     <Test>
