@@ -352,11 +352,9 @@ Namespace PD_WinInternet
                     System.Threading.Thread.Sleep(DATA_WAIT_PACKET)
                     postTrace(".")
                 End If
-                If sock_data.Available > 0 Then
-                    length = sock_data.Receive(m_receiveBuffer, m_receiveBuffer.Length, Net.Sockets.SocketFlags.None)
-                Else
-                    length = 0
-                End If
+                ' Waits for the next data; 0 comes only when the server closes the data connection,
+                ' which ends the transfer, so a pause in the data does not.
+                length = sock_data.Receive(m_receiveBuffer, m_receiveBuffer.Length, Net.Sockets.SocketFlags.None)
                 i = 0
                 While i < length And isAscii = True
                     If m_receiveBuffer(i) >= 128 Then isAscii = False
@@ -523,11 +521,9 @@ Namespace PD_WinInternet
                     System.Threading.Thread.Sleep(DATA_WAIT_PACKET)
                     postTrace(".")
                 End If
-                If sock_data.Available > 0 Then
-                    length = sock_data.Receive(m_receiveBuffer, m_receiveBuffer.Length, Net.Sockets.SocketFlags.None)
-                Else
-                    length = 0
-                End If
+                ' Waits for the next data; 0 comes only when the server closes the data connection,
+                ' which ends the transfer, so a pause in the data does not.
+                length = sock_data.Receive(m_receiveBuffer, m_receiveBuffer.Length, Net.Sockets.SocketFlags.None)
                 If length > 0 Then
                     ostr = System.Text.Encoding.ASCII.GetString(m_receiveBuffer, 0, length)
                     msg = msg & ostr
