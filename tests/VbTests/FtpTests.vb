@@ -103,6 +103,10 @@ Public Class FtpTests
         Assert.That(ftp.downloadFile(down, "b.bin", False, True, False), Iz.True)
         Assert.That(File.ReadAllText(down & "/t.txt"), Iz.EqualTo(File.ReadAllText(local & "/t.txt")))
         Assert.That(File.ReadAllBytes(down & "/b.bin"), Iz.EqualTo(bytes))
+        ' Without resume, a longer local file is replaced whole.
+        File.WriteAllBytes(down & "/b.bin", New Byte(20479) {})
+        Assert.That(ftp.downloadFile(down, "b.bin", False, True, False), Iz.True)
+        Assert.That(File.ReadAllBytes(down & "/b.bin"), Iz.EqualTo(bytes))
 
         Dim part(2999) As Byte
         Array.Copy(bytes, part, part.Length)

@@ -332,6 +332,8 @@ Namespace PD_WinInternet
                 sock_data.Close()
                 Return False
             End If
+            ' Writing from byte 0 replaces the local file, so its old bytes past the new end go.
+            If fstream.Position = 0 Then fstream.SetLength(0)
 
             isAscii = True
             ' If no data arrives within the wait time, this counts as success; any file created
