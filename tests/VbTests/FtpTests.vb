@@ -103,6 +103,9 @@ Public Class FtpTests
         Assert.That(ftp.downloadFile(down, "b.bin", False, True, False), Iz.True)
         Assert.That(File.ReadAllText(down & "/t.txt"), Iz.EqualTo(File.ReadAllText(local & "/t.txt")))
         Assert.That(File.ReadAllBytes(down & "/b.bin"), Iz.EqualTo(bytes))
+        ' Asked for binary, a text file comes down as it is.
+        Assert.That(ftp.downloadFile(local & "/t2.txt", "t.txt", False, False, False), Iz.True)
+        Assert.That(File.ReadAllBytes(local & "/t2.txt"), Iz.EqualTo(File.ReadAllBytes(local & "/t.txt")))
         ' Without resume, a longer local file is replaced whole.
         File.WriteAllBytes(down & "/b.bin", New Byte(20479) {})
         Assert.That(ftp.downloadFile(down, "b.bin", False, True, False), Iz.True)

@@ -261,6 +261,7 @@ Namespace PD_WinInternet
                                    ByVal srcFilePath As String, _
                                    ByVal resumeDownload As Boolean, _
                                    ByVal asciiFile As Boolean, _
+                                   ByVal autoDetect As Boolean, _
                                    ByRef incorrectFileTypeDetected As Boolean) As Boolean
 
             incorrectFileTypeDetected = False
@@ -382,9 +383,9 @@ Namespace PD_WinInternet
             sock_data.Shutdown(Net.Sockets.SocketShutdown.Both)
             sock_data.Close()
             postTrace(" Done" & vbCrLf)
-            ' In binary mode, a file with no byte of 128 or more is flagged as the wrong type, so
-            ' that auto-detection can retry it as text.
-            If asciiFile = False And isAscii = True Then incorrectFileTypeDetected = True
+            ' In binary mode with auto-detection, a file with no byte of 128 or more is flagged as
+            ' the wrong type, so that it can be retried as text.
+            If autoDetect = True And asciiFile = False And isAscii = True Then incorrectFileTypeDetected = True
             If incorrectFileTypeDetected = True Then
                 ' Only a file this call created is deleted; an existing file is left as written.
                 If file_created = True Then IO.File.Delete(destFilePath)
@@ -560,13 +561,13 @@ Namespace PD_WinInternet
             Dim incorrectFiletype As Boolean
             If autoDetect = False Then
                 ' Without auto-detection, resume is never requested.
-                If downloadRemoteFile(destFilePath, srcFilePath, False, asciiFile, incorrectFiletype) = False Then
+                If downloadRemoteFile(destFilePath, srcFilePath, False, asciiFile, False, incorrectFiletype) = False Then
                     If incorrectFiletype = True Then Return False
                     Return False
                 End If
-            ElseIf downloadRemoteFile(destFilePath, srcFilePath, resumeDownload, False, incorrectFiletype) = False Then
+            ElseIf downloadRemoteFile(destFilePath, srcFilePath, resumeDownload, False, True, incorrectFiletype) = False Then
                 If incorrectFiletype <> True Then Return False
-                If downloadRemoteFile(destFilePath, srcFilePath, False, True, incorrectFiletype) = False Then
+                If downloadRemoteFile(destFilePath, srcFilePath, False, True, True, incorrectFiletype) = False Then
                     If incorrectFiletype = True Then Return False
                     Return False
                 End If
