@@ -248,7 +248,7 @@ Namespace PD_WinInternet
                 data_sock.Connect(remoteEP)
             Catch ex As Exception
                 If IsNothing(data_sock) = False Then
-                    data_sock.Shutdown(Net.Sockets.SocketShutdown.Both)
+                    If data_sock.Connected = True Then data_sock.Shutdown(Net.Sockets.SocketShutdown.Both)
                     data_sock.Close()
                 End If
                 Return Nothing
