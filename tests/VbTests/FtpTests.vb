@@ -111,6 +111,15 @@ Public Class FtpTests
         Assert.That(ftp.downloadFile(down, "b.bin", False, True, False), Iz.True)
         Assert.That(File.ReadAllBytes(down & "/b.bin"), Iz.EqualTo(bytes))
 
+        ' A download that outlasts the wait for its first reply reads its closing reply itself, so the next
+        ' command gets its own.
+        Dim big(16777215) As Byte
+        big(0) = 255
+        File.WriteAllBytes(remote & "/big.bin", big)
+        Assert.That(ftp.downloadFile(down, "big.bin", False, True, False), Iz.True)
+        Assert.That(New FileInfo(down & "/big.bin").Length, Iz.EqualTo(big.Length))
+        Assert.That(ftp.downloadFile(down, "t.txt", False, True, False), Iz.True)
+
         Dim part(2999) As Byte
         Array.Copy(bytes, part, part.Length)
         File.WriteAllBytes(local & "/part.bin", part)

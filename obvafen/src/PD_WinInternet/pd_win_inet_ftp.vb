@@ -287,7 +287,7 @@ Namespace PD_WinInternet
             Dim file_created As Boolean
             Dim isAscii As Boolean, done As Boolean, replyVal As Integer
             Dim length As Integer, sock_data As System.Net.Sockets.Socket, i As Integer
-            Dim byte_to As Long, fstream As IO.FileStream
+            Dim byte_to As Long, fstream As IO.FileStream, reply As String
 
             If IO.File.Exists(destFilePath) = False Then
                 Try
@@ -323,7 +323,8 @@ Namespace PD_WinInternet
                 End If
             End If
 
-            replyVal = getReturnCode(sendCommand("RETR " & srcFilePath, True))
+            reply = sendCommand("RETR " & srcFilePath, True)
+            replyVal = getReturnCode(reply)
             If replyVal <> 110 And replyVal <> 125 And _
                replyVal <> 150 And replyVal <> 226 And _
                replyVal <> 250 Then
@@ -383,6 +384,9 @@ Namespace PD_WinInternet
             sock_data.Shutdown(Net.Sockets.SocketShutdown.Both)
             sock_data.Close()
             postTrace(" Done" & vbCrLf)
+            ' The closing reply (226) comes after the data, so unless it came with the first reply
+            ' it is read here, not by the next command.
+            If replyVal < 200 And reply.TrimEnd().IndexOf(vbLf) < 0 Then readLine()
             ' In binary mode with auto-detection, a file with no byte of 128 or more is flagged as
             ' the wrong type, so that it can be retried as text.
             If autoDetect = True And asciiFile = False And isAscii = True Then incorrectFileTypeDetected = True
@@ -536,6 +540,9 @@ Namespace PD_WinInternet
             End While
             sock_data.Shutdown(Net.Sockets.SocketShutdown.Both)
             sock_data.Close()
+            ' The closing reply (226) comes after the data, so unless it came with the first reply
+            ' it is read here, not by the next command.
+            If retrn < 200 And str.TrimEnd().IndexOf(vbLf) < 0 Then readLine()
             ' Line ends are normalised to LF before splitting. A listing ending in a line break
             ' leaves an empty last element, so for two lines the upper bound is 2, which is the
             ' line count.
