@@ -1,6 +1,7 @@
 using System;
 using System.Collections.Generic;
 using System.IO;
+using System.Linq;
 using System.Net;
 using System.Net.Sockets;
 using System.Threading;
@@ -122,6 +123,30 @@ public class WellerelTests
 			Assert.AreEqual(sent, cb.Count("file sent to server"), size + " bytes");
 			Assert.AreEqual(part, File.ReadAllBytes(fileOut), size + " bytes");
 		}
+
+		// A file of many blocks to a second client that reads it slowly, through a small buffer: the file is
+		// reported sent only once its last block has gone, not while blocks are still queued behind the part read.
+		var big = new byte[16 << 20];
+		new Random(20).NextBytes(big);
+		File.WriteAllBytes(fileIn, big);
+		var slow = new Socket(AddressFamily.InterNetwork, SocketType.Stream, ProtocolType.Tcp);
+		slow.ReceiveTimeout = 5000;
+		slow.ReceiveBufferSize = 1 << 16;
+		slow.Connect(IPAddress.Loopback, port);
+		Assert.IsTrue(cb.Until(() => cb.Count("connected 1") == 1));
+		Assert.IsTrue(server.sendFile(1, fileIn, true));
+		var got = new byte[big.Length];
+		int read = 0;
+		for (int n = 1; read < (1 << 20) && n > 0; read += n)
+			n = slow.Receive(got, read, (1 << 20) - read, SocketFlags.None);
+		Thread.Sleep(300);
+		Assert.AreEqual(0, cb.Count("file sent to 1"), "reported sent with " + read + " of " + big.Length + " bytes read");
+		for (int n = 1; read < big.Length && n > 0; read += n)
+			n = slow.Receive(got, read, big.Length - read, SocketFlags.None);
+		Assert.IsTrue(cb.Until(() => cb.Count("file sent to 1") == 1));
+		Assert.IsTrue(got.SequenceEqual(big));
+		slow.Close();
+		Assert.IsTrue(cb.Until(() => cb.Count("disconnected 1") == 1));
 
 		client.close();
 		Assert.IsTrue(cb.Until(() => cb.Count("disconnected 0") == 1));

@@ -1090,9 +1090,12 @@ namespace wellerel
                 }
 
                 socketIndex = connector.m_socketIndex;
-                connector.m_socketPtr.EndSend(asyn);
+                int bytesSent = connector.m_socketPtr.EndSend(asyn);
 
+                // Every file ends with an empty send, queued after all of its chunks, so only that
+                // send reports it: earlier chunks may complete after the flag has been set.
                 if (connector.m_fileTransferComplete == true &&
+                    bytesSent == 0 &&
                     m_socketCallback != null)
                 {
                     // The flag is cleared before the host is told, so the same file is reported
