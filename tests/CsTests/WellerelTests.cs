@@ -148,9 +148,18 @@ public class WellerelTests
 		slow.Close();
 		Assert.IsTrue(cb.Until(() => cb.Count("disconnected 1") == 1));
 
+		// Closed while a file is awaited, the client lets the file go and can await one on its next connection.
+		Assert.IsTrue(client.receiveFile(fileOut, bytes.Length));
 		client.close();
 		Assert.IsTrue(cb.Until(() => cb.Count("disconnected 0") == 1));
 		Assert.AreEqual(0, server.getNumSocketConnections());
+		client.setSocketCallback(cb);
+		Assert.IsTrue(client.connect("127.0.0.1", port));
+		Assert.IsTrue(cb.Until(() => cb.Count("connected 0") == 2));
+		Assert.IsTrue(client.receiveFile(fileOut, big.Length));
+		Assert.IsTrue(server.sendFile(0, fileIn, true));
+		Assert.IsTrue(cb.Until(() => cb.Count("file from server") == 2));
+		Assert.IsTrue(File.ReadAllBytes(fileOut).SequenceEqual(big));
 		server.close();
 		Assert.IsFalse(server.serverOpened());
 	}

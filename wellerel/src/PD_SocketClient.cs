@@ -95,6 +95,12 @@ namespace wellerel
 		public void close()
 		{
 			setSocketCallback(null);
+			if (m_receiveFileStream != null)
+			{
+				m_receiveFileStream.Close();
+				m_receiveFileStream = null;
+				m_numFileBytesExpected = 0;
+			}
 			if (m_socket == null)
 				return;
 
