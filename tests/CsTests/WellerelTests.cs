@@ -160,7 +160,12 @@ public class WellerelTests
 		Assert.IsTrue(server.sendFile(0, fileIn, true));
 		Assert.IsTrue(cb.Until(() => cb.Count("file from server") == 2));
 		Assert.IsTrue(File.ReadAllBytes(fileOut).SequenceEqual(big));
+		// The server closed while a file is awaited keeps the part that has come.
+		Assert.IsTrue(server.receiveFile(0, fileOut, 1000));
+		Assert.IsTrue(client.sendData("part", false));
+		Thread.Sleep(300);
 		server.close();
+		Assert.AreEqual("part", File.ReadAllText(fileOut));
 		Assert.IsFalse(server.serverOpened());
 	}
 

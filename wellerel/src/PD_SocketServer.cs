@@ -218,6 +218,12 @@ namespace wellerel
                 {
                     if (m_sockets[index] != null)
                     {
+                        if (m_sockets[index].m_receiveFileStream != null)
+                        {
+                            m_sockets[index].m_receiveFileStream.Close();
+                            m_sockets[index].m_receiveFileStream = null;
+                        }
+
                         try
                         {
                             m_sockets[index].m_socketPtr.Shutdown(SocketShutdown.Both);
@@ -613,8 +619,8 @@ namespace wellerel
                 m_sockets[socketIndex].m_numFileBytesExpected = 0;
                 m_sockets[socketIndex].m_fileTransferComplete = false;
                 // The file is created, or emptied if it already exists, before any byte arrives.
-                // The stream is then owned by the connection until onDataReceived or closeSocket
-                // closes it.
+                // The stream is then owned by the connection until onDataReceived, closeSocket or
+                // close() closes it.
                 m_sockets[socketIndex].m_receiveFileStream = File.Create(filePath, 10240);
                 if (m_sockets[socketIndex].m_receiveFileStream == null)
                 {
