@@ -52,7 +52,7 @@ Public Class PD_FormMgr
 			Return value
 		End If
 
-		If name = "AutoScale" Then Return "FALSE"
+		If name = "AutoScale" Then Return "TRUE"
 		If name = "AutoScroll" Then Return "FALSE"
 		If name = "BorderStyle" Then Return DEF_BORDER_STYLE
 		If name = "ControlBox" Then Return "TRUE"

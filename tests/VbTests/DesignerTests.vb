@@ -302,6 +302,12 @@ Public Class DesignerTests
             menus.saveControlUI()
             Assert.AreEqual(sizeY, menus.getProperty("SizeY").value, "menu form height")
         End Using
+        ' A form that does not scale keeps that in its property list.
+        mf.setDynamicPropertyValue("AutoScale", Nothing, "FALSE", False)
+        Dim formProps() As PD_WidgetMgr.WidgetProperty = Nothing
+        Dim numProps As Integer
+        mf.getPropertyList(formProps, numProps)
+        Assert.AreEqual("FALSE", Array.Find(formProps, Function(p) p.name = "AutoScale").value, "form not scaled")
     End Sub
 
     <Test>
@@ -310,6 +316,7 @@ Public Class DesignerTests
             Assert.AreEqual("10", f.getWidgetDefPropValue("TrackBar", "Maximum"))
             Assert.AreEqual("13", f.getWidgetDefPropValue("ListBox", "ItemHeight"))
             Assert.AreEqual("TRUE", f.getWidgetDefPropValue("ListBox", "Enabled"))
+            Assert.AreEqual("TRUE", f.getWidgetDefPropValue("Form", "AutoScale"))
         End Using
     End Sub
 
