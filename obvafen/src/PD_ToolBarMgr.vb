@@ -1223,7 +1223,11 @@ Public Class PD_ToolBarMgr
                 PD_WidgetMgr.getImageLists(m_form, ctrlArr, nameArr, numCtrls)
                 imageListIndex = Array.IndexOf(ctrlArr, toolBarCtrl.ImageList)
             End If
-            setProperty("ImageList", nameArr(imageListIndex))
+            If imageListIndex < 0 Or imageListIndex >= numCtrls Then
+                removeProperty("ImageList")
+            Else
+                setProperty("ImageList", nameArr(imageListIndex))
+            End If
         End If
 
         If toolBarCtrl.ShowToolTips Then

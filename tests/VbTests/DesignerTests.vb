@@ -308,6 +308,15 @@ Public Class DesignerTests
         Dim numProps As Integer
         mf.getPropertyList(formProps, numProps)
         Assert.AreEqual("FALSE", Array.Find(formProps, Function(p) p.name = "AutoScale").value, "form not scaled")
+        ' A toolbar whose image list is none of the form's saves without an image list.
+        Dim bar As ToolBar = CType(Add(mf, "ToolBar"), ToolBar)
+        bar.ImageList = New ImageList()
+        Using bars As New PD_ToolBarMgr()
+            bars.setForm(DirectCast(mf, PD_WinForm))
+            bars.setControl(bar, False)
+            Assert.IsTrue(bars.saveControlUI(), "toolbar saved")
+            Assert.IsNull(bars.getPropertyValue("ImageList"), "toolbar image list")
+        End Using
     End Sub
 
     <Test>
