@@ -1362,7 +1362,7 @@ Public Class PD_ToolBarMgr
             ' Here args is the button text. With duplicate texts, the first matching button is
             ' reported.
             index = getToolBarButtonIndexFromText(args)
-            If index < 0 Or index >= toolBarCtrl.Buttons.Count Then Return "-1"
+            If index < 0 Or index >= toolBarCtrl.Buttons.Count Then index = -1
             value = CStr(index)
             Return True
         End If

@@ -84,6 +84,15 @@ Public Class RunModeTests
         f.widgetNameToWindex("ListView1", windex)
         f.setWidgetDynamicPropertyValue(windex, "TextSelection", (lv.Left + lv.Items(1).Bounds.X + 2) & ", " & (lv.Top + lv.Items(1).Bounds.Y + 2), Nothing, True)
         Assert.AreEqual("second", PD_WidgetTools.getWidgetText(lv))
+        ' A toolbar button is found by its text; a text no button has gives -1.
+        f.addWidget("", "ToolBar", "ToolBar1")
+        CType(f.Controls("ToolBar1"), ToolBar).Buttons.Add("Open")
+        f.widgetNameToWindex("ToolBar1", windex)
+        Dim found As String = Nothing
+        Dim missing As String = Nothing
+        f.getWidgetDynamicPropertyValue(windex, "ToolBarButtonIndex", "Open", found)
+        f.getWidgetDynamicPropertyValue(windex, "ToolBarButtonIndex", "Save", missing)
+        Assert.AreEqual("0 -1", found & " " & missing)
         ' A manager reports the names it handled.
         Dim mgrs() As PD_WidgetMgr = {New PD_ListBoxMgr(), New PD_ListViewMgr(), New PD_ComboBoxMgr(), New PD_ComboBoxMgr(), New PD_LabelMgr(), New PD_PictureBoxMgr(), New PD_CheckBoxMgr()}
         Dim ctls() As Control = {New ListBox(), New ListView(), New ComboBox(), New ComboBox(), New Label(), New PictureBox(), New CheckBox()}
