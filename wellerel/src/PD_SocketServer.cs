@@ -5,6 +5,7 @@ namespace wellerel
     using System.Net.Sockets;
     using System.Text;
     using System.IO;
+    using System.Runtime.CompilerServices;
 
     //
     //	CLASS DESCRIPTION:
@@ -812,6 +813,9 @@ namespace wellerel
         //	index
         //		Client index number
         //
+        // Synchronized with onClientConnect(), so a slot and the connection count are never
+        // changed by two threads at once.
+        [MethodImpl(MethodImplOptions.Synchronized)]
         private void closeSocket(int index) 
         {
             if (m_sockets == null ||
@@ -924,6 +928,8 @@ namespace wellerel
         //	Invoked when a client is connecting.
         //</summary>
         //
+        // Synchronized, so accepts that complete together take different free slots.
+        [MethodImpl(MethodImplOptions.Synchronized)]
         private void onClientConnect(IAsyncResult asyn)
         {
             // close() sets m_sockets to null, and a pending accept can still finish after that.
