@@ -233,6 +233,28 @@ public class WellerelTests
 		Assert.AreEqual(bytes, File.ReadAllBytes(fileOut));
 	}
 
+	// A client that resets while it waits to be accepted fails its accept; the server goes on taking clients.
+	[Test]
+	public void AClientResetBeforeItIsAcceptedLeavesTheServerAccepting()
+	{
+		int port = FreePort();
+		server.setSocketCallback(null);
+		Assert.IsTrue(server.open(port, 2, 2));
+		// In manual mode with no callback, accepting starts again only when the first client is enabled.
+		var first = new Socket(AddressFamily.InterNetwork, SocketType.Stream, ProtocolType.Tcp);
+		first.Connect(IPAddress.Loopback, port);
+		var aborted = new Socket(AddressFamily.InterNetwork, SocketType.Stream, ProtocolType.Tcp);
+		aborted.Connect(IPAddress.Loopback, port);
+		aborted.LingerState = new LingerOption(true, 0);
+		aborted.Close();
+		Thread.Sleep(300);
+		server.setSocketCallback(cb);
+		Assert.IsTrue(server.enableClientConnection(0));
+		Assert.IsTrue(Client().connect("127.0.0.1", port));
+		Assert.IsTrue(cb.Until(() => cb.Count("connecting 1") == 1));
+		first.Close();
+	}
+
 	[Test]
 	public void NothingIsSentWithoutAConnectionAndAFailedConnectCanBeRetried()
 	{

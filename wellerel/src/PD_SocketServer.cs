@@ -1033,6 +1033,15 @@ namespace wellerel
                 // closeSocket() ignores a negative index.
                 closeSocket(index);
             }
+            catch (SocketException e)
+            {
+                // The accept failed, for example for a client that aborted during the handshake.
+                // Listening starts again for the next client unless the server was closed.
+                if (m_socketConnector != null)
+                {
+                    listenForConnections();
+                }
+            }
             catch (Exception e)
             {
             }
