@@ -255,6 +255,36 @@ public class WellerelTests
 		first.Close();
 	}
 
+	// A character whose bytes come in two reads arrives whole both ways.
+	[Test]
+	public void ACharacterSplitAcrossReadsArrivesWhole()
+	{
+		var split = new[] { new byte[] { (byte)'a', 0xF0, 0x9F, 0x98 }, new byte[] { 0x80 } };
+		var listener = new TcpListener(IPAddress.Loopback, 0);
+		listener.Start();
+		var client = Client();
+		Assert.IsTrue(client.connect("127.0.0.1", ((IPEndPoint)listener.LocalEndpoint).Port));
+		var peer = listener.AcceptSocket();
+		listener.Stop();
+		peer.Send(split[0]);
+		Thread.Sleep(200);
+		peer.Send(split[1]);
+		Assert.IsTrue(cb.Until(() => cb.fromServer == "a\U0001F600"), cb.fromServer);
+		peer.Close();
+
+		int port = FreePort();
+		server.setAutoAcceptConnections(true);
+		Assert.IsTrue(server.open(port, 1, 1));
+		var raw = new Socket(AddressFamily.InterNetwork, SocketType.Stream, ProtocolType.Tcp);
+		raw.Connect(IPAddress.Loopback, port);
+		Assert.IsTrue(cb.Until(() => cb.Count("connected 0") == 1));
+		raw.Send(split[0]);
+		Thread.Sleep(200);
+		raw.Send(split[1]);
+		Assert.IsTrue(cb.Until(() => cb.fromClient == "a\U0001F600"), cb.fromClient);
+		raw.Close();
+	}
+
 	[Test]
 	public void NothingIsSentWithoutAConnectionAndAFailedConnectCanBeRetried()
 	{

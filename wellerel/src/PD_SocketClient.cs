@@ -12,6 +12,7 @@ namespace wellerel
 		private System.Net.Sockets.Socket m_socket;
 		private System.AsyncCallback m_asyncCallback;
 		private System.Text.Encoding m_encodingReceive;
+		private System.Text.Decoder m_decoderReceive;
 		private System.Text.Encoding m_encodingSend;
 		private Byte[] m_dataBuffer;
 		private string m_dataReceived;
@@ -24,6 +25,7 @@ namespace wellerel
 			m_socket = null;
 			m_asyncCallback = null;
 			m_encodingReceive = Encoding.UTF8;
+			m_decoderReceive = m_encodingReceive.GetDecoder();
 			m_encodingSend = Encoding.UTF8;
 			m_dataBuffer = new Byte[1024 * 10];		// 10K buffer
 			m_dataReceived = null;
@@ -40,7 +42,10 @@ namespace wellerel
 		public void setEncoding(Encoding encodingReceive, Encoding encodingSend)
 		{
 			if (encodingReceive != null)
+			{
 				m_encodingReceive = encodingReceive;
+				m_decoderReceive = encodingReceive.GetDecoder();
+			}
 			if (encodingSend != null)
 				m_encodingSend = encodingSend;
 		}
@@ -319,17 +324,17 @@ namespace wellerel
 					if (m_encodingReceive == null)
 						return;
 
-					decoder = m_encodingReceive.GetDecoder();
+					decoder = m_decoderReceive;
 					if (decoder == null)
 						return;
 
-					chars = new Char[endIndex];
+					chars = new Char[decoder.GetCharCount(m_dataBuffer, endIndex - numBytesToStore, numBytesToStore)];
 					if (chars == null)
 						return;
 
 					// Text bytes always sit at the tail of the buffer, so decoding starts at
-					// endIndex - numBytesToStore. A new decoder per read loses any multibyte
-					// character split across two reads.
+					// endIndex - numBytesToStore. The decoder is kept from read to read, so a
+					// multibyte character split across two reads is joined back together.
 					Int32 numChars = decoder.GetChars(m_dataBuffer, endIndex - numBytesToStore, numBytesToStore, chars, 0);
 
 					strData = new String(chars, 0, numChars);
@@ -495,6 +500,7 @@ namespace wellerel
 		public System.Net.Sockets.Socket m_socketPtr;
 		public System.AsyncCallback m_asyncCallback;
 		public Encoding m_encodingReceive;
+		public Decoder m_decoderReceive;
 		public Encoding m_encodingSend;
 		public Byte[] m_dataBuffer;
 		public string m_dataReceived;
@@ -509,6 +515,7 @@ namespace wellerel
 			m_socketPtr = null;
 			m_asyncCallback = null;
 			m_encodingReceive = Encoding.UTF8;
+			m_decoderReceive = m_encodingReceive.GetDecoder();
 			m_encodingSend = Encoding.UTF8;
 			m_dataBuffer = new Byte[1024 * 10];		// 10K buffer
 			m_dataReceived = null;

@@ -344,6 +344,7 @@ namespace wellerel
             if (encodingReceive != null)
             {
                 m_sockets[socketIndex].m_encodingReceive = encodingReceive;
+                m_sockets[socketIndex].m_decoderReceive = encodingReceive.GetDecoder();
             }
             if (encodingSend != null)
             {
@@ -1232,21 +1233,20 @@ namespace wellerel
                         // connection until enableClientConnection() is called again.
                         return;
                     }
-                    decoder = connector.m_encodingReceive.GetDecoder();
+                    decoder = connector.m_decoderReceive;
                     if (decoder == null)
                     {
                         return;
                     }
-                    // The array is sized by the whole read, not by the leftovers. That is enough
-                    // room, because a decoder gives at most one char for each byte in single-byte
-                    // and multi-byte encodings such as UTF-8.
-                    readChars = new char[bytesReceived];
+                    // The array is sized by what the decoder gives for these bytes, counting the
+                    // start of a character kept from the previous read.
+                    readChars = new char[decoder.GetCharCount(connector.m_dataBuffer, dataOffset, leftovers)];
                     if (readChars == null)
                     {
                         return;
                     }
-                    // A fresh decoder is made for each read, so a multi-byte character split
-                    // across two reads is not joined back together.
+                    // The connection keeps its decoder from read to read, so a multi-byte character
+                    // split across two reads is joined back together.
                     int charCount = decoder.GetChars(connector.m_dataBuffer, dataOffset, leftovers, readChars, 0);
                     responseFromClient = new string(readChars, 0, charCount);
                     if (responseFromClient == null)
