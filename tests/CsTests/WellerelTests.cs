@@ -255,9 +255,9 @@ public class WellerelTests
 		first.Close();
 	}
 
-	// A character whose bytes come in two reads arrives whole both ways.
+	// A character whose bytes come in two reads arrives whole both ways; a client whose server resets hears it.
 	[Test]
-	public void ACharacterSplitAcrossReadsArrivesWhole()
+	public void ACharacterSplitAcrossReadsArrivesWholeAndAResetIsHeard()
 	{
 		var split = new[] { new byte[] { (byte)'a', 0xF0, 0x9F, 0x98 }, new byte[] { 0x80 } };
 		var listener = new TcpListener(IPAddress.Loopback, 0);
@@ -270,7 +270,10 @@ public class WellerelTests
 		Thread.Sleep(200);
 		peer.Send(split[1]);
 		Assert.IsTrue(cb.Until(() => cb.fromServer == "a\U0001F600"), cb.fromServer);
+		peer.LingerState = new LingerOption(true, 0);
 		peer.Close();
+		Assert.IsTrue(cb.Until(() => cb.Count("disconnected by server") == 1));
+		Assert.IsFalse(client.connected());
 
 		int port = FreePort();
 		server.setAutoAcceptConnections(true);

@@ -360,7 +360,9 @@ namespace wellerel
 			}
 			catch (Exception ex)
 			{
-				return;
+				// Any other error, such as a reset connection or a failed file write, ends
+				// receiving, so the connection is closed and the listener told.
+				closeSocket();
 			}
 		}
 

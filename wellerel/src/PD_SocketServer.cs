@@ -1271,8 +1271,8 @@ namespace wellerel
             }
             catch (ObjectDisposedException e)
             {
-                // A disposed socket or a failed receive (a reset client) closes the slot. Other
-                // exceptions are dropped with no new receive started.
+                // A disposed socket, a failed receive (a reset client) or any other error, such
+                // as a failed file write, ends receiving, so it closes the slot and reports it.
                 closeSocket(index);
             }
             catch (SocketException e)
@@ -1281,6 +1281,7 @@ namespace wellerel
             }
             catch (Exception e)
             {
+                closeSocket(index);
             }
         }
         #endregion
