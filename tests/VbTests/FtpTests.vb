@@ -120,6 +120,11 @@ Public Class FtpTests
         Assert.That(New FileInfo(down & "/big.bin").Length, Iz.EqualTo(big.Length))
         Assert.That(ftp.downloadFile(down, "t.txt", False, True, False), Iz.True)
 
+        ' An empty remote file comes down as an empty local file.
+        File.WriteAllBytes(remote & "/e.bin", New Byte() {})
+        Assert.That(ftp.downloadFile(down, "e.bin", False, True, False), Iz.True)
+        Assert.That(New FileInfo(down & "/e.bin").Length, Iz.EqualTo(0))
+
         Dim part(2999) As Byte
         Array.Copy(bytes, part, part.Length)
         File.WriteAllBytes(local & "/part.bin", part)

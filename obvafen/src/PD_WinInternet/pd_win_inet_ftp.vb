@@ -338,14 +338,15 @@ Namespace PD_WinInternet
             If fstream.Position = 0 Then fstream.SetLength(0)
 
             isAscii = True
-            ' If no data arrives within the wait time, this counts as success; any file created
-            ' here is removed.
-            If waitForData(sock_data) = False Then
+            ' If within the wait time no data arrives and the server does not close the data
+            ' connection (as it does at once for an empty file), the download fails; any file
+            ' created here is removed.
+            If sock_data.Poll(DATA_WAIT_TIMEOUT * 1000, Net.Sockets.SelectMode.SelectRead) = False Then
                 fstream.Close()
                 If file_created = True Then IO.File.Delete(destFilePath)
                 sock_data.Shutdown(Net.Sockets.SocketShutdown.Both)
                 sock_data.Close()
-                Return True
+                Return False
             End If
 
             postTrace("Receiving ")
@@ -515,10 +516,12 @@ Namespace PD_WinInternet
             msg = ""
             m_receiveBuffer.Initialize()
             m_receiveBuffer(0) = 0
-            If waitForData(sock_data) = False Then
+            ' An empty listing closes the data connection at once; a server that neither sends
+            ' nor closes within the wait time fails the listing.
+            If sock_data.Poll(DATA_WAIT_TIMEOUT * 1000, Net.Sockets.SelectMode.SelectRead) = False Then
                 sock_data.Shutdown(Net.Sockets.SocketShutdown.Both)
                 sock_data.Close()
-                Return True
+                Return False
             End If
             postTrace("Receiving ")
             done = False
